@@ -12,6 +12,7 @@ Partial Public Class ACADInterfaceDlg
 
 
     Private OriginalAcadOptions As CulvertLibrary.AcadOptions
+    Public StdSpecData As StdSpecDataClass
 
     Public WithEvents txtScaleFactor As CulvertLibrary.NumericTextBox
 
@@ -348,5 +349,9 @@ Partial Public Class ACADInterfaceDlg
 
     End Sub
 
+
+    ' Placeholder until the export is joined up (issue 7).
+    Private Sub ExportDrainageCrossSections(ByVal project As CulvertProjectClass, ByVal options As AcadOptions)
+    End Sub
 
 End Class

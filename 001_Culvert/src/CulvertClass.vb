@@ -1426,6 +1426,14 @@ Public Class CulvertClass
             m_ModelFace(i) = Value
         End Set
     End Property
+    ''' <summary>
+    ''' The callers' name for ModelFace.
+    ''' </summary>
+    Public ReadOnly Property Item(ByVal i As Int16) As ModelFaceClass
+        Get
+            Return ModelFace(i)
+        End Get
+    End Property
 
     Public ReadOnly Property NoOfModelFaces() As Int16
         Get

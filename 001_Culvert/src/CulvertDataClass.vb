@@ -747,6 +747,25 @@ Public Class CulvertDataClass
             End If
         End Set
     End Property
+    ''' <summary>
+    ''' The callers' names for ExtraUnitType.
+    ''' </summary>
+    Public Property Item(ByVal i As Short) As String
+        Get
+            Return ExtraUnitType(i)
+        End Get
+        Set(ByVal Value As String)
+            ExtraUnitType(i) = Value
+        End Set
+    End Property
+    ''' <summary>
+    ''' The callers' name for ExtraUnitType.
+    ''' </summary>
+    Public ReadOnly Property UnitTypeArray(ByVal i As Short) As String
+        Get
+            Return ExtraUnitType(i)
+        End Get
+    End Property
     Public Property UnitType() As String
         Get
             Return m_UnitType

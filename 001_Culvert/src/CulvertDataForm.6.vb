@@ -457,8 +457,6 @@ Partial Public Class CulvertDataForm
         'load data from culdata into culspecs
         Dim culvertID As String
         Dim i, round As Short
-        Dim SpecTable As clsSpecData
-        Dim ThisCulSpec As clsSpecCell
 
 
 

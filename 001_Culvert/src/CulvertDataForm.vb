@@ -13,7 +13,6 @@ Partial Public Class CulvertDataForm
     Inherits System.Windows.Forms.Form
 
     'Required by the Windows Form Designer
-    Private components As System.ComponentModel.IContainer
 
     ''' <summary>
     ''' Because these fields are WithEvents, assigning a different control to one of them moves
@@ -167,60 +166,6 @@ Partial Public Class CulvertDataForm
     Friend WithEvents _fradata_14 As System.Windows.Forms.GroupBox
     Friend WithEvents _txtData_10 As System.Windows.Forms.TextBox
     Friend WithEvents cboApronMattThick As System.Windows.Forms.ComboBox
-    Friend WithEvents _labData_51 As System.Windows.Forms.Label
-    Friend WithEvents _labData_15 As System.Windows.Forms.Label
-    Friend WithEvents _labData_16 As System.Windows.Forms.Label
-    Friend WithEvents _fradata_26 As System.Windows.Forms.GroupBox
-    Friend WithEvents _txtData_12 As System.Windows.Forms.TextBox
-    Friend WithEvents _fradata_3 As System.Windows.Forms.GroupBox
-    Friend WithEvents _optCSPIPBackfillType_1 As System.Windows.Forms.RadioButton
-    Friend WithEvents _optCSPIPBackfillType_2 As System.Windows.Forms.RadioButton
-    Friend WithEvents _fradata_4 As System.Windows.Forms.GroupBox
-    Friend WithEvents _optCSPIPBedMat_2 As System.Windows.Forms.RadioButton
-    Friend WithEvents _optCSPIPBedMat_1 As System.Windows.Forms.RadioButton
-    Friend WithEvents _labData_18 As System.Windows.Forms.Label
-    Friend WithEvents _labData_19 As System.Windows.Forms.Label
-    Friend WithEvents _labData_21 As System.Windows.Forms.Label
-    Friend WithEvents _fradata_19 As System.Windows.Forms.GroupBox
-    Friend WithEvents _txtData_15 As System.Windows.Forms.TextBox
-    Friend WithEvents _txtData_14 As System.Windows.Forms.TextBox
-    Friend WithEvents _labData_26 As System.Windows.Forms.Label
-    Friend WithEvents _labData_25 As System.Windows.Forms.Label
-    Friend WithEvents _labData_23 As System.Windows.Forms.Label
-    Friend WithEvents _labData_24 As System.Windows.Forms.Label
-    Friend WithEvents _labData_22 As System.Windows.Forms.Label
-    Friend WithEvents _fradata_16 As System.Windows.Forms.GroupBox
-    Friend WithEvents _txtData_13 As System.Windows.Forms.TextBox
-    Friend WithEvents _fradata_18 As System.Windows.Forms.GroupBox
-    Friend WithEvents _optBackfillType_1 As System.Windows.Forms.RadioButton
-    Friend WithEvents _optBackfillType_2 As System.Windows.Forms.RadioButton
-    Friend WithEvents _fradata_17 As System.Windows.Forms.GroupBox
-    Friend WithEvents _optBackfillSupport_1 As System.Windows.Forms.RadioButton
-    Friend WithEvents _optBackfillSupport_2 As System.Windows.Forms.RadioButton
-    Friend WithEvents _labData_34 As System.Windows.Forms.Label
-    Friend WithEvents _labData_28 As System.Windows.Forms.Label
-    Friend WithEvents btnCopy As System.Windows.Forms.Button
-    Friend WithEvents btnCancel As System.Windows.Forms.Button
-    Friend WithEvents btnOk As System.Windows.Forms.Button
-    Friend WithEvents btnDelete As System.Windows.Forms.Button
-    Friend WithEvents btnLast As System.Windows.Forms.Button
-    Friend WithEvents btnFirst As System.Windows.Forms.Button
-    Friend WithEvents Label5 As System.Windows.Forms.Label
-    Friend WithEvents _txtData_4 As System.Windows.Forms.TextBox
-    Friend WithEvents btnPrev As System.Windows.Forms.Button
-    Friend WithEvents btnNext As System.Windows.Forms.Button
-    Friend WithEvents _fradata_34 As System.Windows.Forms.GroupBox
-    Friend WithEvents _fradata_35 As System.Windows.Forms.GroupBox
-    Friend WithEvents cboPipeClass As System.Windows.Forms.ComboBox
-    Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents _txtData_20 As System.Windows.Forms.TextBox
-    Friend WithEvents TextBoxAddToExistWarning As System.Windows.Forms.TextBox
-    Friend WithEvents _optJointType_2 As System.Windows.Forms.RadioButton
-    Friend WithEvents _optJointType_1 As System.Windows.Forms.RadioButton
-    Friend WithEvents GroupBoxBaseType As System.Windows.Forms.GroupBox
-    Friend WithEvents RadioButtonBaseTypeCastinsitu As System.Windows.Forms.RadioButton
-    Friend WithEvents RadioButtonBaseTypePrecast As System.Windows.Forms.RadioButton
-    Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
 
     'The following constants are used as indexes into the option button
     'arrays.  They MUST be kept in numeric sequence.
@@ -303,100 +248,58 @@ Partial Public Class CulvertDataForm
     'If the current instance is CULVERT 2, then user input always starts with
     'the side slope between culverts.
 
-    Private m_StdSpecData As StdSpecDataClass
     'stores the active standard spec
-    Private m_NonStdSpecData As StdSpecDataClass
-    Private m_fnNonStdSpec As String
-    Private m_OrgCulvertPrj As CulvertProjectClass
-    Private m_CulvertPrj As CulvertProjectClass  'All class variables using to store culvert data
 
-    Private m_CulvertNo As Short
-    Private m_CulvertOpenStyle As Boolean
     '
     'CulvertNumber and Noofculverts can be moved here as they are only
     'used when allowing cylverts to be opened as relined.
     '
     'Records the Culvert status
-    Private m_NewFrom12D As Boolean 'For opening new form from 12d without computing slippage
-    Private m_UpdatedFrom12D As Boolean 'For updating existing form from 12d without computing slippage
     ''' <summary>
     ''' The 12d chainage is held as a String, so it must be converted before any arithmetic with it.
     ''' An empty or non-numeric string fails that conversion.
     ''' </summary>
-    Private m_chainage_12d As String 'To compute slippage if a culvert is opened by 12d
-    Private m_align_12d As String 'To compute slippage if a culvert is opened by 12d
-    Private m_PipeIsCSPIP As Boolean
     'most important two important attributes about the culvert.
-    Private m_CSPIPBedOh_Min As Short
-    Private m_CSPIPBedOh_Max As Short
 
     'Pipe details data
-    Private m_CulvertLarge As Boolean
-    Private m_InitNoofCulverts As Short
     'This value is used when opening the first of two culverts which
     'are opened as a single new culvert.  It is used to keep track of
     'whether the second culvert is added as larger or smaller than the
     'initial culvert.  This feature allows the craeation of Culverts
     'which are relined from this value.
 
-    Private m_CSPIPBedOh_Emb As Integer
     ''' <summary>
     ''' These are Integer, so values taken from the Short minimum and maximum above widen without
     ''' loss. Going the other way is the conversion that can overflow.
     ''' </summary>
-    Private m_CSPIPBedOh As Integer
-    Private m_CSPIPBedOh_Trench_Min As Integer
-    Private m_CSPIPBedOh_Trench_Max As Integer
     'CSPIP Bed values for regular numbers (in mm)
     Private m_OKPressed As Boolean
     ''' <summary>
     ''' These arrays stay Nothing until a ReDim or an assignment gives them a size. Reading an
     ''' element before that throws a NullReferenceException.
     ''' </summary>
-    Private m_CurDatum() As Double
     ''' <summary>
     ''' The skew, datum and batter arrays are separate fields, so sizing one does not size the
     ''' others. Code that indexes them together needs all four allocated to matching bounds.
     ''' </summary>
-    Private m_CurSkew() As Double
-    Private m_CurLeftBatter() As Double
     ''' <summary>
     ''' m_curRightBatter differs from m_CurLeftBatter only in letter case. Visual Basic ignores
     ''' case, so a field named m_CurRightBatter would clash with it.
     ''' </summary>
-    Private m_curRightBatter() As Double
 
     ''' <summary>
     ''' The _labData_ controls carry suffixes 0 to 54, with none for 33, 35 or 50. An array sized to
     ''' 54 has slots at those indexes that stay Nothing.
     ''' </summary>
-    Private labData() As System.Windows.Forms.Label
     ''' <summary>
     ''' The _txtData_ controls carry suffixes 1 to 37, with none for 0, 34 or 35. An array sized to
     ''' the highest suffix has slots at those indexes that match no control, and those slots stay
     ''' Nothing unless something is assigned to them.
     ''' </summary>
-    Private txtData() As System.Windows.Forms.TextBox
     ''' <summary>
     ''' The _fradata_ controls carry suffixes 0 to 35, with none for 10, 11, 20 or 21. An array
     ''' sized to 35 has slots at those indexes that stay Nothing.
     ''' </summary>
-    Private fraData() As System.Windows.Forms.GroupBox
     ' Option button array
-    Private optJointtype() As System.Windows.Forms.RadioButton
-    Private optBaseDetails() As System.Windows.Forms.RadioButton
-    Private optCSPIPStyle() As System.Windows.Forms.RadioButton
-    Private optWingwallType() As System.Windows.Forms.RadioButton
-    Private optLeftHeadwall() As System.Windows.Forms.RadioButton
-    Private optRightHeadwall() As System.Windows.Forms.RadioButton
-    Private optApronType() As System.Windows.Forms.RadioButton
-    Private optBackfillSupport() As System.Windows.Forms.RadioButton
-    Private optBackfillType() As System.Windows.Forms.RadioButton
-    Private optCSPIPBackfillType() As System.Windows.Forms.RadioButton
-    Private optCSPIPBedMat() As System.Windows.Forms.RadioButton
-    Private m_bInitialized As Boolean
-    Private m_FromDelete As Boolean
-    Private m_currentCulvert As Boolean
-    Private fireSelectedIndexChanged As Boolean
 
 End Class

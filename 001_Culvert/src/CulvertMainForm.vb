@@ -100,4 +100,398 @@ Partial Public Class CulvertMainForm
         InitializeComponent()
     End Sub
 
+    ''' <summary>
+    ''' The settings live under this application name, in the sections and keys of KeyConstants.
+    ''' </summary>
+    Private Const SettingsAppName As String = "Culvert"
+    ''' <summary>
+    ''' The standard specification that ships beside the program, unless the settings name another.
+    ''' </summary>
+    Private Const StdSpecFileName As String = "StdSpec.txt"
+    Public StdSpecData As New StdSpecDataClass
+    Public NonStdSpecData As New StdSpecDataClass
+    Public NonStdSpecFileName As String = ""
+    Private ShowingCulvertList As Boolean = False
+
+#Region "Start and close"
+    Private Sub CulvertMainForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        Dim width As Integer = CInt(GetSetting(SettingsAppName, DEF_General, GENERAL_WindowWidth, "0"))
+        If width > 0 Then
+            Me.Bounds = New Rectangle(CInt(GetSetting(SettingsAppName, DEF_General, GENERAL_WindowLeft, "0")),
+                                      CInt(GetSetting(SettingsAppName, DEF_General, GENERAL_WindowTop, "0")),
+                                      width, CInt(GetSetting(SettingsAppName, DEF_General, GENERAL_WindowHeight, "0")))
+        End If
+        dlgFileOpen.InitialDirectory = GetSetting(SettingsAppName, DEF_General, GENERAL_DataDir, "")
+        dbxMain.Graticule.Visible = CBool(GetSetting(SettingsAppName, DEF_ViewPref, VIEWPREF_GridOn, "True"))
+        dbxMain.SnapOn = CBool(GetSetting(SettingsAppName, DEF_ViewPref, VIEWPREF_SnapOn, "False"))
+        UpdateGridAndSnapLabels()
+
+        Dim stdSpecFile As String = GetSetting(SettingsAppName, DEF_General, GENERAL_StdSpecFile, "")
+        If stdSpecFile = "" Then stdSpecFile = IO.Path.Combine(Application.StartupPath, StdSpecFileName)
+        Try
+            StdSpecData.LoadFromFile(stdSpecFile, False)
+            NonStdSpecFileName = GetSetting(SettingsAppName, DEF_General, GENERAL_NonStdSpecFile, "")
+            If NonStdSpecFileName <> "" AndAlso IO.File.Exists(NonStdSpecFileName) Then NonStdSpecData.LoadFromFile(NonStdSpecFileName, False)
+        Catch ex As ApplicationException
+            MessageBox.Show(ex.Message, "Culvert", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+        CulvertProject = New CulvertProjectClass
+        UpdateTitle()
+    End Sub
+
+    ''' <summary>
+    ''' A project (.cpj) named on the command line opens once the window is up.
+    ''' </summary>
+    Private Sub CulvertMainForm_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
+        Dim args As ObjectModel.ReadOnlyCollection(Of String) = My.Application.CommandLineArgs
+        If args.Count > 0 AndAlso args(0).EndsWith(".cpj", StringComparison.OrdinalIgnoreCase) Then OpenProject(IO.Path.GetFullPath(args(0)))
+    End Sub
+
+    Private Sub CulvertMainForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If Not ConfirmSaveChanges() Then
+            e.Cancel = True
+            Exit Sub
+        End If
+        If Me.WindowState = FormWindowState.Normal Then
+            SaveSetting(SettingsAppName, DEF_General, GENERAL_WindowLeft, CStr(Me.Left))
+            SaveSetting(SettingsAppName, DEF_General, GENERAL_WindowTop, CStr(Me.Top))
+            SaveSetting(SettingsAppName, DEF_General, GENERAL_WindowWidth, CStr(Me.Width))
+            SaveSetting(SettingsAppName, DEF_General, GENERAL_WindowHeight, CStr(Me.Height))
+        End If
+        SaveSetting(SettingsAppName, DEF_ViewPref, VIEWPREF_GridOn, CStr(dbxMain.Graticule.Visible))
+        SaveSetting(SettingsAppName, DEF_ViewPref, VIEWPREF_SnapOn, CStr(dbxMain.SnapOn))
+    End Sub
+
+    ''' <summary>
+    ''' Asks to save unsaved changes. False means the user cancelled.
+    ''' </summary>
+    Private Function ConfirmSaveChanges() As Boolean
+        If CulvertProject Is Nothing OrElse Not (CulvertProject.DataChanged Or CulvertProject.HydraulicsDataChanged) Then Return True
+        Select Case MessageBox.Show("Save changes to the project?", "Culvert", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
+            Case DialogResult.Yes
+                Return SaveProject(CurrentFileSpec = "")
+            Case DialogResult.No
+                Return True
+        End Select
+        Return False
+    End Function
+
+    Private Sub UpdateTitle()
+        Me.Text = "Culvert 6 - " & If(CurrentFileSpec = "", "Untitled", IO.Path.GetFileName(CurrentFileSpec))
+    End Sub
+#End Region
+
+#Region "File"
+    Private Sub mnuNew_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuNew.Click, btnNew.Click
+        If Not ConfirmSaveChanges() Then Exit Sub
+        Dim dlg As New EntryTypeDlg
+        If dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        CulvertProject = New CulvertProjectClass
+        CurrentFileSpec = ""
+        UpdateTitle()
+        UpdateCulvertList(0)
+        If dlg.Want_Cross_Sections = 1 Then
+            mnuInsertXSection.PerformClick()
+        Else
+            CulvertProject.AddCulvert()
+            EditCulverts(1)
+        End If
+    End Sub
+
+    Private Sub mnuOpen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuOpen.Click, btnOpen.Click
+        If Not ConfirmSaveChanges() Then Exit Sub
+        dlgFileOpen.Filter = "Culvert projects (*.cpj)|*.cpj|All files (*.*)|*.*"
+        dlgFileOpen.FileName = ""
+        If dlgFileOpen.ShowDialog(Me) = DialogResult.OK Then OpenProject(dlgFileOpen.FileName)
+    End Sub
+
+    Public Sub OpenProject(ByVal fileSpec As String)
+        If Not IO.File.Exists(fileSpec) Then
+            MessageBox.Show("The project file cannot be found." & vbLf & fileSpec, "Culvert", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
+        CulvertProject = New CulvertProjectClass
+        CulvertProject.LoadFromFile(fileSpec, StdSpecData, NonStdSpecData, progressBar)
+        CurrentFileSpec = fileSpec
+        AddRecentFile(fileSpec)
+        SaveSetting(SettingsAppName, DEF_General, GENERAL_DataDir, IO.Path.GetDirectoryName(fileSpec))
+        UpdateTitle()
+        UpdateCulvertList(1)
+    End Sub
+
+    Private Sub mnuSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSave.Click, btnSave.Click
+        SaveProject(CurrentFileSpec = "")
+    End Sub
+
+    Private Sub mnuSaveAs_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSaveAs.Click
+        SaveProject(True)
+    End Sub
+
+    ''' <summary>
+    ''' Saves the project, asking for a file name first when askName is set. False when not saved.
+    ''' </summary>
+    Public Function SaveProject(ByVal askName As Boolean) As Boolean
+        Dim fileSpec As String = CurrentFileSpec
+        If askName Then
+            dlgFileSave.Filter = "Culvert projects (*.cpj)|*.cpj"
+            dlgFileSave.FileName = IO.Path.GetFileName(fileSpec)
+            If dlgFileSave.ShowDialog(Me) <> DialogResult.OK Then Return False
+            fileSpec = dlgFileSave.FileName
+        End If
+        CulvertProject.SaveToFile(fileSpec, progressBar)
+        CurrentFileSpec = fileSpec
+        AddRecentFile(fileSpec)
+        UpdateTitle()
+        Return True
+    End Function
+
+    Private Sub AddRecentFile(ByVal fileSpec As String)
+        Dim files As New List(Of String) From {fileSpec}
+        For Each key As String In {MRU_File_1, MRU_File_2, MRU_File_3, MRU_File_4}
+            Dim name As String = GetSetting(SettingsAppName, DEF_MRU, key, "")
+            If name <> "" AndAlso Not files.Contains(name) AndAlso files.Count < MRUMaxFileCount - 1 Then files.Add(name)
+        Next
+        For i As Integer = 0 To files.Count - 1
+            SaveSetting(SettingsAppName, DEF_MRU, "MRU_File_" & (i + 1), files(i))
+        Next
+    End Sub
+
+    Private Sub mnuFile_DropDownOpening(ByVal sender As Object, ByVal e As EventArgs) Handles mnuFile.DropDownOpening
+        mnuRecentFiles.DropDownItems.Clear()
+        For Each key As String In {MRU_File_1, MRU_File_2, MRU_File_3, MRU_File_4}
+            Dim name As String = GetSetting(SettingsAppName, DEF_MRU, key, "")
+            If name <> "" Then mnuRecentFiles.DropDownItems.Add(name, Nothing, AddressOf mnuRecentFile_Click)
+        Next
+        mnuRecentFiles.Enabled = mnuRecentFiles.DropDownItems.Count > 0
+        mnuSave.Enabled = CulvertProject IsNot Nothing
+        mnuSaveAs.Enabled = mnuSave.Enabled
+    End Sub
+
+    Private Sub mnuRecentFile_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If ConfirmSaveChanges() Then OpenProject(CType(sender, ToolStripItem).Text)
+    End Sub
+
+    Private Sub mnuExit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuExit.Click
+        Me.Close()
+    End Sub
+#End Region
+
+#Region "Showing a culvert"
+    ''' <summary>
+    ''' Fills the culvert list from the project and selects culvert n (1-based), which is shown.
+    ''' </summary>
+    Public Sub UpdateCulvertList(ByVal n As Short)
+        ShowingCulvertList = True
+        cbxCulverts.Items.Clear()
+        For i As Short = 1 To CulvertProject.NoOfCulverts
+            With CulvertProject(i).CulvertData
+                cbxCulverts.Items.Add(String.Format("{0}: {1}  Ch {2}  {3}", i, .CulvertTag, .Chainage, .CulvertName))
+            End With
+        Next
+        ShowingCulvertList = False
+        If n > 0 And n <= cbxCulverts.Items.Count Then
+            cbxCulverts.SelectedIndex = n - 1
+        Else
+            CurrentCulvertIndex = 0
+            ShowCulvert(0)
+        End If
+    End Sub
+
+    Private Sub cbxCulverts_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbxCulverts.SelectedIndexChanged
+        If ShowingCulvertList Or cbxCulverts.SelectedIndex < 0 Then Exit Sub
+        CurrentCulvertIndex = cbxCulverts.SelectedIndex + 1
+        ShowCulvert(CShort(CurrentCulvertIndex))
+    End Sub
+
+    ''' <summary>
+    ''' The cross-section of culvert n: the one on its alignment at its chainage, else Nothing.
+    ''' </summary>
+    Public Function FindXSection(ByVal n As Short) As XSectionClass
+        If n < 1 Or n > CulvertProject.NoOfCulverts Then Return Nothing
+        With CulvertProject(n).CulvertData
+            For i As Short = 1 To CulvertProject.NoOfXSections
+                If Trim(CulvertProject.XSection(i).MasterAlignment) = Trim(.DataMasterAlignment) And CulvertProject.XSection(i).Chainage = .Chainage Then Return CulvertProject.XSection(i)
+            Next
+        End With
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Runs the processing chain on culvert n: geometry, volumes, natural depth and backfill, and
+    ''' its schedule. Returns its cross-section, or Nothing for a culvert without type, chainage
+    ''' or section, which is left unprocessed.
+    ''' </summary>
+    Public Function ProcessCulvert(ByVal n As Short) As XSectionClass
+        Dim xs As XSectionClass = FindXSection(n)
+        If xs Is Nothing Then Return Nothing
+        Dim culvert As CulvertClass = CulvertProject(n)
+        If culvert.CulvertData.CulvertName = "" Or culvert.CulvertData.Chainage = "" Then Return Nothing
+        culvert.InitModelFaces()
+        culvert.CulvertXSection.Initialize()
+        culvert.CulvertSchedule.Initialize()
+        Dim masterPoint As Point3 = xs.MasterPoint.ToPoint3()
+        CulvertProcess.GetCulvert(culvert, xs.Bearing, masterPoint, xs)
+        ProcessVolumes.Get_Volumes(culvert, xs.Bearing, masterPoint)
+        ProcessBackfill.Get_NatDth(culvert, xs)
+        ProcessBackfill.Get_BackFill_Volume(culvert, xs)
+        culvert.UpdateCulvertSchedule()
+        Return xs
+    End Function
+
+    ''' <summary>
+    ''' Processes culvert n and draws it with its surfaces and datum, and writes its descriptions.
+    ''' </summary>
+    Public Sub ShowCulvert(ByVal n As Short)
+        dbxMain.Clear()
+        txtInfomation.Text = ""
+        Dim xs As XSectionClass = ProcessCulvert(n)
+        If xs IsNot Nothing Then
+            Dim culvert As CulvertClass = CulvertProject(n)
+            DrawingData = New EdgeListClass
+            DrawingData.AddEdgeList(xs.GetExistingEdgeList())
+            DrawingData.AddEdgeList(culvert.TrimmedSubgradeXSection)
+            DrawingData.AddEdgeList(xs.GetRLEdgeList())
+            DrawingData.AddEdgeList(culvert.TrimmedDesignXSection)
+            DrawingData.AddEdgeList(culvert.CulvertXSection)
+            For Each line As LineClass In DrawingData.Lines
+                dbxMain.AddLine(line.StartPoint.X, line.StartPoint.Z, line.EndPoint.X, line.EndPoint.Z, line.Color, line.LineType, CSng(line.LineWidth))
+            Next
+            For Each text As StringClass In DrawingData.Strings
+                dbxMain.AddText(text.InsertPoint.X, text.InsertPoint.Z, text.Text, text.Color, text.HorzPos, text.VertPos)
+            Next
+            dbxMain.ZoomExtents()
+            txtInfomation.Text = culvert.GetXSectionDesc() & vbCrLf & culvert.GetNatDthDesc() & vbCrLf & culvert.GetOverlayCoverDesc(StdSpecData)
+        End If
+        dbxMain.Invalidate()
+    End Sub
+#End Region
+
+#Region "Edit"
+    Private Sub mnuEditCulverts_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuEditCulverts.Click
+        If CulvertProject.NoOfCulverts = 0 Then CulvertProject.AddCulvert()
+        EditCulverts(CShort(Math.Max(CurrentCulvertIndex, 1)))
+    End Sub
+
+    Private Sub EditCulverts(ByVal n As Short)
+        Dim dlg As New CulvertDataForm
+        dlg.CulvertProject = CulvertProject
+        dlg.StdSpecData = StdSpecData
+        dlg.NonStdSpecData = NonStdSpecData
+        dlg.NonStdSpecFileName = NonStdSpecFileName
+        dlg.CulvertNo = n
+        dlg.CulvertOpenStyle = m_OpenStyle
+        dlg.NewFrom12D = m_NewFrom12D
+        dlg.UpdatedFrom12D = m_UpdatedFrom12D
+        dlg.chainage_12d = m_12d_chn
+        dlg.align_12d = m_12d_align
+        If dlg.ShowDialog(Me) = DialogResult.OK Then
+            CulvertProject.DataChanged = True
+            UpdateNonStdSpecFile(dlg.NonStdSpecFileName)
+            UpdateCulvertList(dlg.CulvertNo)
+        Else
+            UpdateCulvertList(CShort(Math.Min(CurrentCulvertIndex, CulvertProject.NoOfCulverts)))
+        End If
+    End Sub
+
+    Private Sub UpdateNonStdSpecFile(ByVal fileSpec As String)
+        NonStdSpecFileName = fileSpec
+        SaveSetting(SettingsAppName, DEF_General, GENERAL_NonStdSpecFile, fileSpec)
+    End Sub
+
+    Private Sub mnuSortCulverts_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSortCulverts.Click
+        Dim dlg As New CulvertSortDlg
+        dlg.CulvertProject = CulvertProject
+        dlg.CulvertNo = CShort(CurrentCulvertIndex)
+        If dlg.ShowDialog(Me) = DialogResult.OK Then UpdateCulvertList(dlg.CulvertNo)
+    End Sub
+
+    Private Sub mnuInsertXSection_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuInsertXSection.Click
+        Dim dlg As New PromptFileDlg
+        If dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        dlgFileOpen.FileName = ""
+        If dlg.Want_Cross_Sections = PromptFileDlg.XSectionFileType.CPJ Then
+            dlgFileOpen.Filter = "Culvert projects (*.cpj)|*.cpj|All files (*.*)|*.*"
+            If dlgFileOpen.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            Dim source As New CulvertProjectClass
+            source.LoadFromFile(dlgFileOpen.FileName, StdSpecData, NonStdSpecData, progressBar)
+            For i As Short = 1 To source.NoOfXSections
+                CulvertProject.AddXSection()
+                source.XSection(i).CopyDataTo(CulvertProject.XSection(CulvertProject.NoOfXSections))
+            Next
+        ElseIf dlg.Want_Cross_Sections = PromptFileDlg.XSectionFileType.GENIO Then
+            dlgFileOpen.Filter = "GENIO and 12D files (*.*)|*.*"
+            If dlgFileOpen.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            CulvertProject.LoadXSectionFile_GENIO(dlgFileOpen.FileName)
+        Else
+            Exit Sub
+        End If
+        CulvertProject.CheckAlignments()
+        CulvertProject.DataChanged = True
+        UpdateCulvertList(CShort(Math.Max(CurrentCulvertIndex, 1)))
+    End Sub
+
+    Private Sub mnuEdit_DropDownOpening(ByVal sender As Object, ByVal e As EventArgs) Handles mnuEdit.DropDownOpening
+        mnuSortCulverts.Enabled = CulvertProject.NoOfCulverts > 1
+        mnuHydraDesign.Enabled = CurrentCulvertIndex > 0
+    End Sub
+#End Region
+
+#Region "View"
+    Private Sub mnuZoomIn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuZoomIn.Click
+        dbxMain.ZoomIn()
+    End Sub
+
+    Private Sub mnuZoomOut_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuZoomOut.Click
+        dbxMain.ZoomOut()
+    End Sub
+
+    Private Sub mnuView_DropDownOpening(ByVal sender As Object, ByVal e As EventArgs) Handles mnuView.DropDownOpening
+        mnuZoomIn.Enabled = CurrentCulvertIndex > 0
+        mnuZoomOut.Enabled = mnuZoomIn.Enabled
+        mnuPreviewDrainage.Enabled = CulvertProject.NoOfCulverts > 0
+    End Sub
+
+    Private Sub lblGrid_Click(ByVal sender As Object, ByVal e As EventArgs) Handles lblGrid.Click
+        dbxMain.Graticule.Visible = Not dbxMain.Graticule.Visible
+        UpdateGridAndSnapLabels()
+        dbxMain.Invalidate()
+    End Sub
+
+    Private Sub lblSnap_Click(ByVal sender As Object, ByVal e As EventArgs) Handles lblSnap.Click
+        dbxMain.SnapOn = Not dbxMain.SnapOn
+        UpdateGridAndSnapLabels()
+    End Sub
+
+    Private Sub UpdateGridAndSnapLabels()
+        lblGrid.Enabled = dbxMain.Graticule.Visible
+        lblSnap.Enabled = dbxMain.SnapOn
+    End Sub
+
+    Private Sub dbxMain_ScaleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dbxMain.ScaleChanged
+        lblScale.Text = String.Format("  SCALE {0:0.0}", dbxMain.Scale)
+    End Sub
+
+    Private Sub dbxMain_MouseWorldMove(ByVal sender As Object, ByVal e As TMR.Win.Drawing.WorldPointEventArgs) Handles dbxMain.MouseWorldMove
+        lblCoordinates.Text = String.Format("X {0:0.000}  Z {1:0.000}", e.X, e.Z)
+    End Sub
+#End Region
+
+#Region "Help"
+    Private Sub mnuHelpAbout_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuHelpAbout.Click
+        Using dlg As New FrmAbout
+            dlg.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Private Sub mnuHelpContents_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuHelpContents.Click, HelpToolStripButton.Click
+        Dim helpFile As String = IO.Path.Combine(Application.StartupPath, "Culvert V6 Help.chm")
+        HelpProvider1.HelpNamespace = helpFile
+        If IO.File.Exists(helpFile) Then
+            Help.ShowHelp(Me, helpFile, HelpNavigator.TopicId, CStr(lngHelpTopic))
+        Else
+            MessageBox.Show("The help file cannot be found." & vbLf & helpFile, "Culvert", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End If
+    End Sub
+#End Region
+
 End Class

@@ -844,6 +844,14 @@ Public Class CulvertProjectClass
       End If
     End Set
   End Property
+  ''' <summary>
+  ''' The callers' name for Culvert.
+  ''' </summary>
+  Public ReadOnly Property Item(ByVal i As Short) As CulvertClass
+      Get
+          Return Culvert(i)
+      End Get
+  End Property
 
   Public Property DataChanged() As Boolean
     Get
@@ -1388,7 +1396,7 @@ Public Class CulvertProjectClass
                     missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue)
     End If
     'Release the application object
-    Marshal.ReleaseComObject(oOXL)
+    If Marshal.IsComObject(oOXL) Then Marshal.ReleaseComObject(oOXL)
     Return firstControlColumn
   End Function
 

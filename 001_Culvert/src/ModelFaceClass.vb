@@ -58,6 +58,30 @@ Public Class ModelFaceClass
             End If
         End Get
     End Property
+    ''' <summary>
+    ''' The callers' name for ModelPoint.
+    ''' </summary>
+    Public ReadOnly Property Item(ByVal i As Int16) As PointClass
+        Get
+            Return ModelPoint(i)
+        End Get
+    End Property
+    ''' <summary>
+    ''' The callers' name for ModelPoint.
+    ''' </summary>
+    Public ReadOnly Property Point(ByVal i As Int16) As PointClass
+        Get
+            Return ModelPoint(i)
+        End Get
+    End Property
+    ''' <summary>
+    ''' The callers' name for ModelPoint.
+    ''' </summary>
+    Public ReadOnly Property Model(ByVal i As Int16) As PointClass
+        Get
+            Return ModelPoint(i)
+        End Get
+    End Property
     Private m_ModelLabel As String
     Public Property ModelLabel() As String
         Get

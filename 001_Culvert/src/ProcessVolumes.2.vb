@@ -10,6 +10,18 @@ Imports System.Diagnostics
 
 Partial Module ProcessVolumes
 
+    ''' <summary>
+    ''' Set once an end footprint for the excavation is added; nothing reads it back yet.
+    ''' </summary>
+    Private ExcavationFootPrintRequired As Boolean
+
+    ''' <summary>
+    ''' RCP and CSPl.P footing thicknesses: CulvertDataClass.BedThick already gives the bedding
+    ''' for the chosen bed material, so nothing is left to fetch before it is read.
+    ''' </summary>
+    Private Sub GetFooterThickness()
+    End Sub
+
     Private Sub SetInvertPoint(ByRef MasterPoint As Point3)
         'modify variables t represent unique inverts for both wing walls
         Trace.WriteLine("Enter SetInvertPoint")

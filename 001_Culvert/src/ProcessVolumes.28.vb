@@ -6,8 +6,6 @@ Imports CG = CulvertLibrary.CommonGeometry
 Imports CulvertLibrary
 
 Partial Module ProcessVolumes
-    Private m_CulvertObj As CulvertClass
-    Private cd As CulvertDataClass
 
     ''' <summary>
     ''' Both cd and m_CulvertObj must be assigned before this runs, or the first property read

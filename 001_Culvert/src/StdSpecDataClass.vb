@@ -215,27 +215,27 @@ Public Class StdSpecDataClass
         m_CulvertList(NoOfCulverts).gap = CDbl(GetArg(strText, 5)) / 1000
         Dim i As Short
         For i = 0 To 2
-            ' Fields 6 to 26 come in seven groups of three, C, D, E, F, G, H and T, each filling
-            ' indexes 0 to 2. Example: Ddim_RCP_PRECAST(1) comes from field 10.
-            m_CulvertList(NoOfCulverts).Cdim_RCP_PRECAST(i) = CDbl(GetArg(strText, 6 + i)) / 1000
+            ' Fields 6 to 26 come in seven groups of three, B, C, D, E, F, G and H, each filling
+            ' indexes 0 to 2. Example: Cdim_RCP_PRECAST(1) comes from field 10.
+            m_CulvertList(NoOfCulverts).Bdim_RCP_PRECAST(i) = CDbl(GetArg(strText, 6 + i)) / 1000
         Next
         For i = 0 To 2
-            m_CulvertList(NoOfCulverts).Ddim_RCP_PRECAST(i) = CDbl(GetArg(strText, 9 + i)) / 1000
+            m_CulvertList(NoOfCulverts).Cdim_RCP_PRECAST(i) = CDbl(GetArg(strText, 9 + i)) / 1000
         Next
         For i = 0 To 2
-            m_CulvertList(NoOfCulverts).Edim_RCP_PRECAST(i) = CDbl(GetArg(strText, 12 + i)) / 1000
+            m_CulvertList(NoOfCulverts).Ddim_RCP_PRECAST(i) = CDbl(GetArg(strText, 12 + i)) / 1000
         Next
         For i = 0 To 2
-            m_CulvertList(NoOfCulverts).Fdim_RCP_PRECAST(i) = CDbl(GetArg(strText, 15 + i)) / 1000
+            m_CulvertList(NoOfCulverts).Edim_RCP_PRECAST(i) = CDbl(GetArg(strText, 15 + i)) / 1000
         Next
         For i = 0 To 2
-            m_CulvertList(NoOfCulverts).Gdim_RCP_PRECAST(i) = CDbl(GetArg(strText, 18 + i)) / 1000
+            m_CulvertList(NoOfCulverts).Fdim_RCP_PRECAST(i) = CDbl(GetArg(strText, 18 + i)) / 1000
         Next
         For i = 0 To 2
-            m_CulvertList(NoOfCulverts).Hdim_RCP_PRECAST(i) = CDbl(GetArg(strText, 21 + i)) / 1000
+            m_CulvertList(NoOfCulverts).Gdim_RCP_PRECAST(i) = CDbl(GetArg(strText, 21 + i)) / 1000
         Next
         For i = 0 To 2
-            m_CulvertList(NoOfCulverts).Tdim_RCP_PRECAST(i) = CDbl(GetArg(strText, 24 + i)) / 1000
+            m_CulvertList(NoOfCulverts).Hdim_RCP_PRECAST(i) = CDbl(GetArg(strText, 24 + i)) / 1000
         Next
         m_CulvertList(NoOfCulverts).T1_dim_RCP_PRECAST = CDbl(GetArg(strText, 27)) / 1000
         m_CulvertList(NoOfCulverts).T2_dim_RCP_PRECAST = CDbl(GetArg(strText, 28)) / 1000
@@ -474,7 +474,7 @@ Public Class StdSpecDataClass
         m_WingwallData(i).AddReoSet()
         Dim j As Short
         j = m_WingwallData(i).nReoSets
-        m_WingwallData(i).BarE(j) = CDbl(Trim(GetArg(strText, 1))) / 1000	 'Radius or dim
+        m_WingwallData(i).MinHwHt(j) = CDbl(Trim(GetArg(strText, 1))) / 1000	 'Radius or dim
         m_WingwallData(i).MaxHwHt(j) = CDbl(Trim(GetArg(strText, 2))) / 1000  'Max HW HT 
         m_WingwallData(i).SLFac(j) = CDbl(Trim(GetArg(strText, 3)))	 'sec length factor
         m_WingwallData(i).TDim(j) = CDbl(Trim(GetArg(strText, 4))) / 1000	 'Concrete Tdim in mm /1000 = m
@@ -946,6 +946,30 @@ Public Class StdSpecDataClass
             Else
                 CulvertDim = Nothing
             End If
+        End Get
+    End Property
+    ''' <summary>
+    ''' The callers' name for CulvertDim.
+    ''' </summary>
+    Public ReadOnly Property Item(ByVal i As Short) As CulvertDimClass
+        Get
+            Return CulvertDim(i)
+        End Get
+    End Property
+    ''' <summary>
+    ''' The callers' name for CulvertDim.
+    ''' </summary>
+    Public ReadOnly Property Culvert(ByVal i As Short) As CulvertDimClass
+        Get
+            Return CulvertDim(i)
+        End Get
+    End Property
+    ''' <summary>
+    ''' The callers' name for CulvertDim.
+    ''' </summary>
+    Public ReadOnly Property CulvertData(ByVal i As Short) As CulvertDimClass
+        Get
+            Return CulvertDim(i)
         End Get
     End Property
     Public ReadOnly Property ReoData() As ReoDataClass

@@ -1,0 +1,35 @@
+''' <summary>
+''' Starts the main window as the program does, with the shipped standard specification, and
+''' gives the test data's paths. Tests run one at a time (the window is the default instance).
+''' </summary>
+Module TestSupport
+    Public ReadOnly Property TestDir As String
+        Get
+            Return AppDomain.CurrentDomain.BaseDirectory
+        End Get
+    End Property
+
+    Public Function DataFile(ByVal name As String) As String
+        Return Path.Combine(TestDir, "data", name)
+    End Function
+
+    ''' <summary>
+    ''' A copy of a data file in a new temporary folder, so a test may change or save beside it.
+    ''' </summary>
+    Public Function CopyOfDataFile(ByVal name As String) As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "culvert-test-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim target As String = Path.Combine(folder, name)
+        File.Copy(DataFile(name), target)
+        Return target
+    End Function
+
+    Public Function StartMainForm() As CulvertMainForm
+        SaveSetting("Culvert", DEF_General, GENERAL_StdSpecFile, Path.Combine(TestDir, "StdSpec.txt"))
+        SaveSetting("Culvert", DEF_General, GENERAL_NonStdSpecFile, "")
+        Dim form As New CulvertMainForm
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+End Module
