@@ -494,4 +494,163 @@ Partial Public Class CulvertMainForm
     End Sub
 #End Region
 
+#Region "Tools"
+    ''' <summary>
+    ''' Processes every culvert, since the schedule, the plots and the exports read what
+    ''' processing gives.
+    ''' </summary>
+    Public Sub ProcessAllCulverts()
+        For i As Short = 1 To CulvertProject.NoOfCulverts
+            ProcessCulvert(i)
+        Next
+    End Sub
+
+    Private Sub mnuPreviewDrainage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuPreviewDrainage.Click
+        ProcessAllCulverts()
+        Using dlg As New DrainageSchedulePreviewDlg
+            dlg.CulvertProject = CulvertProject
+            dlg.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Private Sub mnuPlotManager_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuPlotManager.Click, btnPrint.Click, btnPrintPreview.Click
+        ProcessAllCulverts()
+        Using frm As New PlotManagerForm
+            frm.Project = CulvertProject
+            frm.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Private Sub mnuAcadExport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuAcadExport.Click
+        ProcessAllCulverts()
+        Dim options As AcadOptions = LoadAcadOptions()
+        Using dlg As New ACADInterfaceDlg
+            dlg.CulvertProject = CulvertProject
+            dlg.StdSpecData = StdSpecData
+            dlg.AcadOptions = options
+            dlg.ShowDialog(Me)
+        End Using
+        SaveAcadOptions(options)
+    End Sub
+
+    ''' <summary>
+    ''' The AutoCAD export's options as last saved, under DEF_AutoCADPreferences.
+    ''' </summary>
+    Public Function LoadAcadOptions() As AcadOptions
+        Dim options As New AcadOptions
+        With options
+            .ScaleFactor = CDbl(GetSetting(SettingsAppName, DEF_ACADPref, ACADPREF_GenScaleFactor, CStr(.ScaleFactor)))
+            .ExtraOffset = CDbl(GetSetting(SettingsAppName, DEF_ACADPref, ACADPREF_GenExtraOffset, CStr(.ExtraOffset)))
+            .HorzGap = CDbl(GetSetting(SettingsAppName, DEF_ACADPref, ACADPREF_GenHorzGap, CStr(.HorzGap)))
+            .VertGap = CDbl(GetSetting(SettingsAppName, DEF_ACADPref, ACADPREF_GenVertGap, CStr(.VertGap)))
+            .MaxColumnHt = CDbl(GetSetting(SettingsAppName, DEF_ACADPref, ACADPREF_GenMaxColumnHt, CStr(.MaxColumnHt)))
+            .CulvertLayerName = GetSetting(SettingsAppName, DEF_ACADPref, ACADPREF_CulLayerName, .CulvertLayerName)
+            .DescriptionLayerName = GetSetting(SettingsAppName, DEF_ACADPref, ACADPREF_DescLayerName, .DescriptionLayerName)
+            .DescriptionFont = GetSetting(SettingsAppName, DEF_ACADPref, ACADPREF_DescFont, .DescriptionFont)
+            .TextHeight = CDbl(GetSetting(SettingsAppName, DEF_ACADPref, ACADPREF_DescTextHt, CStr(.TextHeight)))
+            .DatumLayerName = GetSetting(SettingsAppName, DEF_ACADPref, ACADPREF_DatumLayerName, .DatumLayerName)
+            .DesignLayerName = GetSetting(SettingsAppName, DEF_ACADPref, ACADPREF_DesignXSectLayerName, .DesignLayerName)
+            .ExistingLayerName = GetSetting(SettingsAppName, DEF_ACADPref, ACADPREF_ExistXSectLayerName, .ExistingLayerName)
+            .ReportLayerName = GetSetting(SettingsAppName, DEF_ACADPref, ACADPREF_ReportLayerName, .ReportLayerName)
+        End With
+        Return options
+    End Function
+
+    Private Sub SaveAcadOptions(ByVal options As AcadOptions)
+        With options
+            SaveSetting(SettingsAppName, DEF_ACADPref, ACADPREF_GenScaleFactor, CStr(.ScaleFactor))
+            SaveSetting(SettingsAppName, DEF_ACADPref, ACADPREF_GenExtraOffset, CStr(.ExtraOffset))
+            SaveSetting(SettingsAppName, DEF_ACADPref, ACADPREF_GenHorzGap, CStr(.HorzGap))
+            SaveSetting(SettingsAppName, DEF_ACADPref, ACADPREF_GenVertGap, CStr(.VertGap))
+            SaveSetting(SettingsAppName, DEF_ACADPref, ACADPREF_GenMaxColumnHt, CStr(.MaxColumnHt))
+            SaveSetting(SettingsAppName, DEF_ACADPref, ACADPREF_CulLayerName, .CulvertLayerName)
+            SaveSetting(SettingsAppName, DEF_ACADPref, ACADPREF_DescLayerName, .DescriptionLayerName)
+            SaveSetting(SettingsAppName, DEF_ACADPref, ACADPREF_DescFont, .DescriptionFont)
+            SaveSetting(SettingsAppName, DEF_ACADPref, ACADPREF_DescTextHt, CStr(.TextHeight))
+            SaveSetting(SettingsAppName, DEF_ACADPref, ACADPREF_DatumLayerName, .DatumLayerName)
+            SaveSetting(SettingsAppName, DEF_ACADPref, ACADPREF_DesignXSectLayerName, .DesignLayerName)
+            SaveSetting(SettingsAppName, DEF_ACADPref, ACADPREF_ExistXSectLayerName, .ExistingLayerName)
+            SaveSetting(SettingsAppName, DEF_ACADPref, ACADPREF_ReportLayerName, .ReportLayerName)
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Writes the chosen culverts, processed and with all their parts marked, into one model file.
+    ''' </summary>
+    Private Sub mnu3DModelExport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnu3DModelExport.Click
+        Dim dlg As New CulvertModelDlg
+        dlg.m_CulvertPrj = CulvertProject
+        If dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        Dim chosen As New List(Of Short)
+        For i As Short = 1 To CulvertProject.NoOfCulverts
+            If CulvertProject(i).ModelSelected Then chosen.Add(i)
+        Next
+        If chosen.Count = 0 Then Exit Sub
+        Save3DFileDialog.InitialDirectory = dlg.m_ExportDirectory
+        If Save3DFileDialog.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        m_3d_file_name = Save3DFileDialog.FileName
+        ExportModel(chosen, m_3d_file_name)
+    End Sub
+
+    Public Sub ExportModel(ByVal culverts As List(Of Short), ByVal fileName As String)
+        Using modelFile As New IO.StreamWriter(fileName)
+            For Each i As Short In culverts
+                If ProcessCulvert(i) Is Nothing Then Continue For
+                With CulvertProject(i)
+                    .ModelSelected = True
+                    .ModelCulvert = True
+                    .ModelHeadwall_Left = True
+                    .ModelHeadwall_Right = True
+                    .ModelWingwall_1_Left = True
+                    .ModelWingwall_2_Left = True
+                    .ModelWingwall_1_Right = True
+                    .ModelWingwall_2_Right = True
+                    .ModelFooting_Left = True
+                    .ModelFooting_Right = True
+                    .ModelBase_Slab = True
+                    .ModelApron_Left = True
+                    .ModelApron_Right = True
+                    .Create_3D_Model_File(fileName, modelFile, .CulvertData.DataMasterAlignment)
+                End With
+            Next
+        End Using
+    End Sub
+
+    Private Sub mnuUserDefinedSpec_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuUserDefinedSpec.Click
+        Dim dlg As New UserDefSpecDlg
+        Dim nsSpecData As New StdSpecDataClass
+        NonStdSpecData.CopyDataTo(nsSpecData)
+        dlg.NonStdSpecFileName = NonStdSpecFileName
+        dlg.NonStdSpecData = nsSpecData
+        dlg.StdSpecData = StdSpecData
+        If dlg.ShowDialog(Me) = DialogResult.OK Then
+            nsSpecData.CopyDataTo(NonStdSpecData)
+            UpdateNonStdSpecFile(dlg.NonStdSpecFileName)
+        End If
+    End Sub
+#End Region
+
+#Region "Test"
+    Private Sub mnuMakeTestWorkbook_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuMakeTestWorkbook.Click
+        If Not ProjectIsSaved() Then Exit Sub
+        ProcessAllCulverts()
+        CulvertProject.MakeTestWorkbook()
+    End Sub
+
+    Private Sub mnuCompareValues_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuCompareValues.Click
+        If Not ProjectIsSaved() Then Exit Sub
+        ProcessAllCulverts()
+        CulvertProject.ReplaceTestSheet()
+    End Sub
+
+    ''' <summary>
+    ''' The regression workbook lies beside the project file, so the project must have one.
+    ''' </summary>
+    Private Function ProjectIsSaved() As Boolean
+        If CulvertProject.Filespec <> "" Then Return True
+        MessageBox.Show("Save the project first: its test workbook is kept beside the project file.", "Culvert", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        Return False
+    End Function
+#End Region
+
 End Class
