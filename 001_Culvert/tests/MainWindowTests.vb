@@ -6,4 +6,69 @@ Public Class MainWindowTests
             Assert.Equal("RCP - 375", form.StdSpecData(1).CulvertName)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub OpeningAProjectListsItsCulvertsAndShowsTheChosenOne()
+        Using form As CulvertMainForm = StartMainForm()
+            form.OpenProject(DataFile("two.cpj"))
+            Assert.Equal(2, form.cbxCulverts.Items.Count)
+            Assert.Equal(1, form.CurrentCulvertIndex)
+            Assert.StartsWith("375 RCP", form.txtInfomation.Text)
+            form.cbxCulverts.SelectedIndex = 1
+            Assert.Equal(2, form.CurrentCulvertIndex)
+            Assert.Contains("RCBC", form.txtInfomation.Text)
+            Assert.True(form.CulvertProject(2).CulvertXSection.Lines.Count > 0)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ACulvertWithoutASectionShowsEmpty()
+        Using form As CulvertMainForm = StartMainForm()
+            form.OpenProject(DataFile("two.cpj"))
+            form.CulvertProject(2).CulvertData.Chainage = "200.000"
+            form.ShowCulvert(2)
+            Assert.Equal("", form.txtInfomation.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ZoomChangesTheScale()
+        Using form As CulvertMainForm = StartMainForm()
+            form.OpenProject(DataFile("two.cpj"))
+            Dim scale As Single = form.dbxMain.Scale
+            form.mnuZoomIn.PerformClick()
+            Assert.True(form.dbxMain.Scale > scale)
+            form.mnuZoomOut.PerformClick()
+            form.mnuZoomOut.PerformClick()
+            Assert.True(form.dbxMain.Scale < scale)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SavedProjectOpensAgainWithTheSameCulverts()
+        Dim file As String = CopyOfDataFile("two.cpj")
+        Dim saved As String = Path.Combine(Path.GetDirectoryName(file), "saved.cpj")
+        Using form As CulvertMainForm = StartMainForm()
+            form.OpenProject(file)
+            form.CulvertProject.SaveToFile(saved, form.progressBar)
+        End Using
+        Using form As CulvertMainForm = StartMainForm()
+            form.OpenProject(saved)
+            Assert.Equal(2, form.CulvertProject.NoOfCulverts)
+            Assert.Equal("RCBC - 1500x900", form.CulvertProject(2).CulvertData.CulvertName)
+            Assert.Equal("C2", form.CulvertProject(2).CulvertData.CulvertTag)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExitAsksBeforeLosingChanges()
+        Using form As CulvertMainForm = StartMainForm()
+            form.OpenProject(DataFile("two.cpj"))
+            form.CulvertProject.DataChanged = True
+            AnswerNextMessageBox(DialogResult.Cancel)
+            form.mnuExit.PerformClick()
+            Assert.True(form.Visible)
+            form.CulvertProject.DataChanged = False
+        End Using
+    End Sub
 End Class

@@ -32,4 +32,23 @@ Module TestSupport
         Application.DoEvents()
         Return form
     End Function
+
+    ''' <summary>
+    ''' Closes the next message box shown on this thread with the given answer, as a user would.
+    ''' </summary>
+    Public Sub AnswerNextMessageBox(ByVal answer As DialogResult)
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each open As Form In Application.OpenForms
+                                       For Each button As Button In open.Controls.OfType(Of Button)()
+                                           If open.Modal AndAlso button.Text.Replace("&", "") = answer.ToString() Then
+                                               timer.Stop()
+                                               button.PerformClick()
+                                               Exit Sub
+                                           End If
+                                       Next
+                                   Next
+                               End Sub
+        timer.Start()
+    End Sub
 End Module
