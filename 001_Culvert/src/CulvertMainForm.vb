@@ -342,6 +342,7 @@ Partial Public Class CulvertMainForm
     ''' Processes culvert n and draws it with its surfaces and datum, and writes its descriptions.
     ''' </summary>
     Public Sub ShowCulvert(ByVal n As Short)
+        If HydraulicsControl IsNot Nothing Then HydraulicsControl.Visible = False
         dbxMain.Clear()
         txtInfomation.Text = ""
         Dim xs As XSectionClass = ProcessCulvert(n)
@@ -651,6 +652,25 @@ Partial Public Class CulvertMainForm
         MessageBox.Show("Save the project first: its test workbook is kept beside the project file.", "Culvert", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Return False
     End Function
+#End Region
+
+#Region "Hydraulics"
+    ''' <summary>
+    ''' Shows the hydraulic design of the current culvert, processed, in place of its descriptions.
+    ''' </summary>
+    Private Sub mnuHydraDesign_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuHydraDesign.Click
+        If ProcessCulvert(CShort(CurrentCulvertIndex)) Is Nothing Then
+            MessageBox.Show("Hydraulic design needs a culvert with a type, a chainage and its cross-section.", "Culvert", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+        If HydraulicsControl Is Nothing Then
+            HydraulicsControl = New UCtrlHydraulics With {.Dock = DockStyle.Fill}
+            SplitContainer1.Panel2.Controls.Add(HydraulicsControl)
+        End If
+        HydraulicsControl.ShowCulvert(CulvertProject, CurrentCulvertIndex)
+        HydraulicsControl.Visible = True
+        HydraulicsControl.BringToFront()
+    End Sub
 #End Region
 
 End Class

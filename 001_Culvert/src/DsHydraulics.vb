@@ -1,6 +1,7 @@
 ''' <summary>
 ''' The hydraulic results' data set: one table, Hydraulics, with a row per trial in the columns
-''' HydraulicsPreviewDlg reads.
+''' HydraulicsPreviewDlg reads. It formats FlowQ and Ke itself and prints the others as they
+''' are, so those hold text already formatted.
 ''' </summary>
 Public Class DsHydraulics
     Inherits DataSet
@@ -8,10 +9,10 @@ Public Class DsHydraulics
     Public Sub New()
         DataSetName = "DsHydraulics"
         Dim table As New DataTable("Hydraulics")
-        For Each name As String In {"Desc", "SizeD", "Outlet", "ControllingHW", "Comments"}
+        For Each name As String In {"Desc", "QPerCell", "SizeD", "HW_D", "HWi", "H", "dc", "dc_D", "TW", "Ho", "LSo", "HWo", "ControllingHW", "Outlet", "Comments"}
             table.Columns.Add(name, GetType(String))
         Next
-        For Each name As String In {"FlowQ", "QPerCell", "Ke", "LSo", "TW", "H", "Ho", "HWi", "HWo", "HW_D", "dc", "dc_D"}
+        For Each name As String In {"FlowQ", "Ke"}
             table.Columns.Add(name, GetType(Double))
         Next
         Tables.Add(table)
