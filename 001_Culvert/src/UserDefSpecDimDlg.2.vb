@@ -28,7 +28,7 @@ Partial Public Class UserDefSpecDimDlg
 
 #End Region
 
-    Private Sub UserDefSpecDimForm_Load(ByVal Sender As Object, ByVal E As System.EventArgs)
+    Private Sub UserDefSpecDimForm_Load(ByVal Sender As Object, ByVal E As System.EventArgs) Handles MyBase.Load
         Me.Height = 428
         Me.Width = 540
         ' Mode 1 adds a culvert and mode 0 edits culvert m_CulvertNo; any other mode leaves
@@ -72,6 +72,7 @@ Partial Public Class UserDefSpecDimDlg
         For i As Short = 1 To Me.m_StdSpecData.NoOfCulverts
             If Trim(Me.m_SelCulvertDim.CulvertName) = Me.m_StdSpecData.Culvert(i).CulvertName Then
                 ' The target is the last non-standard culvert, the one added in Load.
+                ix = i
                 Me.m_StdSpecData.Culvert(ix).CopyDataTo(Me.m_NonStdSpecData.Culvert(Me.m_NonStdSpecData.NoOfCulverts))
                 Exit For
             End If
