@@ -275,6 +275,11 @@ e_handler:
         m_CulvertObj = culvertobj
         cd = m_CulvertObj.CulvertData
         cs = m_CulvertObj.CulvertSchedule
+        ' The schedule's fabric names and end reo sets (one per type 4 wing reo set, which
+        ' Get_Wings adds into) come from the culvert's wingwall data.
+        cd.WingwallData.CopyDataTo(cs.WingwallData)
+        cs.NoOfEndReoSets = cd.WingwallData(4).nReoSets
+        For i As Short = 1 To cs.NoOfEndReoSets : cs.EndFabric(i) = cd.WingwallData(4).Mesh(i) : Next
 
         m_AlignmentBearing = AlignmentBearing
         ' At SkewNo 90 the culvert bearing equals the square bearing; at SkewNo 75 it is turned by
