@@ -95,7 +95,7 @@ Public Class UserDefinedSpecTests
                 Assert.False(grid.EndEdit())
                 dimDlg.btnOk.PerformClick()
             End Using
-            Assert.Equal(0.9, dlg.NonStdSpecData(1).HeadHt, 6)
+            Assert.Equal(dlg.StdSpecData(1).HeadHt, dlg.NonStdSpecData(1).HeadHt, 6)
         End Using
     End Sub
 End Class
