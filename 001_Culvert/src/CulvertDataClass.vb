@@ -2496,6 +2496,8 @@ Public Class CulvertDataClass
             .AppendFormat(textLine, CULVERT_JointType, JointType, crlf)
 
             .AppendFormat(textLine, CULVERT_WingwallType, WingwallType, crlf)
+            .AppendFormat(textLine, CULVERT_LeftHeadwallType, LeftHeadwallType, crlf)
+            .AppendFormat(textLine, CULVERT_RightHeadwallType, RightHeadwallType, crlf)
             .AppendFormat(textLine, CULVERT_ConstructionJoints, IIf(ConstructionJoints, 1, 0), crlf)
 
             ' Wingwall angles are written as whole degrees, so fractions are lost on save. For

@@ -239,6 +239,8 @@ Partial Public Class CulvertMainForm
             fileSpec = dlgFileSave.FileName
         End If
         CulvertProject.SaveToFile(fileSpec, progressBar)
+        CulvertProject.DataChanged = False
+        CulvertProject.HydraulicsDataChanged = False
         CurrentFileSpec = fileSpec
         AddRecentFile(fileSpec)
         UpdateTitle()

@@ -47,16 +47,18 @@ Public Class MainWindowTests
     <Fact>
     Public Sub SavedProjectOpensAgainWithTheSameCulverts()
         Dim file As String = CopyOfDataFile("two.cpj")
-        Dim saved As String = Path.Combine(Path.GetDirectoryName(file), "saved.cpj")
         Using form As CulvertMainForm = StartMainForm()
             form.OpenProject(file)
-            form.CulvertProject.SaveToFile(saved, form.progressBar)
+            form.CulvertProject.DataChanged = True
+            Assert.True(form.SaveProject(False))
+            Assert.False(form.CulvertProject.DataChanged)
         End Using
         Using form As CulvertMainForm = StartMainForm()
-            form.OpenProject(saved)
+            form.OpenProject(file)
             Assert.Equal(2, form.CulvertProject.NoOfCulverts)
             Assert.Equal("RCBC - 1500x900", form.CulvertProject(2).CulvertData.CulvertName)
             Assert.Equal("C2", form.CulvertProject(2).CulvertData.CulvertTag)
+            Assert.Equal(HW_NIBS, form.CulvertProject(2).CulvertData.RightHeadwallType)
         End Using
     End Sub
 
