@@ -596,6 +596,7 @@ Partial Public Class CulvertMainForm
     End Sub
 
     Public Sub ExportModel(ByVal culverts As List(Of Short), ByVal fileName As String)
+        If culverts.Count = 0 Then Exit Sub
         Using modelFile As New IO.StreamWriter(fileName)
             For Each i As Short In culverts
                 If ProcessCulvert(i) Is Nothing Then Continue For
