@@ -73,4 +73,26 @@ Public Class MainWindowTests
             form.CulvertProject.DataChanged = False
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AboutShowsTheLicenceAndContentsWantsTheHelpFile()
+        Using form As CulvertMainForm = StartMainForm()
+            Dim licence As String = Nothing
+            WhenDialogShows(Sub(about)
+                                licence = about.Controls.OfType(Of RichTextBox)().Single().Text
+                                about.Close()
+                            End Sub)
+            form.mnuHelpAbout.PerformClick()
+            Assert.StartsWith("End-User Licence Agreement", licence)
+
+            Dim told As Boolean = False
+            WhenDialogShows(Sub(box)
+                                told = True
+                                box.Close()
+                            End Sub)
+            form.mnuHelpContents.PerformClick()
+            Assert.True(told)
+            Assert.Equal(Path.Combine(Application.StartupPath, "Culvert V6 Help.chm"), form.HelpProvider1.HelpNamespace)
+        End Using
+    End Sub
 End Class

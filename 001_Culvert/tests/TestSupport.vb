@@ -34,21 +34,26 @@ Module TestSupport
     End Function
 
     ''' <summary>
-    ''' Closes the next message box shown on this thread with the given answer, as a user would.
+    ''' Runs the action on the next modal window shown on this thread, as a user would answer it.
     ''' </summary>
-    Public Sub AnswerNextMessageBox(ByVal answer As DialogResult)
+    Public Sub WhenDialogShows(ByVal action As Action(Of Form))
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    For Each open As Form In Application.OpenForms
-                                       For Each button As Button In open.Controls.OfType(Of Button)()
-                                           If open.Modal AndAlso button.Text.Replace("&", "") = answer.ToString() Then
-                                               timer.Stop()
-                                               button.PerformClick()
-                                               Exit Sub
-                                           End If
-                                       Next
+                                       If open.Modal Then
+                                           timer.Stop()
+                                           action(open)
+                                           Exit Sub
+                                       End If
                                    Next
                                End Sub
         timer.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the button of the next message box that gives this answer.
+    ''' </summary>
+    Public Sub AnswerNextMessageBox(ByVal answer As DialogResult)
+        WhenDialogShows(Sub(box) box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = answer.ToString()).PerformClick())
     End Sub
 End Module
