@@ -470,12 +470,8 @@ Partial Public Class CulvertMainForm
         lblSnap.Enabled = dbxMain.SnapOn
     End Sub
 
-    Private Sub dbxMain_ScaleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dbxMain.ScaleChanged
-        lblScale.Text = String.Format("  SCALE {0:0.0}", dbxMain.Scale)
-    End Sub
-
     Private Sub dbxMain_MouseWorldMove(ByVal sender As Object, ByVal e As TMR.Win.Drawing.WorldPointEventArgs) Handles dbxMain.MouseWorldMove
-        lblCoordinates.Text = String.Format("X {0:0.000}  Z {1:0.000}", e.X, e.Z)
+        lblCoordinates.Text = String.Format("{0:0.00}, {1:0.00}", e.X, e.Z)
     End Sub
 #End Region
 
