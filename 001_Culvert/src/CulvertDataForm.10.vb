@@ -49,6 +49,7 @@ Partial Public Class CulvertDataForm
                 If .Culvert(CShort(i)).CulvertName = cboCulvertName.Text Then
                     WinData = m_CulvertPrj.Culvert(m_CulvertNo).CulvertData.WingwallData
                     m_StdSpecData.WingwallData.CopyDataTo(WinData)
+                    .Culvert(CShort(i)).CopyDataTo(CulData.CulvertDim)
                     CulData.Ke = 0
                     m_currentCulvert = False
                     If cul_type = "RCP" Then
@@ -168,6 +169,7 @@ Partial Public Class CulvertDataForm
                 If .Culvert(CShort(j)).LikeCulvertName = cboNonStdCulvertName.Text Then
                     WinData = m_CulvertPrj.Culvert(m_CulvertNo).CulvertData.WingwallData
                     m_NonStdSpecData.WingwallData.CopyDataTo(WinData)
+                    .Culvert(CShort(j)).CopyDataTo(CulData.CulvertDim)
                     CulData.Ke = 0
                     m_currentCulvert = False
                     If cul_type = "RCP" Or cul_type = "RCP_PRECAST" Or cul_type = "RCBC" Then

@@ -193,7 +193,6 @@ Partial Public Class CulvertMainForm
         If dlg.Want_Cross_Sections = 1 Then
             mnuInsertXSection.PerformClick()
         Else
-            CulvertProject.AddCulvert()
             EditCulverts(1)
         End If
     End Sub
@@ -368,7 +367,6 @@ Partial Public Class CulvertMainForm
 
 #Region "Edit"
     Private Sub mnuEditCulverts_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuEditCulverts.Click
-        If CulvertProject.NoOfCulverts = 0 Then CulvertProject.AddCulvert()
         EditCulverts(CShort(Math.Max(CurrentCulvertIndex, 1)))
     End Sub
 

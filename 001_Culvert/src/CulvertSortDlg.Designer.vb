@@ -85,7 +85,7 @@ Partial Class CulvertSortDlg
         Me.ListView1.MultiSelect = False
         Me.ListView1.Name = "ListView1"
         Me.ListView1.Size = New System.Drawing.Size(385, 330)
-        Me.ListView1.Sorting = System.Windows.Forms.SortOrder.Ascending
+        Me.ListView1.Sorting = System.Windows.Forms.SortOrder.None
         Me.ListView1.TabIndex = 22
         Me.ListView1.UseCompatibleStateImageBehavior = False
         Me.ListView1.View = System.Windows.Forms.View.Details
