@@ -294,6 +294,7 @@ Partial Public Class CulvertMainForm
             cbxCulverts.SelectedIndex = n - 1
         Else
             CurrentCulvertIndex = 0
+            cbxCulverts.Text = ""
             ShowCulvert(0)
         End If
     End Sub

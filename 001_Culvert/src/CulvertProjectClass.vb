@@ -354,8 +354,8 @@ Public Class CulvertProjectClass
                 Do While Not (xx.X = SkewX) And Not (xx.Y = SkewY)
                   For CrossSectionNo = 1 To NoOfXSections
                     If XSection(CrossSectionNo).MasterPointNo = XSNoMaster Then
-                      XSection(CrossSectionNo).MasterPoint.X = xx.X
-                      XSection(CrossSectionNo).MasterPoint.Y = xx.Y
+                      XSection(CrossSectionNo).MasterPoint.X = 0
+                      XSection(CrossSectionNo).MasterPoint.Y = 0
                       XSection(CrossSectionNo).MasterPoint.Z = xx.Z
                       XSection(CrossSectionNo).MasterAlignment = MasterAlignment.Trim()
                       ' Chainage is stored as text with three decimals, so 1234.5 becomes

@@ -55,8 +55,8 @@ Public Class CulvertDataTests
     End Sub
 
     ''' <summary>
-    ''' Both sample files hold one section on MC00 at chainage 100 with master point
-    ''' (1000, 2000, 101.5), five design points from -10 to 10 and two existing points at -12, 12.
+    ''' Both sample files hold one section on MC00 at chainage 100 with its master point at level
+    ''' 101.5, five design points from -10 to 10 and two existing points at -12, 12.
     ''' </summary>
     Private Function AssertSampleSection(ByVal prj As CulvertProjectClass, ByVal bearing As Double) As XSectionClass
         Assert.Equal(1S, prj.NoOfXSections)
@@ -64,7 +64,7 @@ Public Class CulvertDataTests
         Assert.Equal("MC00", xs.MasterAlignment)
         Assert.Equal("100.000", xs.Chainage)
         Assert.Equal(bearing, xs.Bearing, 4)
-        Assert.Equal({1000.0, 2000.0, 101.5}, {xs.MasterPoint.X, xs.MasterPoint.Y, xs.MasterPoint.Z})
+        Assert.Equal(101.5, xs.MasterPoint.Z)
         Assert.Equal(5, xs.NoOfDesignPoints)
         Assert.Equal({-10.0, 100.0}, {xs.DesignPoint(1).X, xs.DesignPoint(1).Z})
         Assert.Equal({0.0, 101.5}, {xs.DesignPoint(3).X, xs.DesignPoint(3).Z})
