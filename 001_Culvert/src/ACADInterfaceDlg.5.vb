@@ -322,6 +322,13 @@ Partial Public Class ACADInterfaceDlg
 
     End Function
 
+    Private Sub ACADInterfaceDlg_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        ' Kept for Cancel, which copies it back over the bound options.
+        OriginalAcadOptions = New AcadOptions
+        AcadOptions.CopyTo(OriginalAcadOptions)
+        BindDataControls()
+    End Sub
+
     Private Sub BindDataControls()
         ' These bindings write edits straight into AcadOptions, so cancelling must copy the saved
         ' values back.
@@ -350,8 +357,45 @@ Partial Public Class ACADInterfaceDlg
     End Sub
 
 
-    ' Placeholder until the export is joined up (issue 7).
+    ''' <summary>
+    ''' Draws every processed culvert's cross-section and then the drainage schedule in AutoCAD
+    ''' (the running one, else a new one), on the options' layers. The sections stand in columns
+    ''' from the point the user picks: each VertGap above the one before, and a new column
+    ''' HorzGap right of the widest one once a column is MaxColumnHt high.
+    ''' </summary>
     Private Sub ExportDrainageCrossSections(ByVal project As CulvertProjectClass, ByVal options As AcadOptions)
+        Dim acadApp As Object = AcadUtils.GetAcadApplication()
+        Dim acadDoc As Object = acadApp.ActiveDocument
+        Dim picked As Object, ptMin As Object = Nothing, ptMax As Object = Nothing
+        AcadUtils.SetupCulvertLayers(acadDoc, options)
+        Try
+            picked = acadDoc.Utility.GetPoint(, "Select the CROSS-SECTIONS insertion point: ")
+        Catch ex As Runtime.InteropServices.COMException
+            ' Cancelled, as ExportDrainageReport takes it.
+            Exit Sub
+        End Try
+        Dim pt As New Point3(picked(0), picked(1), picked(2))
+        Dim columnRight As Double = pt.X
+        For n As Short = 1 To project.NoOfCulverts
+            ' The section on the culvert's alignment at its chainage, as the main form finds it.
+            Dim xs As XSectionClass = Nothing
+            For i As Short = 1 To project.NoOfXSections
+                If Trim(project.XSection(i).MasterAlignment) = Trim(project(n).CulvertData.DataMasterAlignment) And project.XSection(i).Chainage = project(n).CulvertData.Chainage Then xs = project.XSection(i) : Exit For
+            Next
+            If xs Is Nothing OrElse project(n).CulvertXSection.Lines.Count = 0 Then Continue For
+            Dim firstEntity As Integer = acadDoc.ModelSpace.Count
+            ExportXSectionData(acadDoc, options, project(n), xs, pt)
+            Dim top As Double = pt.Y
+            For i As Integer = firstEntity To acadDoc.ModelSpace.Count - 1
+                acadDoc.ModelSpace.Item(i).GetBoundingBox(ptMin, ptMax)
+                top = Max(top, ptMax(1))
+                columnRight = Max(columnRight, ptMax(0))
+            Next
+            pt.Y = top + options.VertGap
+            If pt.Y - picked(1) >= options.MaxColumnHt Then pt = New Point3(columnRight + options.HorzGap, picked(1), picked(2))
+        Next
+        ExportDrainageReport(acadDoc, options, pt)
+        acadApp.Visible = True
     End Sub
 
 End Class

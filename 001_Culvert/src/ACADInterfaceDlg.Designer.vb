@@ -106,6 +106,7 @@ Partial Class ACADInterfaceDlg
         'btnOk
         '
         Me.btnOk.Location = New System.Drawing.Point(114, 170)
+        Me.btnOk.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnOk.Name = "btnOk"
         Me.btnOk.Size = New System.Drawing.Size(75, 23)
         Me.btnOk.TabIndex = 5

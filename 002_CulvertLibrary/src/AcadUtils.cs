@@ -38,9 +38,10 @@ namespace CulvertLibrary
             catch
             {
                 // Create new instance
-                Type acadType = Type.GetTypeFromProgID("AutoCAD.Application");
+                // VB's CreateObject does GetTypeFromProgID and CreateInstance; Mono lacks the
+                // first, its CreateObject finds a class of the program's folder by ProgId.
                 // Throws if no program is registered under this ProgID.
-                acadApp = Activator.CreateInstance(acadType);
+                acadApp = Microsoft.VisualBasic.Interaction.CreateObject("AutoCAD.Application");
                 acadApp.WindowState = AcWindowState.acNorm;
             }
             return acadApp;
