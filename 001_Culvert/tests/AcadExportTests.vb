@@ -2,7 +2,7 @@ Public Class AcadExportTests
     ''' <summary>
     ''' The Tools > AutoCAD dialog exports three culverts into the AutoCAD stand-in, which picks
     ''' (100, 200) for the sections and (0, -50) for the schedule and writes its drawing to a file.
-    ''' With MaxColumnHt 20 the second section stands over the first and the third starts a column.
+    ''' At scale 1 with MaxColumnHt 20 the second section stands over the first and the third starts a column.
     ''' </summary>
     <Fact>
     Public Sub ExportDrawsEachSectionAndTheSchedule()
@@ -15,7 +15,7 @@ Public Class AcadExportTests
             Using dlg As New ACADInterfaceDlg
                 dlg.CulvertProject = form.CulvertProject
                 dlg.StdSpecData = form.StdSpecData
-                dlg.AcadOptions = New AcadOptions With {.MaxColumnHt = 20}
+                dlg.AcadOptions = New AcadOptions With {.MaxColumnHt = 20, .ScaleFactor = 1, .TextHeight = 0.25}
                 dlg.Show()
                 dlg.btnOk.PerformClick()
             End Using
@@ -51,6 +51,6 @@ Public Class AcadExportTests
             Assert.Equal(500.0, options.ScaleFactor)
             dlg.btnCancel.PerformClick()
         End Using
-        Assert.Equal(1.0, options.ScaleFactor)
+        Assert.Equal(1000.0, options.ScaleFactor)
     End Sub
 End Class

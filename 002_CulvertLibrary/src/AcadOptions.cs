@@ -15,8 +15,8 @@ namespace CulvertLibrary
             ExistingLayerName = "EXISTING";
             ReportLayerName = "REPORT";
             DescriptionFont = "STANDARD";
-            TextHeight = 0.25;
-            ScaleFactor = 1.0;
+            TextHeight = 2.5;
+            ScaleFactor = 1000.0;
             ExtraOffset = 2.0;
             HorzGap = 10.0;
             VertGap = 10.0;
