@@ -710,6 +710,8 @@ Public Class PlotManagerForm
             printDoc.PrinterSettings = dlgPrinterSetup.PrinterSettings
             ' The settings chosen in the dialog are checked before printing.
             If printDoc.PrinterSettings.IsValid Then
+                ' Mono's preview control leaves its preview controller on the document; print to the printer.
+                printDoc.PrintController = New PrintControllerWithStatusDialog(New StandardPrintController)
                 printDoc.Print()
             Else
                 MessageBox.Show("Printer is invalid.")
@@ -818,7 +820,7 @@ Public Class PlotManagerForm
         Dim srcGrp As Graphics = printPreview.CreateGraphics()
         Dim bmp As New Bitmap(printPreview.Width, printPreview.Height, srcGrp)
         Try
-            Me.printPreview.DrawToBitmap(bmp, printPreview.Bounds)
+            Me.printPreview.DrawToBitmap(bmp, printPreview.ClientRectangle)
             System.Windows.Forms.Clipboard.Clear()
             System.Windows.Forms.Clipboard.SetImage(CType(bmp.Clone, Bitmap))
 
@@ -826,6 +828,10 @@ Public Class PlotManagerForm
             bmp.Dispose()
             srcGrp.Dispose()
         End Try
+    End Sub
+
+    Private Sub mnuClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuClose.Click
+        Me.Close()
     End Sub
 
     Private Sub mnuPrinterSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
@@ -875,7 +881,8 @@ Public Class PlotManagerForm
         Next
         ' Restore the paper size
         For Each paper As PaperSize In printDoc.PrinterSettings.PaperSizes
-            If paper.Kind = My.Settings.PaperSize Then
+            ' Custom (0) names no size; under Mono most CUPS sizes (A4 too) are listed as Custom.
+            If paper.Kind = My.Settings.PaperSize And paper.Kind <> PaperKind.Custom Then
                 printDoc.DefaultPageSettings.PaperSize = paper
                 Exit For
             End If
