@@ -377,11 +377,7 @@ Partial Public Class ACADInterfaceDlg
         Dim pt As New Point3(picked(0), picked(1), picked(2))
         Dim columnRight As Double = pt.X
         For n As Short = 1 To project.NoOfCulverts
-            ' The section on the culvert's alignment at its chainage, as the main form finds it.
-            Dim xs As XSectionClass = Nothing
-            For i As Short = 1 To project.NoOfXSections
-                If Trim(project.XSection(i).MasterAlignment) = Trim(project(n).CulvertData.DataMasterAlignment) And project.XSection(i).Chainage = project(n).CulvertData.Chainage Then xs = project.XSection(i) : Exit For
-            Next
+            Dim xs As XSectionClass = project.FindXSection(n)
             If xs Is Nothing OrElse project(n).CulvertXSection.Lines.Count = 0 Then Continue For
             Dim firstEntity As Integer = acadDoc.ModelSpace.Count
             ExportXSectionData(acadDoc, options, project(n), xs, pt)

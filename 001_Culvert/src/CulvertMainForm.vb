@@ -306,25 +306,12 @@ Partial Public Class CulvertMainForm
     End Sub
 
     ''' <summary>
-    ''' The cross-section of culvert n: the one on its alignment at its chainage, else Nothing.
-    ''' </summary>
-    Public Function FindXSection(ByVal n As Short) As XSectionClass
-        If n < 1 Or n > CulvertProject.NoOfCulverts Then Return Nothing
-        With CulvertProject(n).CulvertData
-            For i As Short = 1 To CulvertProject.NoOfXSections
-                If Trim(CulvertProject.XSection(i).MasterAlignment) = Trim(.DataMasterAlignment) And CulvertProject.XSection(i).Chainage = .Chainage Then Return CulvertProject.XSection(i)
-            Next
-        End With
-        Return Nothing
-    End Function
-
-    ''' <summary>
     ''' Runs the processing chain on culvert n: geometry, volumes, natural depth and backfill, and
     ''' its schedule. Returns its cross-section, or Nothing for a culvert without type, chainage
     ''' or section, which is left unprocessed.
     ''' </summary>
     Public Function ProcessCulvert(ByVal n As Short) As XSectionClass
-        Dim xs As XSectionClass = FindXSection(n)
+        Dim xs As XSectionClass = CulvertProject.FindXSection(n)
         If xs Is Nothing Then Return Nothing
         Dim culvert As CulvertClass = CulvertProject(n)
         If culvert.CulvertData.CulvertName = "" Or culvert.CulvertData.Chainage = "" Then Return Nothing

@@ -1400,4 +1400,17 @@ Public Class CulvertProjectClass
     Return firstControlColumn
   End Function
 
+  ''' <summary>
+  ''' The cross-section of culvert n: the one on its alignment at its chainage, else Nothing.
+  ''' </summary>
+  Public Function FindXSection(ByVal n As Short) As XSectionClass
+    If n < 1 Or n > NoOfCulverts Then Return Nothing
+    With Culvert(n).CulvertData
+      For i As Short = 1 To NoOfXSections
+        If Trim(XSection(i).MasterAlignment) = Trim(.DataMasterAlignment) And XSection(i).Chainage = .Chainage Then Return XSection(i)
+      Next
+    End With
+    Return Nothing
+  End Function
+
 End Class
