@@ -67,6 +67,10 @@ Module CulvertCommon
         Return Integer.TryParse(text, value)
     End Function
 
+    ''' <summary>
+    ''' Utils.RoundUp under its unqualified name. Importing Utils instead would also bind the
+    ''' program's unqualified IsNumeric calls to Utils.IsNumeric rather than VB's.
+    ''' </summary>
     Public Function RoundUp(ByVal value As Double, ByVal digits As Integer) As Double
         Return CulvertLibrary.Utils.RoundUp(value, digits)
     End Function
