@@ -163,7 +163,9 @@ Partial Module ProcessVolumes
 
 
         Else 'there is a bevelled end here
-            If (cd.CulvertType = "CSPl.P" And cd.CSPIPLeftEnd = True) Then
+            If cd.CulvertType = "CSPl.P" Then
+                Get_Bevelled_CSPIP_Headwall_Volumes()
+                Get_Bevelled_CSPIP_Apron_Volumes()
             End If
         End If
         ' These totals are added on every path, including bevelled ends and ends that need no

@@ -74,6 +74,24 @@ Public Class QuantityTests
     End Sub
 
     <Fact>
+    Public Sub BevelledCspEndsGetTheirHeadwallAndApron()
+        Using form As CulvertMainForm = StartMainForm()
+            form.OpenProject(DataFile("allkinds.cpj"))
+            Dim d As CulvertDataClass = form.CulvertProject(4).CulvertData
+            ' CSPl.P - 1200, one cell, skew 90, batter 0.5: cell width 1.2 + 0 + 1 = 2.2;
+            ' R = Sqrt(1.2^2 + (1.2 / 0.5)^2); end reo 2.2 * (HeadDist 0.3 + R) - pi * R/2 * 0.6.
+            Dim endReo As Double = 2.2 * (0.3 + Math.Sqrt(7.2)) - Math.PI * Math.Sqrt(7.2) / 2 * 0.6
+            d.CSPIPRightEnd = True
+            Assert.Equal(endReo, Processed(form, 4).CSPIPEndReo, 3)
+            d.CSPIPLeftEnd = True
+            Dim s As CulvertScheduleClass = Processed(form, 4)
+            ' Each end: mattress apron 2.2 * ApronLen 1.5; headwall end reo * 0.15 (no apron depth).
+            Assert.Equal(2 * 3.3, s.ApronMattArea, 3)
+            Assert.Equal(2 * endReo * 0.15, s.EndConc_Reinforced, 3)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PreviewListsEachCulvertAndTheFabricTotal()
         Using form As CulvertMainForm = StartMainForm()
             form.OpenProject(DataFile("allkinds.cpj"))
