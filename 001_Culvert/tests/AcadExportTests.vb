@@ -28,8 +28,15 @@ Public Class AcadExportTests
             Assert.Equal(1, count("TEXT", "REPORT", "C" & c))
             Assert.Equal(1, count("TEXT", "REPORT", c & "00.000"))
         Next
-        Assert.Equal(3, count("LWPOLYLINE", "DESIGN", Nothing))
+        Assert.Equal(4, count("LWPOLYLINE", "DESIGN", Nothing))
         Assert.Equal(3, count("LWPOLYLINE", "EXISTING", Nothing))
+        ' The first section's subgrade (the second design polyline) and its existing ground
+        ' 99.9, 99.5, 99.3 keep the input's order: each level step as the input has it.
+        Dim levels = Function(kind As String, layer As String, n As Integer) entities.Where(Function(e) e(0) = kind AndAlso e(1) = layer).ElementAt(n)(2).Split(";"c).Select(Function(p) Val(p.Split(","c)(1))).ToArray()
+        Dim ground As Double() = levels("LWPOLYLINE", "EXISTING", 0)
+        Assert.Equal({-0.4, -0.2}, {Math.Round(ground(1) - ground(0), 3), Math.Round(ground(2) - ground(1), 3)})
+        Dim subgrade As Double() = levels("LWPOLYLINE", "DESIGN", 1)
+        Assert.Equal(-1.5, subgrade(2) - subgrade(1), 3)
         Assert.Equal(6, count("LINE", "DATUM", Nothing))
         Assert.True(count("LINE", "CULVERT", Nothing) > 3 * 4)
         Assert.Equal(1, count("TEXT", "REPORT", "DRAINAGE SCHEDULE"))

@@ -34,17 +34,15 @@ namespace CulvertLibrary
         public double LineWidth { get; set; }
 
         /// <summary>
-        /// The X-Z rectangle the line spans, whatever its direction; a level line has zero height.
+        /// The X-Z rectangle from the line's start to its end: its width and height are negative
+        /// where the line runs back, and a level line has zero height.
         /// </summary>
         public RectangleF Bounds
         {
             get
             {
-                float left = (float)System.Math.Min(StartPoint.X, EndPoint.X);
-                float top = (float)System.Math.Min(StartPoint.Z, EndPoint.Z);
-                return new RectangleF(left, top,
-                    (float)System.Math.Abs(EndPoint.X - StartPoint.X),
-                    (float)System.Math.Abs(EndPoint.Z - StartPoint.Z));
+                return new RectangleF((float)StartPoint.X, (float)StartPoint.Z,
+                    (float)(EndPoint.X - StartPoint.X), (float)(EndPoint.Z - StartPoint.Z));
             }
         }
     }
