@@ -221,6 +221,8 @@ Partial Public Class UserDefSpecDimDlg
                     m_SelCulvertDim.RecessDth = CInt(Item.Cells.Item(1).Value) / 1000
                 ElseIf (ItmDim = "Apron length") Then
                     m_SelCulvertDim.MinApronLen = CInt(Item.Cells.Item(1).Value) / 1000
+                ElseIf (ItmDim = "Wingwall width") Then
+                    m_SelCulvertDim.WingWd = CInt(Item.Cells.Item(1).Value) / 1000
                 End If
 
             Next

@@ -130,6 +130,32 @@ Public Class UserDefSpecDlg
             Next
             sb.AppendLine("{END_CulvertType_" & t & "}")
         Next
+        ' Culverts with wings need the wingwall data: the standard specification's, in its sections.
+        StdSpecData.WingwallData.CopyDataTo(NonStdSpecData.WingwallData)
+        With NonStdSpecData.WingwallData
+            sb.AppendLine("{START_WINGWALL_DATA}")
+            sb.AppendLine("WEEPHOLE_CENTRE = " & Mm(.WeepCen) & vbCrLf & "WEEPHOLE_COVER = " & Mm(.WeepCov))
+            sb.AppendLine("FABRICMAIN = " & .FabricMain & vbCrLf & "FABRICEXTRA = " & .FabricExtra & vbCrLf & "(START_WINGANGLES)")
+            For i As Short = 1 To .nWingAngleSets
+                sb.AppendLine(.MinSkewAng(i) & " " & .MaxSkewAng(i) & " " & RadiansToDegrees(.W1Ang(i)) & " " & RadiansToDegrees(.W2Ang(i)))
+            Next
+            sb.AppendLine("(END_WINGANGLES)")
+            For w As Short = 1 To 4
+                With .Wingwall(w)
+                    sb.AppendLine("(START_WINGTYPE_" & w & ")" & vbCrLf & "FRONT_HEIGHT = " & Mm(.FrHt) & vbCrLf & "FRONT_WIDTH = " & Mm(.FrWd))
+                    sb.AppendLine("CUTOFFWALL_DEPTH = " & Mm(.CODth) & vbCrLf & "CUTOFFWALL_WIDTH = " & Mm(.COWd) & vbCrLf & "Y12_LENGTH = " & Mm(.Y12Len))
+                    sb.AppendLine("Y12_CENTRE = " & Mm(.Y12Cen) & vbCrLf & "Y12_MASS = " & .Y12Mass)
+                    sb.AppendLine("MESH_COVER_NORMAL = " & Mm(.MeshCov) & vbCrLf & "MESH_COVER_AGGRESSIVE = " & Mm(.MeshCovAg))
+                    For i As Short = 1 To .nReoSets
+                        sb.AppendLine("REODATA = " & Mm(.MinHwHt(i), .MaxHwHt(i)) & " " & .SLFac(i) & " " & Mm(.TDim(i), .TDimAg(i)) & " " & .Mesh(i) & " " &
+                            .D1BarDia(i) & " " & Mm(.D1BarA(i), .D1BarB(i), .D1BarC(i)) & " " & .D1BarMass(i) & " " &
+                            .D2BarDia(i) & " " & Mm(.D2BarE(i), .D2BarB(i), .D2BarC(i)) & " " & .D2BarMass(i))
+                    Next
+                    sb.AppendLine("(END_WINGTYPE_" & w & ")")
+                End With
+            Next
+            sb.AppendLine("{END_WINGWALL_DATA}")
+        End With
         IO.File.WriteAllText(fileName, sb.ToString())
         NonStdSpecFileName = fileName
         m_bChanged = False
@@ -137,6 +163,10 @@ Public Class UserDefSpecDlg
     End Sub
 
     Private Shared Function Mm(ByVal ParamArray metres() As Double) As String
-        Return String.Join(" ", metres.Select(Function(v) m_to_mm(v).ToString()))
+        Dim s As String = ""
+        For Each v As Double In metres
+            s = s & " " & m_to_mm(v)
+        Next
+        Return Mid(s, 2)
     End Function
 End Class

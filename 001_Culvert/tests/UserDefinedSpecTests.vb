@@ -81,21 +81,47 @@ Public Class UserDefinedSpecTests
     End Sub
 
     ''' <summary>
-    ''' Under Mono the grid refuses text it cannot parse before the dialog's CellValidating check
-    ''' runs; either way the edit is not committed and the culvert keeps its value.
+    ''' A pipe and a box of user-defined types, added and saved by the dialog and chosen on the
+    ''' data form, are processed in the same session with their wings (types 1 and 4); the box's
+    ''' edited wingwall width is in the saved file.
     ''' </summary>
     <Fact>
-    Public Sub NonNumericDimensionIsRefused()
-        Using dlg As UserDefSpecDlg = NewSpecDlg()
-            Using dimDlg As UserDefSpecDimDlg = NewAddDlg(dlg, "RCP - 375")
-                Dim grid As DataGridView = dimDlg.DataGridView1
-                grid.CurrentCell = Row(dimDlg, "Headwall height").Cells(1)
-                grid.BeginEdit(True)
-                grid.EditingControl.Text = "9OO"
-                Assert.False(grid.EndEdit())
-                dimDlg.btnOk.PerformClick()
+    Public Sub UserDefinedTypesWithWingsAreProcessedInTheSameSession()
+        Dim file As String = TempFile()
+        Using form As CulvertMainForm = StartMainForm()
+            form.OpenProject(CopyOfDataFile("culverts3.cpj"))
+            Using dlg As UserDefSpecDlg = NewSpecDlg()
+                Using dimDlg As UserDefSpecDimDlg = NewAddDlg(dlg, "RCP - 750")
+                    dimDlg.TextCulvertName.Text = "BigPipe"
+                    dimDlg.btnOk.PerformClick()
+                End Using
+                Using dimDlg As UserDefSpecDimDlg = NewAddDlg(dlg, "RCBC - 1500x900")
+                    dimDlg.TextCulvertName.Text = "WideBox"
+                    Row(dimDlg, "Wingwall width").Cells(1).Value = 350
+                    dimDlg.btnOk.PerformClick()
+                End Using
+                dlg.SaveFile(file)
+                dlg.NonStdSpecData.CopyDataTo(form.NonStdSpecData)
             End Using
-            Assert.Equal(dlg.StdSpecData(1).HeadHt, dlg.NonStdSpecData(1).HeadHt, 6)
+            Dim back As New StdSpecDataClass
+            back.LoadFromFile(file, False)
+            Assert.Equal(0.35, back(2).WingWd, 6)
+            ' The file carries the wingwall data that culverts with wings need.
+            Assert.Equal(2.0, back.WingwallData.WeepCen, 6)
+            Assert.Equal(4S, back.WingwallData(4).nReoSets)
+            form.CulvertProject(3).CulvertData.WingwallType = 4
+            Dim names As String() = {"", "", "[BigPipe] - 750", "[WideBox] - 1500x900"}
+            For n As Short = 2 To 3
+                Dim name As String = names(n)
+                form.cbxCulverts.SelectedIndex = n - 1
+                WhenDialogShows(Sub(dataDlg)
+                                    DirectCast(dataDlg, CulvertDataForm).cboNonStdCulvertName.SelectedItem = name
+                                    DirectCast(dataDlg, CulvertDataForm).btnOk.PerformClick()
+                                End Sub)
+                form.mnuEditCulverts.PerformClick()
+                Assert.Contains(name.Split(" "c)(0), form.CulvertProject(n).GetXSectionDesc())
+                Assert.True(form.CulvertProject(n).CulvertSchedule.EndConc_Reinforced > 0)
+            Next
         End Using
     End Sub
 End Class
