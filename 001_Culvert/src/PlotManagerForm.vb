@@ -305,7 +305,7 @@ Public Class PlotManagerForm
             totalSize = GetTotalPlotSize(g, PlotProject.Culvert(culvertIndex), xSection)
             ' A culvert taller than the usable height would never fit on any page. Returning here
             ' ends the run with a message instead of producing endless empty pages.
-            If totalSize.Height + horzGap > UsableHeight Then
+            If BottomMargin + vertGap + totalSize.Height > UsableHeight Then
                 'Can't ever print this one out.
                 Dim msg As String = "Culvert too high for sheet - Increase sheet size or increase scale factor."
                 MsgBox(msg, MsgBoxStyle.OkOnly, " Error")
@@ -710,9 +710,12 @@ Public Class PlotManagerForm
             printDoc.PrinterSettings = dlgPrinterSetup.PrinterSettings
             ' The settings chosen in the dialog are checked before printing.
             If printDoc.PrinterSettings.IsValid Then
-                ' Mono's preview control leaves its preview controller on the document; print to the printer.
+                ' Mono's preview control leaves its preview controller on the document; print to the
+                ' printer, then give the preview its controller back.
+                Dim previewController As PrintController = printDoc.PrintController
                 printDoc.PrintController = New PrintControllerWithStatusDialog(New StandardPrintController)
                 printDoc.Print()
+                printDoc.PrintController = previewController
             Else
                 MessageBox.Show("Printer is invalid.")
             End If

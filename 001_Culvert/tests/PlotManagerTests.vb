@@ -105,6 +105,47 @@ Public Class PlotManagerTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Printing hands the document back to the preview, so a later refresh is not printed again.
+    ''' </summary>
+    <Fact>
+    Public Sub PrintLeavesThePreviewItsController()
+        Using frm As New PlotManagerForm
+            frm.Show()
+            ShowPlot(frm, MakeProject(1))
+            WhenDialogShows(Sub(dlg) dlg.AcceptButton.PerformClick())
+            frm.mnuPrint.PerformClick()
+            Assert.True(frm.printDoc.PrintController.IsPreview)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A culvert that can never be placed on a sheet (here for the vertical gap) is reported and
+    ''' the paging stops, instead of laying out empty pages without end.
+    ''' </summary>
+    <Fact>
+    Public Sub CulvertTooHighForTheSheetEndsThePaging()
+        Dim print As ComVariables.PrintOptions = ComVariables.Options.Print
+        Dim pages As Integer = 0
+        Using frm As New PlotManagerForm
+            frm.Show()
+            GetType(PlotManagerForm).GetField("PlotProject", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, MakeProject(1))
+            AddHandler frm.printDoc.PrintPage, Sub(sender As Object, e As PrintPageEventArgs)
+                                                   pages += 1
+                                                   If pages = 10 Then e.HasMorePages = False
+                                               End Sub
+            Try
+                print.VerticalGap = 1000
+                AnswerNextMessageBox(DialogResult.OK)
+                frm.printDoc.PrintController = New PreviewPrintController
+                frm.printDoc.Print()
+            Finally
+                print.VerticalGap = 20
+            End Try
+        End Using
+        Assert.Equal(1, pages)
+    End Sub
+
     <Fact>
     Public Sub PageSettingsAndWindowAreRememberedForTheNextSession()
         Dim landscape As Boolean = Global.Culvert.My.MySettings.Default.Landscape
