@@ -12,8 +12,6 @@ Imports Autodesk.AutoCAD.Interop
 Partial Public Class CulvertDataForm
     Inherits System.Windows.Forms.Form
 
-    'Required by the Windows Form Designer
-
     ''' <summary>
     ''' Because these fields are WithEvents, assigning a different control to one of them moves
     ''' every Handles clause for that field onto the new control and detaches it from the old one.

@@ -117,6 +117,7 @@ Partial Public Class CulvertMainForm
     Private Sub CulvertMainForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Dim width As Integer = CInt(GetSetting(SettingsAppName, DEF_General, GENERAL_WindowWidth, "0"))
         If width > 0 Then
+            Me.StartPosition = FormStartPosition.Manual
             Me.Bounds = New Rectangle(CInt(GetSetting(SettingsAppName, DEF_General, GENERAL_WindowLeft, "0")),
                                       CInt(GetSetting(SettingsAppName, DEF_General, GENERAL_WindowTop, "0")),
                                       width, CInt(GetSetting(SettingsAppName, DEF_General, GENERAL_WindowHeight, "0")))
@@ -177,7 +178,7 @@ Partial Public Class CulvertMainForm
     End Function
 
     Private Sub UpdateTitle()
-        Me.Text = "Culvert 6 - " & If(CurrentFileSpec = "", "Untitled", IO.Path.GetFileName(CurrentFileSpec))
+        Me.Text = "Culvert 6 - " & IIf(CurrentFileSpec = "", "Untitled", IO.Path.GetFileName(CurrentFileSpec))
     End Sub
 #End Region
 
@@ -247,7 +248,8 @@ Partial Public Class CulvertMainForm
     End Function
 
     Private Sub AddRecentFile(ByVal fileSpec As String)
-        Dim files As New List(Of String) From {fileSpec}
+        Dim files As New List(Of String)
+        files.Add(fileSpec)
         For Each key As String In {MRU_File_1, MRU_File_2, MRU_File_3, MRU_File_4}
             Dim name As String = GetSetting(SettingsAppName, DEF_MRU, key, "")
             If name <> "" AndAlso Not files.Contains(name) AndAlso files.Count < MRUMaxFileCount - 1 Then files.Add(name)
@@ -578,7 +580,6 @@ Partial Public Class CulvertMainForm
     End Sub
 
     Public Sub ExportModel(ByVal culverts As List(Of Short), ByVal fileName As String)
-        If culverts.Count = 0 Then Exit Sub
         Using modelFile As New IO.StreamWriter(fileName)
             For Each i As Short In culverts
                 If ProcessCulvert(i) Is Nothing Then Continue For
@@ -649,7 +650,8 @@ Partial Public Class CulvertMainForm
             Exit Sub
         End If
         If HydraulicsControl Is Nothing Then
-            HydraulicsControl = New UCtrlHydraulics With {.Dock = DockStyle.Fill}
+            HydraulicsControl = New UCtrlHydraulics
+            HydraulicsControl.Dock = DockStyle.Fill
             SplitContainer1.Panel2.Controls.Add(HydraulicsControl)
         End If
         HydraulicsControl.ShowCulvert(CulvertProject, CurrentCulvertIndex)

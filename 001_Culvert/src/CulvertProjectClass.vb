@@ -848,9 +848,9 @@ Public Class CulvertProjectClass
   ''' The callers' name for Culvert.
   ''' </summary>
   Public ReadOnly Property Item(ByVal i As Short) As CulvertClass
-      Get
-          Return Culvert(i)
-      End Get
+    Get
+      Return Culvert(i)
+    End Get
   End Property
 
   Public Property DataChanged() As Boolean

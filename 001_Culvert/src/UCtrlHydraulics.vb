@@ -40,16 +40,19 @@ Public Class UCtrlHydraulics
     Private Sub ShowInputs()
         Dim trial As CulvertDataClass = m_Culvert.CulvertHydraulics(m_Culvert.Trial_Current)
         m_Loading = True
-        txtDischarge.Text = If(trial Is Nothing, "", CStr(trial.Discharge))
-        txtARI.Text = If(trial Is Nothing, "", CStr(trial.ARI))
-        txtKe.Text = If(trial Is Nothing, "", CStr(trial.Ke))
-        txtTailwater.Text = If(trial Is Nothing, "", CStr(trial.Tailwater))
-        txtAllowableHW.Text = If(trial Is Nothing, "", CStr(trial.AllowableHeadwater))
-        txtComment.Text = If(trial Is Nothing, "", trial.CommentCost)
-        m_Loading = False
         For Each box As TextBox In {txtDischarge, txtARI, txtKe, txtTailwater, txtAllowableHW, txtComment}
+            box.Text = ""
             box.Enabled = trial IsNot Nothing
         Next
+        If trial IsNot Nothing Then
+            txtDischarge.Text = CStr(trial.Discharge)
+            txtARI.Text = CStr(trial.ARI)
+            txtKe.Text = CStr(trial.Ke)
+            txtTailwater.Text = CStr(trial.Tailwater)
+            txtAllowableHW.Text = CStr(trial.AllowableHeadwater)
+            txtComment.Text = trial.CommentCost
+        End If
+        m_Loading = False
         btnDelete.Enabled = trial IsNot Nothing
         btnCalculate.Enabled = trial IsNot Nothing
         btnAdd.Enabled = m_Culvert.NoOfCulvertHydraulics < MaxTrials

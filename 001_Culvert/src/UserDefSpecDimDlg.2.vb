@@ -62,8 +62,8 @@ Partial Public Class UserDefSpecDimDlg
     End Sub
     Private Sub PopulateValuesUsingCurrentCulvert()
         Dim StrCulvertType As String = ""
-        ' Converts the zero-based combo index to the one-based culvert numbering of the standard
-        ' spec.
+        ' The list position is only a first guess: the standard culvert is found by its name
+        ' below.
         Dim ix As Short = cmbNewCulvert.SelectedIndex + 1
         ' OK stays disabled until the copy into the new culvert has finished.
         btnOk.Enabled = False

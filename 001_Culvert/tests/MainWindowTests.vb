@@ -75,15 +75,30 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub ExitKeepsTheWindowsPlaceForTheNextStart()
+        Using form As CulvertMainForm = StartMainForm()
+            form.Bounds = New Rectangle(40, 30, 700, 500)
+            form.mnuExit.PerformClick()
+        End Using
+        Using form As New CulvertMainForm
+            form.Show()
+            Assert.Equal(New Rectangle(40, 30, 700, 500), form.Bounds)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AboutShowsTheLicenceAndContentsWantsTheHelpFile()
         Using form As CulvertMainForm = StartMainForm()
             Dim licence As String = Nothing
+            Dim version As String = Nothing
             WhenDialogShows(Sub(about)
                                 licence = about.Controls.OfType(Of RichTextBox)().Single().Text
+                                version = about.Controls.Find("lblVersion", True)(0).Text
                                 about.Close()
                             End Sub)
             form.mnuHelpAbout.PerformClick()
             Assert.StartsWith("End-User Licence Agreement", licence)
+            Assert.Equal("Version: 1.0.0", version)
 
             Dim told As Boolean = False
             WhenDialogShows(Sub(box)

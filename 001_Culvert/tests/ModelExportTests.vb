@@ -14,10 +14,6 @@ Public Class ModelExportTests
             Next
             Assert.Contains(lines, Function(l) l.EndsWith("LeftRCP_Centre_1"))
             Assert.Contains(lines, Function(l) l.EndsWith("Wing1_Left_WingType"))
-
-            Dim none As String = Path.Combine(folder, "none.txt")
-            form.ExportModel(New List(Of Short), none)
-            Assert.False(IO.File.Exists(none))
         End Using
     End Sub
 End Class

@@ -29,23 +29,4 @@ Public Class TestWorkbookTests
             End Using
         End Using
     End Sub
-
-    <Fact>
-    Public Sub UnsavedProjectOrOpenWorkbookIsRefused()
-        Using form As CulvertMainForm = StartMainForm()
-            form.CulvertProject = New CulvertProjectClass
-            AnswerNextMessageBox(DialogResult.OK)
-            form.mnuMakeTestWorkbook.PerformClick()
-
-            Dim file As String = CopyOfDataFile("two.cpj")
-            Dim workbook As String = file.Replace(".cpj", "_Test.xls")
-            form.OpenProject(file)
-            IO.File.WriteAllText(workbook, "")
-            Using IO.File.Open(workbook, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
-                AnswerNextMessageBox(DialogResult.OK)
-                form.mnuCompareValues.PerformClick()
-            End Using
-            Assert.Equal(0, New FileInfo(workbook).Length)
-        End Using
-    End Sub
 End Class

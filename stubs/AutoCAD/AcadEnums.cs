@@ -3,11 +3,11 @@
 // except the line weights, whose names give them in hundredths of a millimetre.
 namespace AutoCAD
 {
-    public enum AcWindowState { acNorm = 1, acMin = 2, acMax = 3 }
+    public enum AcWindowState { acNorm = 1 }
 
-    public enum AcColor { acRed = 1, acYellow = 2, acGreen = 3, acCyan = 4, acBlue = 5, acMagenta = 6, acWhite = 7 }
+    public enum AcColor { acYellow = 2, acGreen = 3, acCyan = 4, acBlue = 5, acMagenta = 6, acWhite = 7 }
 
-    public enum AcActiveSpace { acPaperSpace = 0, acModelSpace = 1 }
+    public enum AcActiveSpace { acModelSpace = 1 }
 
     public enum AcAlignment
     {

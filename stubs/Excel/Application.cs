@@ -65,11 +65,6 @@ namespace Microsoft.Office.Interop.Excel
             _app = app;
         }
 
-        public int Count
-        {
-            get { return _app.OpenBooks.Count; }
-        }
-
         /// <summary>
         /// New workbook with one sheet, "Sheet1", named BookN. Template is accepted and not used:
         /// real Excel reads a string Template as the path of a template file.

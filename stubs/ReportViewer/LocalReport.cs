@@ -27,21 +27,10 @@ namespace Microsoft.Reporting.WinForms
     {
         private readonly StringCollection m_values = new StringCollection();
 
-        public ReportParameter() { }
-
-        public ReportParameter(string name)
+        public ReportParameter(string name, string value)
         {
             Name = name;
-        }
-
-        public ReportParameter(string name, string value) : this(name)
-        {
             m_values.Add(value);
-        }
-
-        public ReportParameter(string name, string[] values) : this(name)
-        {
-            if (values != null) m_values.AddRange(values);
         }
 
         public string Name { get; set; }
@@ -60,13 +49,6 @@ namespace Microsoft.Reporting.WinForms
     /// a BindingSource, any IListSource or any IEnumerable.</summary>
     public sealed class ReportDataSource
     {
-        public ReportDataSource() { }
-
-        public ReportDataSource(string name)
-        {
-            Name = name;
-        }
-
         public ReportDataSource(string name, object dataSourceValue)
         {
             Name = name;
@@ -139,12 +121,6 @@ namespace Microsoft.Reporting.WinForms
         public ReadOnlyCollection<ReportParameter> Parameters
         {
             get { return m_parameters.AsReadOnly(); }
-        }
-
-        public void SetParameters(ReportParameter parameter)
-        {
-            if (parameter == null) throw new ArgumentNullException("parameter");
-            SetParameters(new[] { parameter });
         }
 
         /// <summary>Sets the given parameters; one with the name of a parameter already set
