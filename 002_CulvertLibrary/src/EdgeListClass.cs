@@ -370,9 +370,8 @@ namespace CulvertLibrary
                     /// assign the points to the line
                     line.StartPoint.X = intersect.Left;
                     // A kept line is replaced by the corners of its overlap with the clip box,
-                    // running from the top-left to the bottom-right of that overlap, whatever its
-                    // original direction. Example: a line from (12,5) to (2,1) clipped to X 0..10
-                    // becomes (2,1) to (10,5).
+                    // running the same way as the line (see LineClass.Bounds). Example: a line
+                    // from (12,5) to (2,1) clipped to X 0..10 becomes (10,5) to (2,1).
                     line.StartPoint.Z = intersect.Top;
                     line.EndPoint.X = intersect.Right;
                     line.EndPoint.Z = intersect.Bottom;
