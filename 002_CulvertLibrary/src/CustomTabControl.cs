@@ -187,6 +187,8 @@ namespace CulvertLibrary
         {
             if (!e.TabPage.Enabled)
                 e.Cancel = true;
+            else
+                base.OnSelecting(e);
         }
 
         /// <summary>
