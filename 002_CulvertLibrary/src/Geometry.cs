@@ -604,7 +604,7 @@ namespace CulvertLibrary
                 B1 = (B1 * a + C) / A1;
 
                 quadA = Math.Pow(B1, 2) + Math.Pow(a, 2) - 1;
-                r_sn = 2 * b * B1 + 2 * c0 * a - 2 * c1.Y * a - 2 * A1_SIGN * I_SIGN * r1;
+                r_sn = -2 * b * B1 + 2 * c1.X * B1 + 2 * c0 * a - 2 * c1.Y * a - 2 * A1_SIGN * I_SIGN * r1;
                 r_s1 = Math.Pow(b, 2) + Math.Pow(c0, 2) - 2 * c1.X * b - 2 * c1.Y * c0 - r1_s;
 
                 numberOfAnswers = SolveEqQuadratic(quadA, r_sn, r_s1, out r1_s, out r_s2);
@@ -1247,10 +1247,9 @@ namespace CulvertLibrary
                 c = -d1 - (a2 * c1 * d1 - a1 * c1 * d2) / d;
 
                 intRet = Geometry.SolveEqQuadratic(a, b, c, out x1, out x2);
-                // Only one y is filled per branch. With one root only y1 is set; with two roots
-                // only y2 is set and y1 stays 0. The LCC callers read y1 (out d) as their first
-                // radius.
-                if (intRet == 1)
+                // y1 is filled from x1 whenever a root exists, and y2 from x2 when there are two.
+                // The LCC callers read y1 (out d) as their first radius.
+                if (intRet >= 1)
                 {
                     y1 = ((a2 * b1) - (a1 * b2)) / d;
                     y1 = ((a1 * d2) - (a2 * d1)) / d + (y1 * x1);
