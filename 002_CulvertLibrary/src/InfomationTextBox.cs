@@ -63,6 +63,8 @@ namespace CulvertLibrary
           /// </summary>
           public void  AppendText(string text)
           {
+              this.SelectionStart = this.TextLength;
+              this.SelectionLength = 0;
               if (text.Contains("Warning"))
               {
                   SelectionColor = Color.Red;
