@@ -1,5 +1,6 @@
 using System;
 using System.ComponentModel;
+using System.Globalization;
 using System.Windows.Forms;
 
 namespace CulvertLibrary
@@ -71,11 +72,11 @@ namespace CulvertLibrary
         {
             get
             {
-                // Text is parsed with the current culture's rules, so text the key filter allows
-                // may still fail to parse in a comma-decimal culture, giving InvalidEntryValue.
+                // Text is parsed with invariant rules, matching the point the key filter allows;
+                // text that fails to parse gives InvalidEntryValue.
                 if (IsValidDouble(this.Text))
                 {
-                    return Convert.ToDouble(this.Text);
+                    return Convert.ToDouble(this.Text, CultureInfo.InvariantCulture);
                 }
                 else
                 {
@@ -160,9 +161,8 @@ namespace CulvertLibrary
 
         protected string ValueToString(double value)
         {
-            string result = value.ToString(Format);
-            // Compared against the invariant "NaN" string, so NaN shows as empty text; under a
-            // culture whose NaN symbol differs the symbol is shown.
+            string result = value.ToString(Format, CultureInfo.InvariantCulture);
+            // Compared against the invariant "NaN" string, so NaN shows as empty text.
             if (result.CompareTo("NaN") == 0)
             {
                 result = string.Empty;
@@ -173,7 +173,7 @@ namespace CulvertLibrary
         static private bool IsValidDouble(string text)
         {
             double value;
-            bool success = double.TryParse(text, out value);
+            bool success = double.TryParse(text, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out value);
             return success;
         }
     }
