@@ -332,11 +332,11 @@ Partial Public Class ACADInterfaceDlg
     Private Sub BindDataControls()
         ' These bindings write edits straight into AcadOptions, so cancelling must copy the saved
         ' values back.
-        Me.txtScaleFactor.DataBindings.Add(New Binding("Text", Me.AcadOptions, "ScaleFactor"))
-        Me.txtHorzGap.DataBindings.Add(New Binding("Text", Me.AcadOptions, "HorzGap"))
-        Me.txtVertGap.DataBindings.Add(New Binding("Text", Me.AcadOptions, "VertGap"))
-        Me.txtMaxHeight.DataBindings.Add(New Binding("Text", Me.AcadOptions, "MaxColumnHt"))
-        Me.txtOffset.DataBindings.Add(New Binding("Text", Me.AcadOptions, "ExtraOffset"))
+        Me.txtScaleFactor.DataBindings.Add(New Binding("Value", Me.AcadOptions, "ScaleFactor"))
+        Me.txtHorzGap.DataBindings.Add(New Binding("Value", Me.AcadOptions, "HorzGap"))
+        Me.txtVertGap.DataBindings.Add(New Binding("Value", Me.AcadOptions, "VertGap"))
+        Me.txtMaxHeight.DataBindings.Add(New Binding("Value", Me.AcadOptions, "MaxColumnHt"))
+        Me.txtOffset.DataBindings.Add(New Binding("Value", Me.AcadOptions, "ExtraOffset"))
 
     End Sub
 
