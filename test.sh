@@ -7,7 +7,7 @@ dotnet build Culvert.slnx -c Release -v q -nologo || exit 1
 runner=$(find "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472" -name xunit.console.exe | head -n 1)
 export MONO_IOMAP=all
 passed=0; failed=0; rc=0
-for dll in 002_CulvertLibrary/tests/bin/Release/net48/CulvertLibrary.Tests.dll 001_Culvert/tests/bin/Release/net48/Culvert.Tests.dll; do
+for dll in CulvertLibrary/tests/bin/Release/net48/CulvertLibrary.Tests.dll Culvert/tests/bin/Release/net48/Culvert.Tests.dll; do
     out=$(timeout 900 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -noshadow -parallel none 2>&1) || rc=1
     echo "$out"
     line=$(echo "$out" | grep -E "Total: [0-9]+" | tail -n 1)

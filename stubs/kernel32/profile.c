@@ -2,7 +2,7 @@
  * profile.c - stand-in for the Windows kernel32 private-profile (INI file) functions
  * GetPrivateProfileStringA and GetPrivateProfileIntA, which exist only on Windows.
  *
- * 002_CulvertLibrary/src/UtilityFileClass.cs binds them with [DllImport("kernel32.dll")];
+ * CulvertLibrary/src/UtilityFileClass.cs binds them with [DllImport("kernel32.dll")];
  * under Mono the CulvertLibrary.dll.config dllmap written by build.sh sends kernel32.dll to the
  * libkernel32profile.so built from this file. Mono marshals the strings as UTF-8 char*.
  *
