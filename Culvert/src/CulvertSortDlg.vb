@@ -33,8 +33,8 @@ Public Class CulvertSortDlg
         ' These tags let one Click handler serve both buttons.
         btnUp.Tag = MoveType.UP
         btnDown.Tag = MoveType.DOWN
-        Me.labTitle.Text = "Click on the 'Chainage Header' to sort by chainage " & Chr(13) & Chr(10) & _
-                           "Or select a culvert and click on the UP/DOWN buttons to move the culvert to another position." & Chr(13) & Chr(10) & _
+        Me.labTitle.Text = "Click on the 'Chainage Header' to sort by chainage " & vbCrLf & _
+                           "Or select a culvert and click on the UP/DOWN buttons to move the culvert to another position." & vbCrLf & _
                            "Click OK to apply the new order."
         InitSortList()
     End Sub

@@ -45,7 +45,7 @@ namespace CulvertLibrary
                         int pos = 0;
                         foreach (string line in lines)
                         {
-                            if (WordTable.TryGetValue((string)line.FirstWord(), out keyColor))
+                            if (WordTable.TryGetValue(line.FirstWord(), out keyColor))
                             {
                                 this.SelectionStart = pos;
                                 this.SelectionLength = line.Length;

@@ -119,9 +119,8 @@ namespace CulvertLibrary
         protected override void OnKeyUp(KeyEventArgs e)
         {
             base.OnKeyUp(e);
-            // 46 is the key value of Delete, which changes text without raising KeyPress, so it is
-            // counted here as a user edit.
-            if (e.KeyValue == 46) /* Delete key */
+            // Delete changes text without raising KeyPress, so it is counted here as a user edit.
+            if (e.KeyCode == Keys.Delete)
             {
                 IsUserModified = true;
             }
@@ -129,11 +128,10 @@ namespace CulvertLibrary
 
         protected override void OnKeyPress(KeyPressEventArgs e)
         {
-            // A minus is only accepted as a typed character into empty text and a point only once;
-            // 8 is backspace.
+            // A minus is only accepted as a typed character into empty text and a point only once.
             int decPoint = Text.IndexOf('.');
             if ((char.IsDigit(e.KeyChar))
-                || (e.KeyChar == 8)
+                || (e.KeyChar == '\b')
                 || ((Text.Length == 0) && (e.KeyChar == '-') && AcceptsSign)
                 || ((decPoint == -1) && (e.KeyChar == '.') && AcceptsDecimal))
             {
