@@ -350,7 +350,7 @@ namespace CulvertLibrary
                                             (float)(maxPt.X - minPt.X),
                                             (float)(maxPt.Z - minPt.Z));
 
-            List<LineClass> lines = new List<LineClass>();
+            List<LineClass> outside = new List<LineClass>();
 
             // Lines are collected and removed after the loop, because removing from a List during
             // foreach throws.
@@ -363,7 +363,7 @@ namespace CulvertLibrary
                     /// there is no intersecting rectangle 
                     /// that means the line is not within the extents
                     /// hence it is to be clipped out
-                    lines.Add(line);
+                    outside.Add(line);
                 }
                 else
                 {
@@ -379,7 +379,7 @@ namespace CulvertLibrary
             }
 
             // finally remove all lines outside the region
-            foreach (LineClass line in lines)
+            foreach (LineClass line in outside)
             {
                 Lines.Remove(line);
             }

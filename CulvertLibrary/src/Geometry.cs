@@ -133,7 +133,7 @@ namespace CulvertLibrary
             else if (theta == -1)
                 theta = Math.PI;
             else
-                theta = Math.Atan(theta / Math.Sqrt(theta * theta * -1 + 1) * -1) + 2 * Math.Atan(1);
+                theta = Math.Atan(theta / Math.Sqrt(theta * theta * -1 + 1) * -1) + Math.PI / 2;
             x -= theta;
             p = LocatePoint(c1, r1, x);
             // Adds 2*theta to swing from the p bearing over to the mirrored q bearing.
@@ -157,7 +157,7 @@ namespace CulvertLibrary
             if (cDist == 0) return false;
             double theta = (r1 - r2) / cDist;
             if (Math.Abs(theta) > 1) return false;
-            cAng += Math.Atan(theta / Math.Sqrt(theta * theta * -1 + 1) * -1) + 2 * Math.Atan(1);
+            cAng += Math.Atan(theta / Math.Sqrt(theta * theta * -1 + 1) * -1) + Math.PI / 2;
             p1 = LocatePoint(c1, r1, cAng);
             p2 = LocatePoint(c2, r2, cAng);
             return true;
@@ -172,8 +172,8 @@ namespace CulvertLibrary
             Point3 c2, double r2, double sAng2, double eAng2,
             out Point3 p, out Point3 q)
         {
-            bool posOpened = false;
-            bool twoIntersects = false;
+            bool onArcs = false;
+            bool found = false;
             p = new Point3();
             q = new Point3();
             if (CCIntersect(c1, r1, c2, r2, out p, out q))
@@ -183,7 +183,7 @@ namespace CulvertLibrary
                 Point3 c = p;
                 for (short j = 1; j <= 2; j++)
                 {
-                    posOpened = false;
+                    onArcs = false;
 
                     // Round-tripping through LocatePoint normalises start and end angles into [0,
                     // 2*PI] so they can be compared with cAng.
@@ -195,16 +195,16 @@ namespace CulvertLibrary
 
                     if (sAng < eAng)
                     {
-                        if ((cAng >= 0 && cAng <= sAng) || (cAng >= eAng && cAng <= 2 * Math.PI)) posOpened = true;
+                        if ((cAng >= 0 && cAng <= sAng) || (cAng >= eAng && cAng <= 2 * Math.PI)) onArcs = true;
                     }
                     else if (sAng > eAng)
                     {
-                        if (cAng >= 0 && cAng <= sAng && cAng >= eAng && cAng <= 2 * Math.PI) posOpened = true;
+                        if (cAng >= 0 && cAng <= sAng && cAng >= eAng && cAng <= 2 * Math.PI) onArcs = true;
                     }
 
-                    if (posOpened)
+                    if (onArcs)
                     {
-                        posOpened = false;
+                        onArcs = false;
                         pt = LocatePoint(c2, 10, sAng2);
                         CalcDistAndAngle(c2, pt, out x, out sAng);
                         pt = LocatePoint(c2, 10, eAng2);
@@ -213,24 +213,24 @@ namespace CulvertLibrary
 
                         if (sAng < eAng)
                         {
-                            if ((cAng >= 0 && cAng <= sAng) || (cAng >= eAng && cAng <= 2 * Math.PI)) posOpened = true;
+                            if ((cAng >= 0 && cAng <= sAng) || (cAng >= eAng && cAng <= 2 * Math.PI)) onArcs = true;
                         }
                         else if (sAng > eAng)
                         {
-                            if (cAng >= 0 && cAng <= sAng && cAng >= eAng && cAng <= 2 * Math.PI) posOpened = true;
+                            if (cAng >= 0 && cAng <= sAng && cAng >= eAng && cAng <= 2 * Math.PI) onArcs = true;
                         }
                     }
 
                     // If the first candidate fails, p is replaced by q so that a later survivor
                     // ends up in p.
-                    if (posOpened) twoIntersects = true;
-                    else if (!posOpened && !twoIntersects) p = q;
+                    if (onArcs) found = true;
+                    else if (!onArcs && !found) p = q;
                     c = q;
                 }
                 // Only the first candidate survived, so q is collapsed onto p.
-                if (!posOpened && twoIntersects) q = p;
+                if (!onArcs && found) q = p;
             }
-            return twoIntersects;
+            return found;
         }
 
         /// <summary>
@@ -277,7 +277,7 @@ namespace CulvertLibrary
             double d23, d12, x23, x12;
             CalcDistAndAngle(p2, p3, out d23, out x23);
             CalcDistAndAngle(p1, p2, out d12, out x12);
-            double dTanX, dTanY, slope, dist;
+            double dTanX, dTanY, along, dist;
             double fAng = x12 - bearing;
             dTanX = d12 * Math.Cos(fAng);
             dTanY = d12 * Math.Sin(fAng);
@@ -285,9 +285,9 @@ namespace CulvertLibrary
             // Rejects near-parallel cases, where dividing by cos(fAng) would blow up. The
             // tolerance here, 0.002, is looser than LBLBIntersect's.
             if (Math.Abs(Math.Cos(fAng)) < 0.002) return false;
-            slope = dTanX + dTanY * Math.Tan(fAng);
+            along = dTanX + dTanY * Math.Tan(fAng);
             dist = dTanY / Math.Cos(fAng);
-            p4 = LocatePoint(p1, slope, bearing);
+            p4 = LocatePoint(p1, along, bearing);
             if (dist < 0) return false;
             if (dist >= 0 && dist <= d23) return true;
             if (dist > d23) return false;
@@ -310,35 +310,35 @@ namespace CulvertLibrary
         public static bool LBAIntersect(Point3 a1, double A, Point3 c, double r, double sAng, double eAng, out Point3 p, out Point3 q)
         {
 
-            bool posOpened = false, check2 = false;
+            bool pOnArc = false, qOnArc = false;
             if (LCIntersect(a1, A, c, r, out p, out q))
             {
                 double sAng_abs, eAng_abs, a_abs;
                 if (sAng < 0) sAng_abs = 2 * Math.PI + sAng; else sAng_abs = sAng;
                 if (eAng < 0) eAng_abs = 2 * Math.PI + eAng; else eAng_abs = eAng;
-                double pdAng, pAng;
-                CalcDistAndAngle(c, p, out pdAng, out pAng);
+                double pDist, pAng;
+                CalcDistAndAngle(c, p, out pDist, out pAng);
                 if (sAng_abs < eAng_abs)
                 {
-                    if ((pAng >= 0 && pAng <= sAng_abs) || (pAng >= eAng_abs && pAng <= 2 * Math.PI)) posOpened = true;
+                    if ((pAng >= 0 && pAng <= sAng_abs) || (pAng >= eAng_abs && pAng <= 2 * Math.PI)) pOnArc = true;
                 }
                 else if (sAng_abs > eAng_abs)
                 {
-                    if (pAng >= 0 && pAng <= sAng_abs && pAng >= eAng_abs && pAng <= 2 * Math.PI) posOpened = true;
+                    if (pAng >= 0 && pAng <= sAng_abs && pAng >= eAng_abs && pAng <= 2 * Math.PI) pOnArc = true;
                 }
-                CalcDistAndAngle(c, q, out pdAng, out pAng);
+                CalcDistAndAngle(c, q, out pDist, out pAng);
                 if (sAng_abs < eAng_abs)
                 {
-                    if ((pAng >= 0 && pAng <= sAng_abs) || (pAng >= eAng_abs && pAng <= 2 * Math.PI)) check2 = true;
+                    if ((pAng >= 0 && pAng <= sAng_abs) || (pAng >= eAng_abs && pAng <= 2 * Math.PI)) qOnArc = true;
                 }
                 else if (sAng_abs > eAng_abs)
                 {
-                    if (pAng >= 0 && pAng <= sAng_abs && pAng >= eAng_abs && pAng <= 2 * Math.PI) check2 = true;
+                    if (pAng >= 0 && pAng <= sAng_abs && pAng >= eAng_abs && pAng <= 2 * Math.PI) qOnArc = true;
                 }
-                if (posOpened && !check2) q = p;
-                else if (!posOpened && check2) p = q;
+                if (pOnArc && !qOnArc) q = p;
+                else if (!pOnArc && qOnArc) p = q;
             }
-            return (posOpened || check2);
+            return (pOnArc || qOnArc);
         }
 
         /// <summary>
@@ -1303,10 +1303,10 @@ namespace CulvertLibrary
         public static Point3 Locate3DPoint(Point3 p, double d, double a, double va) // a = horiz, va = vert
         {
             Point3 p2 = new Point3();
-            double diva = d * Math.Cos(va);
+            double horzDist = d * Math.Cos(va);
             p2.Z = p.Z + d * Math.Sin(va);
-            p2.X = p.X + diva * Math.Sin(a);
-            p2.Y = p.Y + diva * Math.Cos(a);
+            p2.X = p.X + horzDist * Math.Sin(a);
+            p2.Y = p.Y + horzDist * Math.Cos(a);
             return p2;
         }
 
