@@ -12,10 +12,9 @@ namespace CulvertLibrary
         public static bool IsAutoCADRunning()
         {
             bool success = true;
-            dynamic acadApp = null;
             try
             {
-                acadApp = Marshal.GetActiveObject("AutoCAD.Application");
+                Marshal.GetActiveObject("AutoCAD.Application");
             }
             catch (COMException)
             {

@@ -112,8 +112,7 @@ namespace CulvertLibrary
         {
             // Runs of spaces count as one separator; tabs are not separators. The count is cast to
             // short.
-            string[] splitText = text.Split(new char[] { ' ' }, StringSplitOptions.RemoveEmptyEntries);
-            return (short)splitText.Length;
+            return (short)text.Split(new char[] { ' ' }, StringSplitOptions.RemoveEmptyEntries).Length;
         }
 
         public static string GetArg( this string text, short index )

@@ -171,8 +171,7 @@ namespace CulvertLibrary
         static private bool IsValidDouble(string text)
         {
             double value;
-            bool success = double.TryParse(text, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out value);
-            return success;
+            return double.TryParse(text, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out value);
         }
     }
 }

@@ -69,8 +69,7 @@ namespace CulvertLibrary
         {
             // Rounds to one decimal, e.g. (12.34, 4, -1.56) gives "12.3, 4.0, -1.6"; the current
             // culture sets the decimal mark.
-            string message = string.Format("{0:F1}, {1:F1}, {2:F1}", this.X, this.Y, this.Z);
-            return message;
+            return string.Format("{0:F1}, {1:F1}, {2:F1}", this.X, this.Y, this.Z);
         }
 
         /// <summary>

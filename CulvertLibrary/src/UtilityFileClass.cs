@@ -111,9 +111,7 @@ namespace CulvertLibrary
         {
             // A missing key reads as 0, so an absent setting gives false; any non-zero integer
             // gives true.
-            int data = GetPrivateProfileInt(section, key, 0, this.Filespec);
-
-            return data == 0 ? false : true;
+            return GetPrivateProfileInt(section, key, 0, this.Filespec) != 0;
         }
 
         /// <summary>

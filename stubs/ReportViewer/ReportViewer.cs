@@ -166,7 +166,7 @@ namespace Microsoft.Reporting.WinForms
 
         private static DataGridView MakeGrid(string name, DataTable table)
         {
-            var grid = new DataGridView
+            return new DataGridView
             {
                 Name = name,
                 Dock = DockStyle.Fill,
@@ -180,7 +180,6 @@ namespace Microsoft.Reporting.WinForms
                 AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells,
                 DataSource = table
             };
-            return grid;
         }
 
         /// <summary>A copy of the rows a data source value leads to, or null (with the
@@ -275,7 +274,7 @@ namespace Microsoft.Reporting.WinForms
             if (props == null || props.Count == 0)
             {
                 table.Columns.Add("Value", typeof(object));
-                foreach (object o in rows) table.Rows.Add(o ?? (object)DBNull.Value);
+                foreach (object o in rows) table.Rows.Add(o ?? DBNull.Value);
                 return table;
             }
 
