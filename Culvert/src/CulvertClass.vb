@@ -1124,7 +1124,7 @@ Public Class CulvertClass
         Trace.WriteLine("Enter Create_3d_Model_file")
         Dim strText As String = MasterAlignment & " , " & Format(CulvertData.Chainage, "0.000")
         Dim j, i As Integer
-        Dim strDesc, strTmp As String
+        Dim strDesc As String
         Dim strLabels() As String
 
         ' model faces
@@ -1195,8 +1195,7 @@ Public Class CulvertClass
         ' Commas become $ so they cannot split the field, and line breaks become a literal \n. The
         ' label is appended afterwards, so its own separator is left intact. GetXSectionDesc also
         ' sets SD1359 when it writes a materials line.
-        strTmp = strDesc.Replace(",", "$")
-        strText = strTmp.Replace(vbCrLf, "\n")
+        strText = strDesc.Replace(",", "$").Replace(vbCrLf, "\n")
         Trace.WriteLine("strtext for xsection desc=" & strText)
         strText = strText & " , Culvert_Left_XSectionDesc"
         ModelFile.WriteLine(strText)

@@ -767,7 +767,7 @@ handler:
         Dim cx = CulvertObj.CulvertXSection
         Dim IUnitQty As Short, igap As Short, IEnd As Integer
         Dim InterReq As Boolean, LeftPt As Point3, RightPt As Point3, up_tempint As Point3
-        Dim hdpt2 As Point3, hdpt1 As Point3, hdpt3 As Point3, hdLen As Point3, leftExistBot As Point3, rightExistBot As Point3
+        Dim hdpt2 As Point3, hdpt1 As Point3, hdpt3 As Point3, hdpt0 As Point3, leftExistBot As Point3, rightExistBot As Point3
         Dim hdDist As Double, hdAng As Double
         Dim TrueIntPt As Boolean, TrueInt As Boolean
         Trace.WriteLine("Enter MakeCulvertCrossSection")
@@ -784,9 +784,9 @@ handler:
         Call SetLine(cx, m_LeftInvertPoint, m_LeftTopCulvert)
 
         hdpt2.X = LeftSkewEnd.X : hdpt2.Y = LeftSkewEnd.Z
-        hdLen.X = m_LeftTopCulvert.X : hdLen.Y = m_LeftTopCulvert.Z
+        hdpt0.X = m_LeftTopCulvert.X : hdpt0.Y = m_LeftTopCulvert.Z
         hdpt3.X = m_RightTopCulvert.X : hdpt3.Y = m_RightTopCulvert.Z
-        Call CalcDistAndAngle(hdLen, hdpt3, hdDist, hdAng)
+        Call CalcDistAndAngle(hdpt0, hdpt3, hdDist, hdAng)
         hdAng = hdAng + PI / 2
         Dim EndUnit As Short
         Dim stUnit As Short
@@ -817,7 +817,7 @@ handler:
             For j = 1 To IUnitQty
                 hdpt2.X = hdpt2.X + cd.UnitLength(i) * m_CSA
                 hdpt2.Y = hdpt2.Y + cd.UnitLength(i) * m_SSA
-                InterReq = LSLBIntersect(hdLen, hdpt3, hdpt2, hdAng, hdpt1)
+                InterReq = LSLBIntersect(hdpt0, hdpt3, hdpt2, hdAng, hdpt1)
                 LeftPt.X = hdpt2.X
                 LeftPt.Y = 0.0
                 LeftPt.Z = hdpt2.Y
@@ -847,13 +847,13 @@ handler:
         If cd.CulvertType = "CSPl.P" And cd.CSPIPLeftEnd Then
         Else
             If LeftHeadReq Then
-                hdLen.X = m_LeftHeadWall.X : hdLen.Y = m_LeftHeadWall.Z
+                hdpt0.X = m_LeftHeadWall.X : hdpt0.Y = m_LeftHeadWall.Z
                 hdpt3.X = m_RightHeadWall.X : hdpt3.Y = m_RightHeadWall.Z
                 hdpt2.X = LeftInvertUnderHead.X : hdpt2.Y = LeftInvertUnderHead.Z
                 hdAng = 0
                 ' Bearing 0 from the invert under the headwall onto the headwall base line gives
                 ' the front of the headwall. With no intersection, the earlier point is kept.
-                InterReq = LSLBIntersect(hdLen, hdpt3, hdpt2, hdAng, hdpt1)
+                InterReq = LSLBIntersect(hdpt0, hdpt3, hdpt2, hdAng, hdpt1)
                 If InterReq Then
                     m_LeftHeadWall.X = hdpt1.X : m_LeftHeadWall.Z = hdpt1.Y
                 End If
@@ -869,7 +869,7 @@ handler:
                 ' Drops from the back top of the headwall at bearing PI onto the headwall base
                 ' line. That foot and the back top bound the batter used to cut the surfaces, and
                 ' the far headwall base is the other end of the cutting line.
-                InterReq = LSLBIntersect(hdLen, hdpt3, LeftPt, PI, up_tempint)
+                InterReq = LSLBIntersect(hdpt0, hdpt3, LeftPt, PI, up_tempint)
                 RightPt = up_tempint
                 RightPt.Z = up_tempint.Y
                 Call SetLine(cx, m_BackLeftHeadWall, RightPt)
@@ -889,11 +889,11 @@ handler:
         If cd.CulvertType = "CSPl.P" And cd.CSPIPRightEnd Then
         Else
             If RightHeadReq Then
-                hdLen.X = m_LeftHeadWall.X : hdLen.Y = m_LeftHeadWall.Z
+                hdpt0.X = m_LeftHeadWall.X : hdpt0.Y = m_LeftHeadWall.Z
                 hdpt3.X = m_RightHeadWall.X : hdpt3.Y = m_RightHeadWall.Z
                 hdpt2.X = rightInvertUnderHead.X : hdpt2.Y = rightInvertUnderHead.Z
                 hdAng = 0
-                InterReq = LSLBIntersect(hdLen, hdpt3, hdpt2, hdAng, hdpt1)
+                InterReq = LSLBIntersect(hdpt0, hdpt3, hdpt2, hdAng, hdpt1)
                 If InterReq Then
                     m_RightHeadWall.X = hdpt1.X : m_RightHeadWall.Z = hdpt1.Y
                 End If
@@ -906,15 +906,15 @@ handler:
                 Call SetLine(cx, m_RightHeadWall, LeftPt)
                 Call SetLine(cx, LeftPt, m_BackRightHeadWall)
                 LeftPt.X = m_BackRightHeadWall.X : LeftPt.Y = m_BackRightHeadWall.Z
-                InterReq = LSLBIntersect(hdLen, hdpt3, LeftPt, PI, up_tempint)
+                InterReq = LSLBIntersect(hdpt0, hdpt3, LeftPt, PI, up_tempint)
                 RightPt = up_tempint
                 RightPt.Z = up_tempint.Y
                 Call SetLine(cx, m_BackRightHeadWall, RightPt)
                 If leftDoneExistingPoints Then
-                    Call TrimRightBatter(up_tempint, m_BackRightHeadWall, hdLen, RightSeg, RightPtInter)
+                    Call TrimRightBatter(up_tempint, m_BackRightHeadWall, hdpt0, RightSeg, RightPtInter)
                 End If
                 If LeftDoneExistingPointsSub Then
-                    Call TrimRightBatterSub(up_tempint, m_BackRightHeadWall, hdLen, RightSegSub, RightPtInterSub)
+                    Call TrimRightBatterSub(up_tempint, m_BackRightHeadWall, hdpt0, RightSegSub, RightPtInterSub)
                 End If
             End If
         End If
@@ -1146,15 +1146,12 @@ handler:
     Private Function SetBearings() As Short
         ' --    calculates the bearing of the culvert along its centreline and across the skew
         ' --     see documentation for Set_Bearings in Culvert-Design Procedures developer notes
-        Dim a As Double
-
         ' -- angle between alignment bearing and culvert centreline
         m_CulvertBearing = m_AlignmentBearing + PI / 2 + (cd.SkewNo - 90) * PI / 180
         ' -- angle between alignment bearing and skew
         m_SkewHeadBearing = m_AlignmentBearing + (cd.SkewNo - 90) * PI / 180
         ' -- angle from east to alignment in anti-clockwise direction
-        a = PI / 2 - m_AlignmentBearing
-        m_AlignmentAngle = a
+        m_AlignmentAngle = PI / 2 - m_AlignmentBearing
         ' -- angle from east to culvert centreline anti-clockwise
         m_CulvertAngle = m_AlignmentAngle - cd.SkewNo / 180 * PI
 

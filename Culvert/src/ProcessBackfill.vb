@@ -947,8 +947,8 @@ Module ProcessBackfill
     Function Polygon_Area(ByRef x() As Double, ByRef Y() As Double) As Double
         Dim diff_x As Double
         Dim diff_y As Double
-        Dim centroid_x As Double
-        Dim centroid_y As Double
+        Dim prevX As Double
+        Dim prevY As Double
         Dim i As Short
         Dim triangle_area As Double
         Dim Total_triangle_area As Double
@@ -963,17 +963,17 @@ Module ProcessBackfill
             x(i) = x(i) - diff_x
             Y(i) = Y(i) - diff_y
         Next i
-        centroid_x = x(upper_number)
-        centroid_y = Y(upper_number)
+        prevX = x(upper_number)
+        prevY = Y(upper_number)
         Total_triangle_area = 0
         diff_y = 0
         triangle_area = 0
         For i = 1 To upper_number
-            diff_y = centroid_x - x(i)
-            triangle_area = ((centroid_y + Y(i)) / 2) * diff_y
+            diff_y = prevX - x(i)
+            triangle_area = ((prevY + Y(i)) / 2) * diff_y
             Total_triangle_area = Total_triangle_area + triangle_area
-            centroid_x = x(i)
-            centroid_y = Y(i)
+            prevX = x(i)
+            prevY = Y(i)
         Next i
         Polygon_Area = Abs(Total_triangle_area)
     End Function

@@ -27,7 +27,7 @@ Partial Module ProcessVolumes
         Dim FrontCutoff_W2Face As Boolean
         Dim ApronHasCutoff As Boolean
         Dim Secondptx As Point3
-        Dim apronTypeCheck As Double
+        Dim apronThick As Double
         Dim face As ModelFaceClass
 
         ' The coordinate arrays start with only slot 0, so ReDim Preserve can grow them one point
@@ -140,7 +140,7 @@ Partial Module ProcessVolumes
 
         ' AddModelFace appends, so the newest face is the last one, at index NoOfModelFaces.
         face = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
-        face.ModelLabel = "Apron_" & CStr(m_Side) & "T"
+        face.ModelLabel = "Apron_" & m_Side & "T"
         i = 1
         face.AddModelPoint()
 
@@ -277,7 +277,7 @@ Partial Module ProcessVolumes
             m_CulvertObj.AddModelFace()
 
             face = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
-            face.ModelLabel = "Apron_" & CStr(m_Side) & "B"
+            face.ModelLabel = "Apron_" & m_Side & "B"
             i = 1
             face.AddModelPoint()
             face(i).X = m_W1_Apron.X
@@ -420,7 +420,7 @@ Partial Module ProcessVolumes
                 face(face.NoofModelPoints).X = TempApronBackWingArrayW1.X
                 face(face.NoofModelPoints).Y = TempApronBackWingArrayW1.Y
                 ' In the two-step branch the cutoff bottom is measured from the top as wgTopElev -
-                ' ApronCODth. It is not added to ApronDth the way apronTypeCheck is added in the
+                ' ApronCODth. It is not added to ApronDth the way apronThick is added in the
                 ' other branch.
                 face(face.NoofModelPoints).Z = wgTopElev_w1 - cd.ApronCODth
 
@@ -629,14 +629,14 @@ Partial Module ProcessVolumes
         ElseIf cd.ApronType = ApronTypes.SteppedApron2 _
         Or cd.ApronType = ApronTypes.WingWallApron _
         Or cd.ApronType = ApronTypes.DefaultApron Then
-            ' apronTypeCheck is the apron thickness for this branch: ApronMattThick for
+            ' apronThick is the apron thickness for this branch: ApronMattThick for
             ' SteppedApron2 and ApronDth otherwise. Cutoff faces here hang below the apron bottom.
             ' With top 100, thickness 0.3 and ApronCODth 0.6, the apron bottom is 99.7 and the
             ' cutoff bottom is 99.1.
             If cd.ApronType = ApronTypes.SteppedApron2 Then
-                apronTypeCheck = cd.ApronMattThick
+                apronThick = cd.ApronMattThick
             Else
-                apronTypeCheck = cd.ApronDth
+                apronThick = cd.ApronDth
             End If
             m_CulvertObj.AddModelFace()
 
@@ -657,11 +657,11 @@ Partial Module ProcessVolumes
                 face.AddModelPoint()
                 face(3).X = TempApronBackWingArrayW2.X
                 face(3).Y = TempApronBackWingArrayW2.Y
-                face(3).Z = wgTopElev_w2 - apronTypeCheck
+                face(3).Z = wgTopElev_w2 - apronThick
                 face.AddModelPoint()
                 face(4).X = TempApronBackWingArrayW1.X
                 face(4).Y = TempApronBackWingArrayW1.Y
-                face(4).Z = wgTopElev_w1 - apronTypeCheck
+                face(4).Z = wgTopElev_w1 - apronThick
                 face.AddModelPoint()
                 face(5).X = face(1).X
                 face(5).Y = face(1).Y
@@ -671,11 +671,11 @@ Partial Module ProcessVolumes
                 face.AddModelPoint()
                 face(3).X = TempApronBackWingArrayW2.X
                 face(3).Y = TempApronBackWingArrayW2.Y
-                face(3).Z = wgTopElev_w2 - cd.ApronCODth - apronTypeCheck
+                face(3).Z = wgTopElev_w2 - cd.ApronCODth - apronThick
                 face.AddModelPoint()
                 face(4).X = TempApronBackWingArrayW1.X
                 face(4).Y = TempApronBackWingArrayW1.Y
-                face(4).Z = wgTopElev_w1 - cd.ApronCODth - apronTypeCheck
+                face(4).Z = wgTopElev_w1 - cd.ApronCODth - apronThick
                 face.AddModelPoint()
                 face(5).X = face(1).X
                 face(5).Y = face(1).Y
@@ -684,24 +684,24 @@ Partial Module ProcessVolumes
                 m_CulvertObj.AddModelFace()
 
                 face = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
-                face.ModelLabel = "Apron_" & CStr(m_Side) & "S1"
+                face.ModelLabel = "Apron_" & m_Side & "S1"
                 face.AddModelPoint()
                 face(face.NoofModelPoints).X = TempApronBackWingArrayW1.X
                 face(face.NoofModelPoints).Y = TempApronBackWingArrayW1.Y
-                face(face.NoofModelPoints).Z = wgTopElev_w1 - apronTypeCheck
+                face(face.NoofModelPoints).Z = wgTopElev_w1 - apronThick
                 face.AddModelPoint()
                 face(face.NoofModelPoints).X = TempApronBackWingArrayW1.X
                 face(face.NoofModelPoints).Y = TempApronBackWingArrayW1.Y
-                face(face.NoofModelPoints).Z = wgTopElev_w1 - cd.ApronCODth - apronTypeCheck
+                face(face.NoofModelPoints).Z = wgTopElev_w1 - cd.ApronCODth - apronThick
 
                 face.AddModelPoint()
                 face(face.NoofModelPoints).X = ptf2.X
                 face(face.NoofModelPoints).Y = ptf2.Y
-                face(face.NoofModelPoints).Z = wgTopElev_w1 - cd.ApronCODth - apronTypeCheck
+                face(face.NoofModelPoints).Z = wgTopElev_w1 - cd.ApronCODth - apronThick
                 face.AddModelPoint()
                 face(face.NoofModelPoints).X = ptf2.X
                 face(face.NoofModelPoints).Y = ptf2.Y
-                face(face.NoofModelPoints).Z = wgTopElev_w1 - apronTypeCheck
+                face(face.NoofModelPoints).Z = wgTopElev_w1 - apronThick
 
                 face.AddModelPoint()
                 face(face.NoofModelPoints).X = face(1).X
@@ -712,23 +712,23 @@ Partial Module ProcessVolumes
                 m_CulvertObj.AddModelFace()
 
                 face = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
-                face.ModelLabel = "Apron_" & CStr(m_Side) & "S2"
+                face.ModelLabel = "Apron_" & m_Side & "S2"
                 face.AddModelPoint()
                 face(face.NoofModelPoints).X = TempApronBackWingArrayW2.X
                 face(face.NoofModelPoints).Y = TempApronBackWingArrayW2.Y
-                face(face.NoofModelPoints).Z = wgTopElev_w2 - apronTypeCheck
+                face(face.NoofModelPoints).Z = wgTopElev_w2 - apronThick
                 face.AddModelPoint()
                 face(face.NoofModelPoints).X = TempApronBackWingArrayW2.X
                 face(face.NoofModelPoints).Y = TempApronBackWingArrayW2.Y
-                face(face.NoofModelPoints).Z = wgTopElev_w2 - cd.ApronCODth - apronTypeCheck
+                face(face.NoofModelPoints).Z = wgTopElev_w2 - cd.ApronCODth - apronThick
                 face.AddModelPoint()
                 face(face.NoofModelPoints).X = ptf1.X
                 face(face.NoofModelPoints).Y = ptf1.Y
-                face(face.NoofModelPoints).Z = wgTopElev_w2 - cd.ApronCODth - apronTypeCheck
+                face(face.NoofModelPoints).Z = wgTopElev_w2 - cd.ApronCODth - apronThick
                 face.AddModelPoint()
                 face(face.NoofModelPoints).X = ptf1.X
                 face(face.NoofModelPoints).Y = ptf1.Y
-                face(face.NoofModelPoints).Z = wgTopElev_w2 - apronTypeCheck
+                face(face.NoofModelPoints).Z = wgTopElev_w2 - apronThick
                 face.AddModelPoint()
                 face(face.NoofModelPoints).X = face(1).X
                 face(face.NoofModelPoints).Y = face(1).Y
@@ -738,25 +738,25 @@ Partial Module ProcessVolumes
                 m_CulvertObj.AddModelFace()
 
                 face = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
-                face.ModelLabel = "Apron_" & CStr(m_Side) & "C"
+                face.ModelLabel = "Apron_" & m_Side & "C"
                 face.AddModelPoint()
                 face(1).X = TempApronBackWingArrayW1.X
                 face(1).Y = TempApronBackWingArrayW1.Y
-                face(1).Z = wgTopElev_w1 - cd.ApronCODth - apronTypeCheck
+                face(1).Z = wgTopElev_w1 - cd.ApronCODth - apronThick
                 face.AddModelPoint()
                 face(2).X = ptf2.X
                 face(2).Y = ptf2.Y
-                face(2).Z = wgTopElev_w1 - cd.ApronCODth - apronTypeCheck
+                face(2).Z = wgTopElev_w1 - cd.ApronCODth - apronThick
 
                 face.AddModelPoint()
                 face(3).X = ptf1.X
                 face(3).Y = ptf1.Y
-                face(3).Z = wgTopElev_w2 - cd.ApronCODth - apronTypeCheck
+                face(3).Z = wgTopElev_w2 - cd.ApronCODth - apronThick
 
                 face.AddModelPoint()
                 face(4).X = TempApronBackWingArrayW2.X
                 face(4).Y = TempApronBackWingArrayW2.Y
-                face(4).Z = wgTopElev_w2 - cd.ApronCODth - apronTypeCheck
+                face(4).Z = wgTopElev_w2 - cd.ApronCODth - apronThick
 
                 face.AddModelPoint()
                 face(5).X = face(1).X
@@ -767,23 +767,23 @@ Partial Module ProcessVolumes
                 m_CulvertObj.AddModelFace()
 
                 face = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
-                face.ModelLabel = "Apron_" & CStr(m_Side) & "K"
+                face.ModelLabel = "Apron_" & m_Side & "K"
                 face.AddModelPoint()
                 face(1).X = ptf2.X
                 face(1).Y = ptf2.Y
-                face(1).Z = wgTopElev_w1 - apronTypeCheck
+                face(1).Z = wgTopElev_w1 - apronThick
                 face.AddModelPoint()
                 face(2).X = ptf2.X
                 face(2).Y = ptf2.Y
-                face(2).Z = wgTopElev_w1 - cd.ApronCODth - apronTypeCheck
+                face(2).Z = wgTopElev_w1 - cd.ApronCODth - apronThick
                 face.AddModelPoint()
                 face(3).X = ptf1.X
                 face(3).Y = ptf1.Y
-                face(3).Z = wgTopElev_w2 - cd.ApronCODth - apronTypeCheck
+                face(3).Z = wgTopElev_w2 - cd.ApronCODth - apronThick
                 face.AddModelPoint()
                 face(4).X = ptf1.X
                 face(4).Y = ptf1.Y
-                face(4).Z = wgTopElev_w2 - apronTypeCheck
+                face(4).Z = wgTopElev_w2 - apronThick
                 face.AddModelPoint()
                 face(5).X = face(1).X
                 face(5).Y = face(1).Y
@@ -796,12 +796,12 @@ Partial Module ProcessVolumes
             ' This bottom face lies at the apron thickness below the top. It is built with the
             ' same vertex rules as the top face.
             face = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
-            face.ModelLabel = "Apron_" & CStr(m_Side) & "B"
+            face.ModelLabel = "Apron_" & m_Side & "B"
             i = 1
             face.AddModelPoint()
             face(i).X = m_W1_Apron.X
             face(i).Y = m_W1_Apron.Y
-            face(i).Z = wgTopElev_w1 - apronTypeCheck
+            face(i).Z = wgTopElev_w1 - apronThick
 
             ' The skewed multi-cell baseline vertex appears here as well, to keep the bottom
             ' outline in step with the top.
@@ -810,7 +810,7 @@ Partial Module ProcessVolumes
                 face.AddModelPoint()
                 face(i).X = currentBaseline.X
                 face(i).Y = currentBaseline.Y
-                face(i).Z = wgTopElev_w1 - apronTypeCheck
+                face(i).Z = wgTopElev_w1 - apronThick
             End If
 
             i = CShort(i + 1)
@@ -818,11 +818,11 @@ Partial Module ProcessVolumes
             If Single_Seg = True Then
                 face(i).X = Secondptx.X
                 face(i).Y = Secondptx.Y
-                face(i).Z = wgTopElev_w2 - apronTypeCheck
+                face(i).Z = wgTopElev_w2 - apronThick
             Else
                 face(i).X = m_W2_apron.X
                 face(i).Y = m_W2_apron.Y
-                face(i).Z = wgTopElev_w2 - apronTypeCheck
+                face(i).Z = wgTopElev_w2 - apronThick
             End If
             If cd.WingwallType = WingwallTypes.FlaredWingWalls Then
                 If Single_Seg = False Then
@@ -830,7 +830,7 @@ Partial Module ProcessVolumes
                     face.AddModelPoint()
                     face(i).X = m_W2FLengthBack.X
                     face(i).Y = m_W2FLengthBack.Y
-                    face(i).Z = wgTopElev_w2 - apronTypeCheck
+                    face(i).Z = wgTopElev_w2 - apronThick
                 End If
             End If
             ' With a cutoff, the bottom outline closes on ptf1 and ptf2, the line offset
@@ -840,30 +840,30 @@ Partial Module ProcessVolumes
                 face.AddModelPoint()
                 face(i).X = TempApronBackWingArrayW2.X
                 face(i).Y = TempApronBackWingArrayW2.Y
-                face(i).Z = wgTopElev_w2 - apronTypeCheck
+                face(i).Z = wgTopElev_w2 - apronThick
                 i = CShort(i + 1)
                 face.AddModelPoint()
                 face(i).X = TempApronBackWingArrayW1.X
                 face(i).Y = TempApronBackWingArrayW1.Y
-                face(i).Z = wgTopElev_w1 - apronTypeCheck
+                face(i).Z = wgTopElev_w1 - apronThick
             Else
                 i = CShort(i + 1)
                 face.AddModelPoint()
                 face(i).X = ptf1.X
                 face(i).Y = ptf1.Y
-                face(i).Z = wgTopElev_w2 - apronTypeCheck
+                face(i).Z = wgTopElev_w2 - apronThick
                 i = CShort(i + 1)
                 face.AddModelPoint()
                 face(i).X = ptf2.X
                 face(i).Y = ptf2.Y
-                face(i).Z = wgTopElev_w1 - apronTypeCheck
+                face(i).Z = wgTopElev_w1 - apronThick
             End If
             If cd.WingwallType = WingwallTypes.FlaredWingWalls Then
                 i = CShort(i + 1)
                 face.AddModelPoint()
                 face(i).X = m_W1FLengthBack.X
                 face(i).Y = m_W1FLengthBack.Y
-                face(i).Z = wgTopElev_w1 - apronTypeCheck
+                face(i).Z = wgTopElev_w1 - apronThick
             End If
             i = CShort(i + 1)
             face.AddModelPoint()
@@ -885,11 +885,11 @@ Partial Module ProcessVolumes
             For i = 1 To 3
                 ' These overwrite the Z of the excavation end points with the apron bottom at each
                 ' wing side.
-                m_ExcavEnd(i).Z = wgTopElev_w1 - apronTypeCheck
+                m_ExcavEnd(i).Z = wgTopElev_w1 - apronThick
                 Trace.WriteLine("m_excavend(i).z=" & CStr(m_ExcavEnd(i).Z))
             Next i
             For i = 4 To 6
-                m_ExcavEnd(i).Z = wgTopElev_w2 - apronTypeCheck
+                m_ExcavEnd(i).Z = wgTopElev_w2 - apronThick
                 Trace.WriteLine("m_excavend(i).z=" & CStr(m_ExcavEnd(i).Z))
             Next i
         End If

@@ -22,7 +22,7 @@ Partial Module ProcessVolumes
         Dim LastPtsApronTopFace(5) As Point3
         Dim bSides As Boolean, bIntersects As Boolean
         Dim dApronDepth As Double, CutoffWall As Point3, dTx As Double
-        Dim dThickness As Double, SkewRad As Double
+        Dim dCutoffDist As Double, SkewRad As Double
         Dim WingBearing As Double, dCorner As Double, LastPtsCOWallBot(5) As Point3
         Dim LSIntersect As Point3, dLastPtsApron As Double
         Dim LastPtsCOWallTop(5) As Point3
@@ -449,18 +449,18 @@ Partial Module ProcessVolumes
             BackApronTop(1) = m_Swing_Apron
             BackApronTop(5) = m_W1_Apron
             BackApronTop(2) = m_W2_apron
-            dThickness = dApronLen
+            dCutoffDist = dApronLen
             Trace.WriteLine("Init Apron Length=" & dApronLen)
             If m_ApronNCoWalls > 0 Then
                 ' A Normal apron already had the cutoff width taken off dApronLen, so only the
                 ' other types add it here to reach the outer line.
                 If Not cd.ApronType = ApronTypes.Normal Then
-                    dThickness += dCOWLen 'outer line
-                    Trace.WriteLine("inner line=" & dThickness)
+                    dCutoffDist += dCOWLen 'outer line
+                    Trace.WriteLine("inner line=" & dCutoffDist)
                 End If
             End If
 
-            CutoffWall = LocatePoint(m_W1_Apron, dThickness, FrontBearing)
+            CutoffWall = LocatePoint(m_W1_Apron, dCutoffDist, FrontBearing)
 
             ' Tests whether the ray from CutoffWall on AroundCorner actually meets the segment
             ' from m_Swing_Apron to m_W2_apron. Only a true hit lengthens the apron; otherwise the
@@ -801,20 +801,20 @@ Partial Module ProcessVolumes
 101:
     End Sub
     Private Sub Get_Bevelled_CSPIP_Apron_Volumes()
-        Dim AvgHalfCellArea As Double
+        Dim apronWidth As Double
 
         ' Despite the name this is a width: every cell adds ExtWd + CellGap + 1, then the total is
         ' divided by m_CSA. For example, 2 cells with ExtWd 1.2, CellGap 0.3 and m_CSA 1 give 5.0.
-        AvgHalfCellArea = ((cd.nCells * (cd.ExtWd + cd.CellGap + 1)) / m_CSA)
-        m_ApronArea = AvgHalfCellArea * cd.CSPIPApronLen
+        apronWidth = ((cd.nCells * (cd.ExtWd + cd.CellGap + 1)) / m_CSA)
+        m_ApronArea = apronWidth * cd.CSPIPApronLen
         ' This is the front width plus two side lengths, each with the wall width taken off.
         ' ApronLen 3.0 and ApronCOWd 0.3 add 2 * 2.7 = 5.4, giving 10.4.
-        m_Colen = AvgHalfCellArea + (2 * ((cd.ApronLen - cd.ApronCOWd) / m_CSA))
+        m_Colen = apronWidth + (2 * ((cd.ApronLen - cd.ApronCOWd) / m_CSA))
 
         ' Continuing the example, ApronCODth 0.6 gives 10.4 * 0.3 * 0.6 = 1.872.
         m_CutOffWalls = m_Colen * cd.ApronCOWd * cd.ApronCODth
         m_ApronConc = m_ApronArea * cd.ApronDth
-        m_ApronReo = m_ApronArea + (AvgHalfCellArea - (2 * cd.ApronMeshCov)) * (cd.ApronCODth - cd.ApronMeshCov)
+        m_ApronReo = m_ApronArea + (apronWidth - (2 * cd.ApronMeshCov)) * (cd.ApronCODth - cd.ApronMeshCov)
     End Sub
 
 #End Region

@@ -21,12 +21,12 @@ Partial Module ProcessVolumes
         Dim p00, p01, p02, p04, p05, p06, p06a, p07, p08, p09 As Point3
         Dim skewHead_pt As Point3
 
-        Dim z() As Double
-        Dim x() As Double
+        Dim xCoords() As Double
+        Dim yCoords() As Double
         Dim Area As Double
 
         Dim vR As Boolean
-        Dim Skew As Boolean
+        Dim onSegment As Boolean
 
         Dim ft_hd_offset As Double
         Dim ft_wall_Offset As Double
@@ -34,8 +34,8 @@ Partial Module ProcessVolumes
 
         '----------------------      Setup Area      ------------------------
 
-        ReDim Preserve z(0)
-        ReDim Preserve x(0)
+        ReDim Preserve xCoords(0)
+        ReDim Preserve yCoords(0)
         Area = 0.0#
 
         ' Both levels come from upstream headwall face point 3, so the footing is level even at
@@ -196,11 +196,11 @@ Partial Module ProcessVolumes
         Dim d_p As Point3 = LocatePoint(p07, ft_hd_offset, m_CulvertBearing)
         ' d_p lies ft_hd_offset from the downstream offset point along the culvert bearing. p06 is
         ' where the line through it meets the downstream headwall face between its points 3 and 4.
-        vR = LSLBTrueIntersect(m_HeadW2Face(3), m_HeadW2Face(4), d_p, m_SkewHeadBearing + PI - m_RotateBy, p06, Skew)
-        If Skew = False Then
+        vR = LSLBTrueIntersect(m_HeadW2Face(3), m_HeadW2Face(4), d_p, m_SkewHeadBearing + PI - m_RotateBy, p06, onSegment)
+        If onSegment = False Then
             vR = LBLBIntersect(p05, m_W2Bearing, d_p, m_SkewHeadBearing - m_RotateBy, p06)
         Else
-            ' When Skew comes back True, p05 is moved onto p06. The outline then keeps the same
+            ' When onSegment comes back True, p05 is moved onto p06. The outline then keeps the same
             ' point count in every case, and the S3 side face has zero length.
             p05 = p06
         End If
@@ -216,8 +216,8 @@ Partial Module ProcessVolumes
             ' p07 is reused here. Up to this point it held the downstream offset point that p01,
             ' p02 and d_p were built from. From here on it is the upstream corner of the outline,
             ' so any new use of the downstream point must come before this line.
-            vR = LSLBTrueIntersect(m_HeadW1Face(3), m_HeadW1Face(4), c_p, m_SkewHeadBearing - m_RotateBy, p07, Skew)
-            If Skew = False Then
+            vR = LSLBTrueIntersect(m_HeadW1Face(3), m_HeadW1Face(4), c_p, m_SkewHeadBearing - m_RotateBy, p07, onSegment)
+            If onSegment = False Then
                 vR = LBLBIntersect(p08, m_W1Bearing, c_p, m_SkewHeadBearing - m_RotateBy, p07)
             Else
                 ' p08 is moved onto p07 so the point count stays fixed, and the S4 side face then
@@ -229,8 +229,8 @@ Partial Module ProcessVolumes
             ' alignment bearing. The single-cell branch uses the culvert and skew head bearings
             ' instead.
             c_p = LocatePoint(skewHead_pt, ft_hd_offset, m_SquareBearing)
-            vR = LSLBTrueIntersect(m_HeadW1Face(3), m_HeadW1Face(4), c_p, m_AlignmentBearing - m_RotateBy, p07, Skew)
-            If Skew = False Then
+            vR = LSLBTrueIntersect(m_HeadW1Face(3), m_HeadW1Face(4), c_p, m_AlignmentBearing - m_RotateBy, p07, onSegment)
+            If onSegment = False Then
                 vR = LBLBIntersect(p08, m_W1Bearing, c_p, m_AlignmentBearing - m_RotateBy, p07)
             Else
                 ' As in the single-cell branch, p08 moves onto p07 to keep the point count fixed.
@@ -259,12 +259,12 @@ Partial Module ProcessVolumes
             .Item(i).Y = p00.Y
             .Item(i).Z = foot_top_Z
             'New point to array z(), x()
-            ReDim Preserve z(UBound(z) + 1)
-            ReDim Preserve x(UBound(x) + 1)
+            ReDim Preserve xCoords(UBound(xCoords) + 1)
+            ReDim Preserve yCoords(UBound(yCoords) + 1)
             ' z() receives X and x() receives Y, and Polygon_Area gets them in that order. Slot 0
             ' is left from the ReDim, and the points start at index 1, as .Item(i) does.
-            z(UBound(z)) = .Item(i).X
-            x(UBound(x)) = .Item(i).Y
+            xCoords(UBound(xCoords)) = .Item(i).X
+            yCoords(UBound(yCoords)) = .Item(i).Y
 
             If cd.nCells <> 1 And cd.Skewed Then
                 i = CType(i + 1, Short)
@@ -273,10 +273,10 @@ Partial Module ProcessVolumes
                 .Item(i).Y = p01.Y
                 .Item(i).Z = foot_top_Z
                 'New point to array z(), x()
-                ReDim Preserve z(UBound(z) + 1)
-                ReDim Preserve x(UBound(x) + 1)
-                z(UBound(z)) = .Item(i).X
-                x(UBound(x)) = .Item(i).Y
+                ReDim Preserve xCoords(UBound(xCoords) + 1)
+                ReDim Preserve yCoords(UBound(yCoords) + 1)
+                xCoords(UBound(xCoords)) = .Item(i).X
+                yCoords(UBound(yCoords)) = .Item(i).Y
             End If
 
 
@@ -286,10 +286,10 @@ Partial Module ProcessVolumes
             .Item(i).Y = p02.Y
             .Item(i).Z = foot_top_Z
             'New point to array z(), x()
-            ReDim Preserve z(UBound(z) + 1)
-            ReDim Preserve x(UBound(x) + 1)
-            z(UBound(z)) = .Item(i).X
-            x(UBound(x)) = .Item(i).Y
+            ReDim Preserve xCoords(UBound(xCoords) + 1)
+            ReDim Preserve yCoords(UBound(yCoords) + 1)
+            xCoords(UBound(xCoords)) = .Item(i).X
+            yCoords(UBound(yCoords)) = .Item(i).Y
 
 
             i = CType(i + 1, Short)
@@ -298,10 +298,10 @@ Partial Module ProcessVolumes
             .Item(i).Y = p04.Y
             .Item(i).Z = foot_top_Z
             'New point to array z(), x()
-            ReDim Preserve z(UBound(z) + 1)
-            ReDim Preserve x(UBound(x) + 1)
-            z(UBound(z)) = .Item(i).X
-            x(UBound(x)) = .Item(i).Y
+            ReDim Preserve xCoords(UBound(xCoords) + 1)
+            ReDim Preserve yCoords(UBound(yCoords) + 1)
+            xCoords(UBound(xCoords)) = .Item(i).X
+            yCoords(UBound(yCoords)) = .Item(i).Y
 
 
             i = CType(i + 1, Short)
@@ -310,10 +310,10 @@ Partial Module ProcessVolumes
             .Item(i).Y = p05.Y
             .Item(i).Z = foot_top_Z
             'New point to array z(), x()
-            ReDim Preserve z(UBound(z) + 1)
-            ReDim Preserve x(UBound(x) + 1)
-            z(UBound(z)) = .Item(i).X
-            x(UBound(x)) = .Item(i).Y
+            ReDim Preserve xCoords(UBound(xCoords) + 1)
+            ReDim Preserve yCoords(UBound(yCoords) + 1)
+            xCoords(UBound(xCoords)) = .Item(i).X
+            yCoords(UBound(yCoords)) = .Item(i).Y
 
 
             i = CType(i + 1, Short)
@@ -322,10 +322,10 @@ Partial Module ProcessVolumes
             .Item(i).Y = p06.Y
             .Item(i).Z = foot_top_Z
             'New point to array z(), x()
-            ReDim Preserve z(UBound(z) + 1)
-            ReDim Preserve x(UBound(x) + 1)
-            z(UBound(z)) = .Item(i).X
-            x(UBound(x)) = .Item(i).Y
+            ReDim Preserve xCoords(UBound(xCoords) + 1)
+            ReDim Preserve yCoords(UBound(yCoords) + 1)
+            xCoords(UBound(xCoords)) = .Item(i).X
+            yCoords(UBound(yCoords)) = .Item(i).Y
 
 
             If cd.nCells <> 1 And cd.Skewed Then
@@ -335,10 +335,10 @@ Partial Module ProcessVolumes
                 .Item(i).Y = p06a.Y
                 .Item(i).Z = foot_top_Z
                 'New point to array z(), x()
-                ReDim Preserve z(UBound(z) + 1)
-                ReDim Preserve x(UBound(x) + 1)
-                z(UBound(z)) = .Item(i).X
-                x(UBound(x)) = .Item(i).Y
+                ReDim Preserve xCoords(UBound(xCoords) + 1)
+                ReDim Preserve yCoords(UBound(yCoords) + 1)
+                xCoords(UBound(xCoords)) = .Item(i).X
+                yCoords(UBound(yCoords)) = .Item(i).Y
             End If
 
 
@@ -348,10 +348,10 @@ Partial Module ProcessVolumes
             .Item(i).Y = p07.Y
             .Item(i).Z = foot_top_Z
             'New point to array z(), x()
-            ReDim Preserve z(UBound(z) + 1)
-            ReDim Preserve x(UBound(x) + 1)
-            z(UBound(z)) = .Item(i).X
-            x(UBound(x)) = .Item(i).Y
+            ReDim Preserve xCoords(UBound(xCoords) + 1)
+            ReDim Preserve yCoords(UBound(yCoords) + 1)
+            xCoords(UBound(xCoords)) = .Item(i).X
+            yCoords(UBound(yCoords)) = .Item(i).Y
 
 
             i = CType(i + 1, Short)
@@ -360,10 +360,10 @@ Partial Module ProcessVolumes
             .Item(i).Y = p08.Y
             .Item(i).Z = foot_top_Z
             'New point to array z(), x()
-            ReDim Preserve z(UBound(z) + 1)
-            ReDim Preserve x(UBound(x) + 1)
-            z(UBound(z)) = .Item(i).X
-            x(UBound(x)) = .Item(i).Y
+            ReDim Preserve xCoords(UBound(xCoords) + 1)
+            ReDim Preserve yCoords(UBound(yCoords) + 1)
+            xCoords(UBound(xCoords)) = .Item(i).X
+            yCoords(UBound(yCoords)) = .Item(i).Y
 
 
             i = CType(i + 1, Short)
@@ -372,10 +372,10 @@ Partial Module ProcessVolumes
             .Item(i).Y = p09.Y
             .Item(i).Z = foot_top_Z
             'New point to array z(), x()
-            ReDim Preserve z(UBound(z) + 1)
-            ReDim Preserve x(UBound(x) + 1)
-            z(UBound(z)) = .Item(i).X
-            x(UBound(x)) = .Item(i).Y
+            ReDim Preserve xCoords(UBound(xCoords) + 1)
+            ReDim Preserve yCoords(UBound(yCoords) + 1)
+            xCoords(UBound(xCoords)) = .Item(i).X
+            yCoords(UBound(yCoords)) = .Item(i).Y
 
 
             'Duplicate for Bot Node
@@ -387,13 +387,13 @@ Partial Module ProcessVolumes
             .Item(i).Y = p00.Y
             .Item(i).Z = foot_top_Z
             'New point to array z(), x()
-            ReDim Preserve z(UBound(z) + 1)
-            ReDim Preserve x(UBound(x) + 1)
-            z(UBound(z)) = .Item(i).X
-            x(UBound(x)) = .Item(i).Y
+            ReDim Preserve xCoords(UBound(xCoords) + 1)
+            ReDim Preserve yCoords(UBound(yCoords) + 1)
+            xCoords(UBound(xCoords)) = .Item(i).X
+            yCoords(UBound(yCoords)) = .Item(i).Y
 
             ' Only X and Y enter the area, so this is plan area and Z plays no part.
-            Area = Polygon_Area(z, x)
+            Area = Polygon_Area(xCoords, yCoords)
 
             ' The footing is treated as a prism of constant depth, so volume is plan area times
             ' FootDth. For example, 12.5 square units at FootDth 0.4 gives 5.0. The value is
@@ -402,8 +402,8 @@ Partial Module ProcessVolumes
 
             ' The bottom face repeats the same plan outline, so the arrays are cleared rather than
             ' filled again.
-            ReDim z(0)
-            ReDim x(0)
+            ReDim xCoords(0)
+            ReDim yCoords(0)
 
 
 

@@ -23,7 +23,7 @@ Partial Module ProcessVolumes
 		Dim Apron_Y As Double 'front end of apron (+ve means left end moves out from left side)
 		Dim W1B_perp As Double 'culvert bearing of perpendicular to W1 Flowline
 		Dim i As Short
-		Dim pt As Double
+		Dim footBearing As Double
 		Dim p As Double
 		Dim bearing As Double
 		Dim Apron_Z As Double
@@ -52,12 +52,12 @@ Partial Module ProcessVolumes
 		' degrees, about 0.5236.
 		W1B_perp = m_AlignmentBearing + ((cd.SkewNo - 90) * PI / 180.0#)
 		bearing = m_AlignmentBearing + PI / 2
-		pt = m_AlignmentBearing + m_RotateBy
+		footBearing = m_AlignmentBearing + m_RotateBy
 		p = 0.0#
 
 		'SET APRON(5) - WINGWALL 1 APRON START AT SWING POINT
 		Apron_Z = m_pHead_S1(4).Z
-		swingpt = LocatePoint(m_pHead_S1(4), cd.FootOH, pt)
+		swingpt = LocatePoint(m_pHead_S1(4), cd.FootOH, footBearing)
 		FLeftFooting(5) = LocatePoint(swingpt, Apron_Y, bearing)
 		FLeftFooting(5).Z = Apron_Z
 
@@ -80,23 +80,23 @@ Partial Module ProcessVolumes
 		FLeftFooting(6).Z = Apron_Z
 
 		'Set APRON(3)
-		pt = m_AlignmentBearing + PI - m_RotateBy
+		footBearing = m_AlignmentBearing + PI - m_RotateBy
 		p = 0.0#
 		' With more than one cell, the W2 swing direction is turned by the skew.
 		If cd.nCells > 1 Then
-			pt = m_AlignmentBearing + PI - m_RotateBy
-			pt += (cd.SkewAngle * m_Dir)
+			footBearing = m_AlignmentBearing + PI - m_RotateBy
+			footBearing += (cd.SkewAngle * m_Dir)
 		End If
 
-		swingpt = LocatePoint(m_pHead_S2(4), cd.FootOH, pt)
+		swingpt = LocatePoint(m_pHead_S2(4), cd.FootOH, footBearing)
 		' With more than one cell, points 3 and 2 are offset along the culvert bearing instead of
 		' square to the alignment.
 		If cd.nCells = 1 Then
-			pt = bearing
+			footBearing = bearing
 		Else
-			pt = (m_CulvertBearing)
+			footBearing = (m_CulvertBearing)
 		End If
-		FLeftFooting(3) = LocatePoint(swingpt, Apron_Y, pt)
+		FLeftFooting(3) = LocatePoint(swingpt, Apron_Y, footBearing)
 		FLeftFooting(3).Z = Apron_Z
 		m_W2_apron = FLeftFooting(3)
 
@@ -110,7 +110,7 @@ Partial Module ProcessVolumes
 			m_ExcavCul_Right(6).Z = m_pHead_S2(3).Z - (cd.DeckThick + cd.BedThick)
 		End If
 
-		FLeftFooting(2) = LocatePoint(FLeftFooting(3), Apron_X, pt)
+		FLeftFooting(2) = LocatePoint(FLeftFooting(3), Apron_X, footBearing)
 		FLeftFooting(2).Z = Apron_Z
 
 		If cd.nCells > 1 And cd.Skewed Then
@@ -343,16 +343,16 @@ Partial Module ProcessVolumes
 	''' </summary>
 	Private Sub Get_Headwall_Coords_LargeCulverts()
 		Dim TopWall As Double
-		Dim pipeface As Double
+		Dim topHtW1 As Double
 		Dim BackTopWall As Double
-		Dim ctface As Double
-		Dim backface As Double
-		Dim backface2 As Double
-		Dim GeoBCt As Double
-		Dim GeoBack As Double
-		Dim GeoBack2 As Double
-		Dim BackCTB As Double
-		Dim FaceRight As Double
+		Dim botHt As Double
+		Dim botHtW1 As Double
+		Dim botHtW2 As Double
+		Dim f1HeightFront As Double
+		Dim f1HeightBack As Double
+		Dim f2HeightFront As Double
+		Dim f2HeightBack As Double
+		Dim openingVol As Double
 		Dim StartPosn As Short
 		Dim LastPosn As Short
 		Dim PosnInc As Short
@@ -365,18 +365,18 @@ Partial Module ProcessVolumes
 		Dim TopOfWall As Point3
 		Dim BotOfWall As Point3
 
-		Dim TopArray() As Double
-		Dim FrontArray() As Double
+		Dim xCoords() As Double
+		Dim yCoords() As Double
 
 		ModelFace = Nothing
 
 		' Point 2 for all headwall models
 		TopWall = m_HeadW1Face(2).Z
-		pipeface = m_HeadW1Face(2).Z
+		topHtW1 = m_HeadW1Face(2).Z
 		BackTopWall = m_HeadW2Face(2).Z
-		ctface = m_HeadW1Face(3).Z
-		backface = m_HeadW1Face(3).Z
-		backface2 = m_HeadW2Face(3).Z
+		botHt = m_HeadW1Face(3).Z
+		botHtW1 = m_HeadW1Face(3).Z
+		botHtW2 = m_HeadW2Face(3).Z
 
 		HW_TopHt = cd.HeadHt
 		' Slabs raise the top by their thickness plus 0.01. Example: HeadHt 1.2 and SlabThick 0.2
@@ -418,45 +418,45 @@ Partial Module ProcessVolumes
 
 		If cd.CulvertType = "RCP" Or cd.CulvertType = "CSPl.P" Then
 			Call Get_Headwall_Coords_LargeSkewedMulti_RCP_BackPoints(Side)
-			Call Get_Headwall_Coords_LargePipeFrontHoles(GeoBCt, GeoBack, GeoBack2, BackCTB)
+			Call Get_Headwall_Coords_LargePipeFrontHoles(f1HeightFront, f1HeightBack, f2HeightFront, f2HeightBack)
 
 			If cd.Skewed = False Then
-				Call Get_Headwall_Coords_LargeSquare(TopWall, ctface, Side, HW_TopHt, ModelFace)
+				Call Get_Headwall_Coords_LargeSquare(TopWall, botHt, Side, HW_TopHt, ModelFace)
 				' Opening volume is π r² times wall width for each cell, where r = ExtWd / 2.
 				' Example: ExtWd 1.2, HeadWd 0.3 and two cells give 2 × π × 0.36 × 0.3 ≈ 0.679.
-				FaceRight = PI * ((cd.ExtWd / 2) ^ 2) * cd.nCells * cd.HeadWd
+				openingVol = PI * ((cd.ExtWd / 2) ^ 2) * cd.nCells * cd.HeadWd
 			Else
 				If cd.nCells = 1 Then
-					Call Get_Headwall_Coords_LargeSkewedSingle(TopWall, ctface, Side, ModelFace)
-					FaceRight = PI * ((cd.ExtWd / 2) ^ 2) * cd.HeadWd
+					Call Get_Headwall_Coords_LargeSkewedSingle(TopWall, botHt, Side, ModelFace)
+					openingVol = PI * ((cd.ExtWd / 2) ^ 2) * cd.HeadWd
 				Else
-					Call Get_Headwall_Coords_LargeSkewedMulti_RCP(pipeface, BackTopWall, backface, backface2, Side, HW_TopHt, GeoBCt, GeoBack, GeoBack2, BackCTB, ModelFace)
-					FaceRight = PI * ((cd.ExtWd / 2) ^ 2) * cd.HeadWd
+					Call Get_Headwall_Coords_LargeSkewedMulti_RCP(topHtW1, BackTopWall, botHtW1, botHtW2, Side, HW_TopHt, f1HeightFront, f1HeightBack, f2HeightFront, f2HeightBack, ModelFace)
+					openingVol = PI * ((cd.ExtWd / 2) ^ 2) * cd.HeadWd
 					' Cells after the first are divided by m_CSA; the first cell is not.
-					FaceRight += PI * ((cd.ExtWd / 2) ^ 2) / m_CSA * (cd.nCells - 1) * cd.HeadWd
+					openingVol += PI * ((cd.ExtWd / 2) ^ 2) / m_CSA * (cd.nCells - 1) * cd.HeadWd
 				End If
 			End If
 
-			ReDim Preserve TopArray(0)
-			ReDim Preserve FrontArray(0)
+			ReDim Preserve xCoords(0)
+			ReDim Preserve yCoords(0)
 
 			For n = 1 To ModelFace.NoofModelPoints
-				ReDim Preserve TopArray(UBound(TopArray) + 1)
-				ReDim Preserve FrontArray(UBound(FrontArray) + 1)
+				ReDim Preserve xCoords(UBound(xCoords) + 1)
+				ReDim Preserve yCoords(UBound(yCoords) + 1)
 
-				TopArray(UBound(TopArray)) = ModelFace(n).X
-				FrontArray(UBound(FrontArray)) = ModelFace(n).Y
+				xCoords(UBound(xCoords)) = ModelFace(n).X
+				yCoords(UBound(yCoords)) = ModelFace(n).Y
 			Next n
 			' ModelFace is the TOP outline handed back by the routine above, so its plan area
 			' times the height from invert gives the gross volume. It starts as Nothing and must
 			' be set by every branch. The pipe openings through the wall are then taken off.
-			m_HeadVol_UnReinforced = Polygon_Area(TopArray, FrontArray) * m_HeadHtFromInvert
-			m_HeadVol_UnReinforced -= FaceRight
-			ReDim Preserve TopArray(0)
-			ReDim Preserve FrontArray(0)
+			m_HeadVol_UnReinforced = Polygon_Area(xCoords, yCoords) * m_HeadHtFromInvert
+			m_HeadVol_UnReinforced -= openingVol
+			ReDim Preserve xCoords(0)
+			ReDim Preserve yCoords(0)
 		ElseIf cd.CulvertType = "RCBC" Then
 			If cd.Skewed = False Then
-				Call Get_Headwall_Coords_LargeSquare(TopWall, ctface, Side, HW_TopHt, ModelFace)
+				Call Get_Headwall_Coords_LargeSquare(TopWall, botHt, Side, HW_TopHt, ModelFace)
 				TopOfWall = LocatePoint(m_HeadW1Face(2), Side, m_SquareBearing)
 				BotOfWall = LocatePoint(m_HeadW2Face(2), Side, m_SquareBearing)
 
@@ -465,11 +465,11 @@ Partial Module ProcessVolumes
 				End If
 			Else
 				If cd.nCells = 1 Then
-					Call Get_Headwall_Coords_LargeSkewedSingle(TopWall, ctface, Side, ModelFace)
+					Call Get_Headwall_Coords_LargeSkewedSingle(TopWall, botHt, Side, ModelFace)
 					TopOfWall = LocatePoint(m_HeadW1Face(2), Side, m_CulvertBearing)
 					BotOfWall = LocatePoint(m_HeadW2Face(2), Side, m_CulvertBearing)
 				Else
-					Call Get_Headwall_Coords_LargeSkewedMulti(pipeface, BackTopWall, backface, backface2, Side, HW_TopHt, ModelFace)
+					Call Get_Headwall_Coords_LargeSkewedMulti(topHtW1, BackTopWall, botHtW1, botHtW2, Side, HW_TopHt, ModelFace)
 					' Here the leg-gap range is carried one step past LastPosn.
 					Call Get_Headwall_Coords_RCBCLegGaps(StartPosn, LastPosn + PosnInc, PosnInc)
 					' The top edge offset is divided by m_CSA; the bottom edge offset is not.
@@ -505,11 +505,11 @@ Partial Module ProcessVolumes
 		Dim OutSwingEnd_S1 As Point3
 		Dim Temp As Point3
 		Dim WngDec_S1 As Double
-		Dim Label_tf As Boolean
-		Dim Label_tf2 As Boolean
+		Dim trueIntersectW1 As Boolean
+		Dim trueIntersectW2 As Boolean
 		Dim ModelFace As ModelFaceClass
-		Dim WingwallFourPipe As Double
-		Dim HW_PerpSouth As Double
+		Dim wingRun As Double
+		Dim w1EdgeBearing As Double
 
 
 		HW_perp = LocatePoint(m_HeadW1Face(3), HeadWidth, m_SquareBearing)
@@ -523,22 +523,22 @@ Partial Module ProcessVolumes
 		OutSwingEnd_S1 = LocatePoint(HW_perp, SideCap, m_SquareBearing)
 
 		' Only the angle from this call is kept; the distance is overwritten straight after.
-		Call CalcDistAndAngle(m_HeadW1Face(2), m_HeadW1Face(1), WingwallFourPipe, HW_PerpSouth)
+		Call CalcDistAndAngle(m_HeadW1Face(2), m_HeadW1Face(1), wingRun, w1EdgeBearing)
 		If cd.WingwallType = 4 Then
-			WingwallFourPipe = 0.4
+			wingRun = 0.4
 		Else
 			' The wingwall run is 0.4 plus height over wing slope. Example: HeadHeight 1.5 and
 			' WingSlope 1.5 give 1.4.
-			WingwallFourPipe = 0.4 + (HeadHeight / cd.WingSlope)
+			wingRun = 0.4 + (HeadHeight / cd.WingSlope)
 		End If
-		Temp = LocatePoint(m_HeadW1Face(1), WingwallFourPipe, HW_PerpSouth)
+		Temp = LocatePoint(m_HeadW1Face(1), wingRun, w1EdgeBearing)
 
 		rc = LSLBIntersect(Temp, m_Construct(1), OutSwingEnd_S1, m_AlignmentBearing, m_Construct(2))
 		m_Construct(2).Z = 0.0#
 
 		'***************************************
-		Extra_B2 = LSLBTrueIntersect(m_HeadW1Face(2), m_HeadW1Face(1), HW_perp, m_AlignmentBearing + m_RotateBy, m_BackHeadwallW1, Label_tf)
-		If Label_tf = True Then
+		Extra_B2 = LSLBTrueIntersect(m_HeadW1Face(2), m_HeadW1Face(1), HW_perp, m_AlignmentBearing + m_RotateBy, m_BackHeadwallW1, trueIntersectW1)
+		If trueIntersectW1 = True Then
 			'b2 is parallel to or behind B3 (outside the excavation)
 		Else
 			Extra_B2 = LBLBIntersect(m_HeadW1Face(1), m_W1Bearing, HW_perp, m_AlignmentBearing, m_BackHeadwallW1)
@@ -551,7 +551,7 @@ Partial Module ProcessVolumes
 		ModelFace = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
 		With ModelFace
 			.ModelLabel = "Head_" & m_Side & "S1"
-			If Label_tf = True Then
+			If trueIntersectW1 = True Then
 				m_BackHeadwallW1.Z = TopHt
 				NewModelPoint(ModelFace, m_BackHeadwallW1)
 			Else
@@ -561,7 +561,7 @@ Partial Module ProcessVolumes
 			NewModelPoint(ModelFace, m_HeadW1Face(2))
 			NewModelPoint(ModelFace, m_HeadW1Face(3))
 
-			If Label_tf = True Then
+			If trueIntersectW1 = True Then
 				Temp = m_BackHeadwallW1
 			Else
 				Temp = m_HeadW1Face(1)
@@ -569,7 +569,7 @@ Partial Module ProcessVolumes
 			Temp.Z = BotHt
 
 			NewModelPoint(ModelFace, Temp)
-			If Label_tf = True Then
+			If trueIntersectW1 = True Then
 				m_BackHeadwallW1.Z = TopHt
 				NewModelPoint(ModelFace, m_BackHeadwallW1)
 			Else
@@ -581,7 +581,7 @@ Partial Module ProcessVolumes
 			End If
 		End With
 
-		If Label_tf = True Then
+		If trueIntersectW1 = True Then
 			'B-value is 0 and W1 = W3
 		Else
 			'S2W1 (if B5 needs to be placed)
@@ -607,23 +607,23 @@ Partial Module ProcessVolumes
 		HW_perp = LocatePoint(m_HeadW2Face(3), HeadWidth, m_SquareBearing)
 		OutSwingEnd_S1 = LocatePoint(HW_perp, SideCap, m_SquareBearing)
 
-		Dim WingwallFiveDec As Double
+		Dim w2EdgeBearing As Double
 
-		Call CalcDistAndAngle(m_HeadW2Face(2), m_HeadW2Face(1), WingwallFourPipe, WingwallFiveDec)
+		Call CalcDistAndAngle(m_HeadW2Face(2), m_HeadW2Face(1), wingRun, w2EdgeBearing)
 		If cd.WingwallType = 4 Then
-			WingwallFourPipe = 0.4
+			wingRun = 0.4
 		Else
-			WingwallFourPipe = 0.4 + (HeadHeight / cd.WingSlope)
+			wingRun = 0.4 + (HeadHeight / cd.WingSlope)
 		End If
-		Temp = LocatePoint(m_HeadW2Face(1), WingwallFourPipe, WingwallFiveDec)
+		Temp = LocatePoint(m_HeadW2Face(1), wingRun, w2EdgeBearing)
 		rc = LSLBIntersect(Temp, m_Construct(5), OutSwingEnd_S1, m_AlignmentBearing, m_Construct(3))
 		m_Construct(3).Z = 0.0#
 		m_Construct(4) = m_Construct(5)
 
 		'******JUST NEED BACK_PT CROSSING REGARDLESS OF BACKCORNER OR REGULAR CORNER
 		' AND WILL BECOME UPPER BACK POINT OF HEADWALL2W4 (B2-W2)
-		Extra_B5 = LSLBTrueIntersect(m_HeadW2Face(2), m_HeadW2Face(1), HW_perp, m_AlignmentBearing + PI - m_RotateBy, m_BackHeadwallW2, Label_tf2)
-		If Label_tf2 = True Then
+		Extra_B5 = LSLBTrueIntersect(m_HeadW2Face(2), m_HeadW2Face(1), HW_perp, m_AlignmentBearing + PI - m_RotateBy, m_BackHeadwallW2, trueIntersectW2)
+		If trueIntersectW2 = True Then
 			'if wingwall is more perpendicular to head than W2
 			'Grab B5 for location point of S4 headwall
 
@@ -661,7 +661,7 @@ Partial Module ProcessVolumes
 			End If
 		End With
 
-		If Label_tf2 = True Then
+		If trueIntersectW2 = True Then
 			'if wingwall is more perpendicular to head than W2
 			'Grab B5 for location point of S4 headwall
 			'Does not apply to parallel, b/c impossible for side S3 to be plotted
@@ -697,8 +697,8 @@ Partial Module ProcessVolumes
 		ModelFace = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
 		With ModelFace
 			.ModelLabel = "Head_" & m_Side & "S4"
-			If Label_tf2 = True Then
-				' When Label_tf2 is False, Temp still holds the m_HeadW2Face(1) point from the S3
+			If trueIntersectW2 = True Then
+				' When trueIntersectW2 is False, Temp still holds the m_HeadW2Face(1) point from the S3
 				' face above. That face must stay before this one, or S4 starts from a stale
 				' point.
 				Temp = m_BackHeadwallW2
@@ -712,7 +712,7 @@ Partial Module ProcessVolumes
 			Temp.Z = TopHt
 			NewModelPoint(ModelFace, Temp)
 
-			If Label_tf2 = True Then
+			If trueIntersectW2 = True Then
 				m_BackHeadwallW2.Z = TopHt
 				NewModelPoint(ModelFace, m_BackHeadwallW2)
 			Else
@@ -759,13 +759,13 @@ Partial Module ProcessVolumes
 
 			'p27 and 28 extensions ( not currently created )
 			If cd.WingwallType = 4 Then
-				WingwallFourPipe = 0
+				wingRun = 0
 			Else
 				' Type 4 wingwalls get no run here.
-				WingwallFourPipe = ((HeadHeight + WngDec_S1) / cd.WingSlope)
+				wingRun = ((HeadHeight + WngDec_S1) / cd.WingSlope)
 			End If
 
-			m_IO(3) = LocatePoint(m_HeadW1Face(1), WingwallFourPipe, HW_PerpSouth)
+			m_IO(3) = LocatePoint(m_HeadW1Face(1), wingRun, w1EdgeBearing)
 			' These wingwall toe levels use cd.HeadHt rather than HeadHeight, so the slab
 			' allowance is not taken off here. m_IO(6) repeats m_IO(5).
 			m_IO(3).Z = TopHt - cd.HeadHt - WngDec_S1
@@ -774,7 +774,7 @@ Partial Module ProcessVolumes
 
 			' Face point 1 is included only when the back point came from the bearing-line
 			' fallback. This matches the S2 and S3 faces built above.
-			If Label_tf = False Then
+			If trueIntersectW1 = False Then
 				NewModelPoint(ct, m_HeadW1Face(1))
 			End If
 
@@ -795,10 +795,10 @@ Partial Module ProcessVolumes
 			m_IO(7).Z = TopHt - cd.HeadHt - WngDec_S1
 			m_IO(8) = m_HeadW2Face(1)
 			m_IO(8).Z = TopHt - cd.HeadHt - WngDec_S1
-			m_IO(9) = LocatePoint(m_HeadW2Face(1), WingwallFourPipe, WingwallFiveDec)
+			m_IO(9) = LocatePoint(m_HeadW2Face(1), wingRun, w2EdgeBearing)
 			m_IO(9).Z = TopHt - cd.HeadHt - WngDec_S1
 
-			If Label_tf2 = False Then
+			If trueIntersectW2 = False Then
 				Temp = m_HeadW2Face(1)
 				Temp.Z = TopHt
 				NewModelPoint(ct, Temp)

@@ -114,24 +114,24 @@ Partial Module ProcessVolumes
         'that will be spread over the cross-section of culvert in the roadway.
         'Input parameters
         Dim ApronThickAdj As Double
-        Dim Pipe_Area_Ratio As Double
+        Dim apronWidth As Double
         Dim Under_Pipes_Headwall_Length As Double
         Dim Edge_Size As Double
         Dim R As Double
-        Dim SV_Mat_Avail As Double
+        Dim skewEdgeLen As Double
         Dim CS As CulvertScheduleClass : CS = m_CulvertObj.CulvertSchedule
         If cd.ApronDth <= 0 Then ApronThickAdj = 0.15
         ' For 2 cells with ExtWd 0.9 and CellGap 0.3, the numerator is 2 × 2.2 = 4.4; with m_CSA
         ' 8.8 the ratio is 0.5. A zero m_CSA gives Infinity or NaN here rather than an exception.
-        Pipe_Area_Ratio = (cd.nCells * (cd.ExtWd + cd.CellGap + 1)) / m_CSA
+        apronWidth = (cd.nCells * (cd.ExtWd + cd.CellGap + 1)) / m_CSA
         ' A zero m_BatterSlope makes Edge_Size infinite, and that carries into R.
         Edge_Size = (cd.ExtWd / m_BatterSlope)
-        SV_Mat_Avail = Edge_Size / m_CSA
-        R = Math.Sqrt(cd.ExtWd ^ 2 + (SV_Mat_Avail) ^ 2)
+        skewEdgeLen = Edge_Size / m_CSA
+        R = Math.Sqrt(cd.ExtWd ^ 2 + (skewEdgeLen) ^ 2)
         'Pipe head distance belongs to the culvert cell section, not the berm section
         Under_Pipes_Headwall_Length = cd.CSPIPHeadDist + R
         ' This subtracts one ellipse per cell, with half-axes R/2 and ExtWd/2.
-        CS.CSPIPEndReo = (((Pipe_Area_Ratio * Under_Pipes_Headwall_Length) - (cd.nCells * (Math.PI * (R / 2) * (cd.ExtWd / 2)))))
+        CS.CSPIPEndReo = (((apronWidth * Under_Pipes_Headwall_Length) - (cd.nCells * (Math.PI * (R / 2) * (cd.ExtWd / 2)))))
         ' ApronThickAdj is 0.15 only when ApronDth is zero or negative, and 0 otherwise, in which
         ' case the first term drops out. The second term covers two cutoff walls of depth × length
         ' × width.

@@ -898,7 +898,7 @@ Partial Module ProcessVolumes
 
         Dim tmpTrueIntersect As Boolean
 
-        Dim tmp85, tmp80, tmp83, tmp82 As Double
+        Dim w2Dist, w2Bearing, chosenBearing, limitBearing As Double
 
         'THIS IS THE BIT THAT MATTERS
         If cd.SkewNo + 0.0005 >= 75 And cd.SkewNo - 0.0005 <= 105 Then
@@ -917,34 +917,34 @@ Partial Module ProcessVolumes
             '   this locates the skew intersect for projection line but
             '   we are interested in the sw corner of the object only
             tmpTrueIntersect = LBLBIntersect(m_Construct(2), m_AlignmentBearing, m_HeadW2Face(2), m_CulvertBearing, m_Construct(3))
-            CalcDistAndAngle(tmpW2Construct, m_Construct(5), tmp85, tmp80)
+            CalcDistAndAngle(tmpW2Construct, m_Construct(5), w2Dist, w2Bearing)
             ' This is the limit bearing: the alignment bearing reversed by π, less m_RotateBy,
             ' then turned 85 degrees to the side given by m_Dir. For example, with m_Dir = 1,
             ' alignment 0.5 and m_RotateBy 0.1 give 0.5 + 3.1416 - 0.1 + 1.4835 = 5.0251 rad.
-            tmp82 = m_AlignmentBearing + Math.PI - m_RotateBy + 85 * (Math.PI / 180) * m_Dir
+            limitBearing = m_AlignmentBearing + Math.PI - m_RotateBy + 85 * (Math.PI / 180) * m_Dir
             ' Only one 2π is added, so the sum must not be below -2π.
-            If tmp82 < 0 Then tmp82 = tmp82 + Math.PI * 2
+            If limitBearing < 0 Then limitBearing = limitBearing + Math.PI * 2
             ' When one bearing lies in the first quadrant and the other in the fourth, 2π is added
-            ' to the smaller so the comparison below goes the short way round. For example, tmp82
-            ' = 10° and tmp80 = 350° become 370° and 350°, and with m_Dir = 1 the 350° bearing is
+            ' to the smaller so the comparison below goes the short way round. For example, limitBearing
+            ' = 10° and w2Bearing = 350° become 370° and 350°, and with m_Dir = 1 the 350° bearing is
             ' kept.
-            If tmp82 < Math.PI / 2 And tmp80 > Math.PI / 2 * 3 Then
-                tmp82 = tmp82 + 2 * Math.PI
-            ElseIf tmp80 < Math.PI / 2 And tmp82 > Math.PI / 2 * 3 Then
-                tmp80 = tmp80 + 2 * Math.PI
+            If limitBearing < Math.PI / 2 And w2Bearing > Math.PI / 2 * 3 Then
+                limitBearing = limitBearing + 2 * Math.PI
+            ElseIf w2Bearing < Math.PI / 2 And limitBearing > Math.PI / 2 * 3 Then
+                w2Bearing = w2Bearing + 2 * Math.PI
             End If
-            Trace.WriteLine("tmp85 after manipulation=" & tmp82 * 180 / Math.PI)
+            Trace.WriteLine("tmp85 after manipulation=" & limitBearing * 180 / Math.PI)
             If m_Dir = 1 Then
                 ' m_Dir = 1 keeps the smaller of the W2 construct bearing and the limit, and m_Dir
                 ' = -1 keeps the larger. Either way, the line from m_Construct(3) turns no further
                 ' than the limit.
-                tmp83 = IIf(tmp80 < tmp82, tmp80, tmp82)  'default
+                chosenBearing = IIf(w2Bearing < limitBearing, w2Bearing, limitBearing)  'default
             Else
-                tmp83 = IIf(tmp80 > tmp82, tmp80, tmp82)
+                chosenBearing = IIf(w2Bearing > limitBearing, w2Bearing, limitBearing)
             End If
 
-            Trace.WriteLine("tmpcbearing=" & tmp83 * 180 / Math.PI)
-            tmpTrueIntersect = LBLBIntersect(m_Construct(3), tmp83, m_Construct(1), m_AlignmentBearing, m_Construct(5))
+            Trace.WriteLine("tmpcbearing=" & chosenBearing * 180 / Math.PI)
+            tmpTrueIntersect = LBLBIntersect(m_Construct(3), chosenBearing, m_Construct(1), m_AlignmentBearing, m_Construct(5))
             m_Construct(5).Z = 0
             ' In this branch points 4 and 5 coincide; only the near-square branch gives them
             ' separate positions.

@@ -13,14 +13,14 @@ Partial Module ProcessVolumes
 	Private Sub Get_Headwall_Coords_LargeSkewedSingle(ByRef TopHt As Double, ByRef BotHt As Double, ByRef HeadWidth As Double, ByRef ct As ModelFaceClass)
 		Dim tmpdropW1 As Point3
 		Dim tmpdropW2 As Point3
-		Dim skew As Boolean, ptch As Boolean
+		Dim w2OnSegment As Boolean, w1OnSegment As Boolean
 		Dim W2blnConstructOverlaps As Boolean
 		Dim W1TempPt As Point3
 		Dim ConstructWwidth1 As Point3
 		Dim Constructw2 As Point3
 		Dim CurveBearing As Double
 		Dim ConstructBearing As Double
-		Dim tmphbearing As Point3
+		Dim w1BackPt As Point3
 		Dim mf As ModelFaceClass
 		ConstructWwidth1 = LocatePoint(m_HeadW1Face(3), HeadWidth, m_CulvertBearing)
 		Dim extwid As Double = 0.4
@@ -47,10 +47,10 @@ Partial Module ProcessVolumes
 
 		blnIntersect1 = LSLBIntersect(ptTemp, m_Construct(1), W1TempPt, m_SkewHeadBearing, m_Construct(2))
 		m_Construct(2).Z = 0
-		skew = LSLBTrueIntersect(m_HeadW1Face(2), m_HeadW1Face(1), ConstructWwidth1, m_SkewHeadBearing + m_RotateBy, m_BackHeadwallW1, ptch)
-		' When ptch is set, the segment intersection result is kept. Otherwise the back point
+		w2OnSegment = LSLBTrueIntersect(m_HeadW1Face(2), m_HeadW1Face(1), ConstructWwidth1, m_SkewHeadBearing + m_RotateBy, m_BackHeadwallW1, w1OnSegment)
+		' When w1OnSegment is set, the segment intersection result is kept. Otherwise the back point
 		' comes from the wing bearing line.
-		If ptch = True Then
+		If w1OnSegment = True Then
 			'**  do nothing
 		Else
 			blnIntersect1 = LBLBIntersect(m_HeadW1Face(1), m_W1Bearing, ConstructWwidth1, m_SkewHeadBearing, m_BackHeadwallW1)
@@ -58,7 +58,7 @@ Partial Module ProcessVolumes
 		m_CulvertObj.AddModelFace()
 		mf = m_CulvertObj.ModelFace(m_CulvertObj.NoOfModelFaces)
 		mf.ModelLabel = "Head_" & m_Side & "S1"
-		If ptch = True Then
+		If w1OnSegment = True Then
 			m_BackHeadwallW1.Z = TopHt : NewModelPoint(mf, m_BackHeadwallW1)
 
 		Else
@@ -66,23 +66,23 @@ Partial Module ProcessVolumes
 		End If
 		NewModelPoint(mf, m_HeadW1Face(2))
 		NewModelPoint(mf, m_HeadW1Face(3))
-		If ptch = True Then
-			tmphbearing = m_BackHeadwallW1
-		Else : tmphbearing = m_HeadW1Face(1)
+		If w1OnSegment = True Then
+			w1BackPt = m_BackHeadwallW1
+		Else : w1BackPt = m_HeadW1Face(1)
 		End If
 
-		tmphbearing.Z = BotHt : NewModelPoint(mf, tmphbearing)
-		tmphbearing.Z = TopHt : NewModelPoint(mf, m_HeadW1Face(1))
+		w1BackPt.Z = BotHt : NewModelPoint(mf, w1BackPt)
+		w1BackPt.Z = TopHt : NewModelPoint(mf, m_HeadW1Face(1))
 		' Faces are reversed for m_Dir -1 so point order stays the same for both directions.
 		If m_Dir = -1 Then Reverse_Points(mf)
 		' Face S2 is only needed when the back point is not on the wing face segment.
-		If ptch = True Then
+		If w1OnSegment = True Then
 		Else
 			m_CulvertObj.AddModelFace()
 			mf = m_CulvertObj.ModelFace(m_CulvertObj.NoOfModelFaces)
 			mf.ModelLabel = "Head_" & m_Side & "S2"
 			NewModelPoint(mf, m_HeadW1Face(1))
-			tmphbearing.Z = BotHt : NewModelPoint(mf, tmphbearing)
+			w1BackPt.Z = BotHt : NewModelPoint(mf, w1BackPt)
 			m_BackHeadwallW1.Z = BotHt : NewModelPoint(mf, m_BackHeadwallW1)
 			m_BackHeadwallW1.Z = TopHt : NewModelPoint(mf, m_BackHeadwallW1)
 			NewModelPoint(mf, m_HeadW1Face(1))
@@ -141,8 +141,8 @@ Partial Module ProcessVolumes
 			m_Construct(4) = m_Construct(5)
 		End If
 
-		W2blnConstructOverlaps = LSLBTrueIntersect(m_HeadW2Face(2), m_HeadW2Face(1), ConstructWwidth1, m_SkewHeadBearing + PI - m_RotateBy, m_BackHeadwallW2, skew)
-		If skew = True Then
+		W2blnConstructOverlaps = LSLBTrueIntersect(m_HeadW2Face(2), m_HeadW2Face(1), ConstructWwidth1, m_SkewHeadBearing + PI - m_RotateBy, m_BackHeadwallW2, w2OnSegment)
+		If w2OnSegment = True Then
 
 		Else
 			W2blnConstructOverlaps = LBLBIntersect(m_HeadW2Face(1), m_W2Bearing, ConstructWwidth1, m_SkewHeadBearing, m_BackHeadwallW2)
@@ -163,7 +163,7 @@ Partial Module ProcessVolumes
 
 
 		'*** S3f3
-		If skew = True Then
+		If w2OnSegment = True Then
 
 		Else
 			m_CulvertObj.AddModelFace()
@@ -184,7 +184,7 @@ Partial Module ProcessVolumes
 		mf = m_CulvertObj.ModelFace(m_CulvertObj.NoOfModelFaces)
 		mf.ModelLabel = "Head_" & m_Side & "S4"
 
-		If skew = True Then
+		If w2OnSegment = True Then
 			tmpdropW2 = m_BackHeadwallW2
 		Else : tmpdropW2 = m_HeadW2Face(1)
 		End If
@@ -192,7 +192,7 @@ Partial Module ProcessVolumes
 		tmpdropW2.Z = BotHt : NewModelPoint(mf, tmpdropW2)
 		tmpdropW2 = m_HeadW2Face(3) : NewModelPoint(mf, tmpdropW2)
 		tmpdropW2.Z = TopHt : NewModelPoint(mf, tmpdropW2)
-		If skew = True Then
+		If w2OnSegment = True Then
 			m_BackHeadwallW2.Z = TopHt : NewModelPoint(mf, m_BackHeadwallW2)
 		Else : NewModelPoint(mf, m_HeadW2Face(1))
 		End If
@@ -216,7 +216,7 @@ Partial Module ProcessVolumes
 		ct = m_CulvertObj.ModelFace(m_CulvertObj.NoOfModelFaces)
 		ct.ModelLabel = "Head_" & m_Side & "TOP"
 		NewModelPoint(ct, m_HeadW1Face(2))
-		If ptch = False Then NewModelPoint(ct, m_HeadW1Face(1))
+		If w1OnSegment = False Then NewModelPoint(ct, m_HeadW1Face(1))
 
 		' The reference points use the wing offset without the 0.4.
 		If (cd.WingwallType = WingwallTypes.PerpendicularFlared) Then
@@ -247,7 +247,7 @@ Partial Module ProcessVolumes
 		NewModelPoint(ct, tmpdropW2)
 		m_IO(6) = m_BackHeadwallW2
 		m_IO(6).Z = TopHt - cd.HeadHt - Drop
-		If skew = False Then
+		If w2OnSegment = False Then
 			tmpdropW2 = m_HeadW2Face(1)
 			tmpdropW2.Z = TopHt
 			NewModelPoint(ct, tmpdropW2)

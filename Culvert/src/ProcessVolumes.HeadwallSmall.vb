@@ -275,7 +275,7 @@ Partial Module ProcessVolumes
         Dim lColumnX As Double
         Dim lColumnY As Double
         Dim tmpBrg, tmpBrg2 As Double
-        Dim tmpDist As Double
+        Dim tmpBearing As Double
         Dim nColHt As Double
         Dim D2 As Double 'The distance from the invert under the headwall to the center of the second cell
         Dim nFaces As Double
@@ -316,14 +316,14 @@ Partial Module ProcessVolumes
         tmpBrg = m_AlignmentBearing + (cd.SkewNo - 90.0#) * Math.PI / 180.0#
         tmpBrg2 = m_AlignmentBearing + Math.PI / 2.0#
         '== Set location for Column
-        tmpDist = m_AlignmentBearing + m_RotateBy
+        tmpBearing = m_AlignmentBearing + m_RotateBy
         lColumnY = 0.0
         '==
         '== Set the Invert Elevation
         '
         'Find the first inside corner for each headwall
         '
-        m_pHead_S1(3) = Geometry.Locate3DPoint(m_InvertUnderHead, m_Dist1, tmpDist, lColumnY)
+        m_pHead_S1(3) = Geometry.Locate3DPoint(m_InvertUnderHead, m_Dist1, tmpBearing, lColumnY)
         If Not cd.Skewed Then
             ' Example: ADim 2.0 and ExtWd 1.2 give D1 = 1.4.
             D1 = cd.ADim - cd.ExtWd / 2.0#
@@ -333,7 +333,7 @@ Partial Module ProcessVolumes
             Update_ModelValue(m_CulvertObj, "Headwall", m_Side, "FDim", cd.FDim)
         End If
         'Find the leading Inside corner of the 'T'
-        m_pHead_S1(4) = Geometry.Locate3DPoint(m_pHead_S1(3), D1, tmpDist, lColumnY)
+        m_pHead_S1(4) = Geometry.Locate3DPoint(m_pHead_S1(3), D1, tmpBearing, lColumnY)
         '=================================
         'Locate columns on top of headwall
         '
@@ -428,17 +428,17 @@ Partial Module ProcessVolumes
         dIOArea = ProcessBackfill.Polygon_Area(tmpX, tmpY)
         '
         'Calculate the position of the inside corner at the invert
-        tmpDist = m_AlignmentBearing + Math.PI - m_RotateBy
+        tmpBearing = m_AlignmentBearing + Math.PI - m_RotateBy
         lColumnY = 0.0#
-        pTemp1 = Geometry.Locate3DPoint(m_InvertUnderHead, m_Dist2_In, tmpDist, lColumnY)
+        pTemp1 = Geometry.Locate3DPoint(m_InvertUnderHead, m_Dist2_In, tmpBearing, lColumnY)
         'If More than 1 Cell and Skew Adjust the Bearing to the centers
         If cd.nCells > 1 Then
-            tmpDist = m_AlignmentBearing + Math.PI - m_RotateBy
+            tmpBearing = m_AlignmentBearing + Math.PI - m_RotateBy
             ' With several cells the bearing turns by the skew angle toward the cell centres, with
             ' the side given by m_Dir.
-            tmpDist = tmpDist + cd.SkewAngle * m_Dir
+            tmpBearing = tmpBearing + cd.SkewAngle * m_Dir
         End If
-        m_pHead_S2(3) = Geometry.Locate3DPoint(pTemp1, m_Dist2_End, tmpDist, lColumnY)
+        m_pHead_S2(3) = Geometry.Locate3DPoint(pTemp1, m_Dist2_End, tmpBearing, lColumnY)
         '' Set the distance for column 3
         '
         If cd.nCells = 1 And cd.Skewed Then
@@ -450,7 +450,7 @@ Partial Module ProcessVolumes
             If cd.Skewed Then Update_ModelValue(m_CulvertObj, "Headwall", m_Side, "ADim", cd.ADim)
         End If
 
-        m_pHead_S2(4) = Geometry.Locate3DPoint(m_pHead_S2(3), D1, tmpDist, lColumnY)
+        m_pHead_S2(4) = Geometry.Locate3DPoint(m_pHead_S2(3), D1, tmpBearing, lColumnY)
         '=================================
         'Locate columns on top of headwall
         '
@@ -478,17 +478,17 @@ Partial Module ProcessVolumes
         '
         If cd.Skewed And cd.nCells > 1 Then
             D1 = dC
-            tmpDist = m_CulvertBearing
+            tmpBearing = m_CulvertBearing
         Else
             D1 = (dC) / m_CSA
-            tmpDist = tmpBrg2
+            tmpBearing = tmpBrg2
         End If
 
-        m_pHead_S2Back(1) = Geometry.LocatePoint(m_pHead_S2(1), dC, tmpDist)
+        m_pHead_S2Back(1) = Geometry.LocatePoint(m_pHead_S2(1), dC, tmpBearing)
         m_pHead_S2Back(1).Z = m_pHead_S2(1).Z
 
         'find the location for the construction line
-        m_tmpConstructS2 = Geometry.LocatePoint(m_pHead_S2Back(1), lColumnX, tmpDist)
+        m_tmpConstructS2 = Geometry.LocatePoint(m_pHead_S2Back(1), lColumnX, tmpBearing)
 
         m_pHead_S2Back(2) = Geometry.LocatePoint(m_pHead_S2(2), D1, m_CulvertBearing)
         m_pHead_S2Back(2).Z = m_pHead_S2(2).Z
@@ -496,7 +496,7 @@ Partial Module ProcessVolumes
         m_pHead_S2Back(3) = Geometry.LocatePoint(m_pHead_S2(3), D1, m_CulvertBearing)
         m_pHead_S2Back(3).Z = m_pHead_S2(3).Z
 
-        m_pHead_S2Back(4) = Geometry.LocatePoint(m_pHead_S2(4), dC, tmpDist)
+        m_pHead_S2Back(4) = Geometry.LocatePoint(m_pHead_S2(4), dC, tmpBearing)
         m_pHead_S2Back(4).Z = m_pHead_S2(4).Z
 
         m_pHead_S2Back(5) = m_pHead_S2Back(1)
@@ -631,7 +631,7 @@ Partial Module ProcessVolumes
             bolFoundB1 = Geometry.LBLBIntersect(m_tmpConstructS1, m_AlignmentBearing, m_pHead_S2(2), m_CulvertBearing, m_Construct(3))
 
             'Get the distance and angle between m_pHead_S2Back(1) and m_pHead_S2Back(2) - This the angle of the Back trace
-            Call Geometry.CalcDistAndAngle(m_pHead_S2Back(2), m_pHead_S2Back(1), tmpDist, tmpBrg)
+            Call Geometry.CalcDistAndAngle(m_pHead_S2Back(2), m_pHead_S2Back(1), tmpBearing, tmpBrg)
             ' This offset is 0.4 along the back-trace bearing for either side.
             m_Construct(4) = Geometry.LocatePoint(m_tmpConstructS2, 0.4, tmpBrg)
 

@@ -499,7 +499,7 @@ Private Sub Get_Headwall_Coords_SmallRCBC()
         YY(UBound(YY)) = oHeadFace2(i).Y
     Next
     'FIND the MASS
-    m_HeadVol_Reinforced = dS1Vol + dS2Vol + (Polygon_Area(XX, YY) * tCover) - ((CDbl(cd.SlabWd) * (cd.SlabThick + 0.01) * cd.HeadWd * CDbl(cd.nSlabs) / m_CSA))
+    m_HeadVol_Reinforced = dS1Vol + dS2Vol + (Polygon_Area(XX, YY) * tCover) - ((cd.SlabWd * (cd.SlabThick + 0.01) * cd.HeadWd * cd.nSlabs / m_CSA))
     '**** MODEL VALUES
     Trace.WriteLine("headmass=" & m_HeadVol_Reinforced - dS1Vol - dS2Vol)
     Trace.WriteLine("new m_headvol_reinforced=" & m_HeadVol_Reinforced)

@@ -28,11 +28,11 @@ Partial Module ProcessVolumes
         Dim wingfronttopht As Double
         Dim bottomht As Double
 
-        Dim distcw1tow2 As Double
+        Dim headVertAng As Double
         Dim invert_drop As Double
         Dim apronAngle As Double
-        Dim CulvertGapDist As Double
-        Dim GreaterThanDischargeRange As Boolean
+        Dim vertAng As Double
+        Dim hasIntersect As Boolean
 
         Dim p(4) As Point3
 
@@ -50,7 +50,7 @@ Partial Module ProcessVolumes
         Dim aheadbearing As Double
 
 
-        CulvertGapDist = 0
+        vertAng = 0
         Dim temp_bearing As Double
 
 
@@ -73,11 +73,11 @@ Partial Module ProcessVolumes
 
         BearingToHW = m_AlignmentBearing + m_RotateBy
 
-        distcw1tow2 = 0
+        headVertAng = 0
         Trace.WriteLine("m_dist1=" & m_Dist1)
 
-        backheadw1 = Locate3DPoint(m_InvertUnderHead, m_Dist1, BearingToHW, distcw1tow2)
-        tempBackHeadwallArray(9) = Locate3DPoint(m_InvertUnderHead, m_Dist1 - cd.KDim_RCBC_PRECAST, BearingToHW, distcw1tow2)
+        backheadw1 = Locate3DPoint(m_InvertUnderHead, m_Dist1, BearingToHW, headVertAng)
+        tempBackHeadwallArray(9) = Locate3DPoint(m_InvertUnderHead, m_Dist1 - cd.KDim_RCBC_PRECAST, BearingToHW, headVertAng)
 
         tempInvertHt = m_InvertUnderHead.Z
         Trace.WriteLine("invertht=" & tempInvertHt)
@@ -136,10 +136,10 @@ Partial Module ProcessVolumes
         Trace.WriteLine("jdim=" & tmp_jdim)
 
         'Walls calc for laid W1
-        tmpapronw1 = Locate3DPoint(backheadw1, tmp_apronL, apronAngle, CulvertGapDist)
+        tmpapronw1 = Locate3DPoint(backheadw1, tmp_apronL, apronAngle, vertAng)
         Trace.WriteLine("tmpapronw1.x=" & tmpapronw1.X)
         Trace.WriteLine("tmpapronw1.y=" & tmpapronw1.Y)
-        wingF1 = Locate3DPoint(tmpapronw1, tmp_jdim, BearingToHW, CulvertGapDist)
+        wingF1 = Locate3DPoint(tmpapronw1, tmp_jdim, BearingToHW, vertAng)
         Trace.WriteLine("frontoutsidew1.x=" & wingF1.X)
         Trace.WriteLine("frontoutsidew1.y=" & wingF1.Y)
         'This gives the wing width at Section 1-1
@@ -148,7 +148,7 @@ Partial Module ProcessVolumes
 
         Trace.WriteLine("bearing to W1=" & BearingToHW)
         Trace.WriteLine("squarebearing=" & apronAngle)
-        p(2) = Locate3DPoint(tmpapronw1, tmp_jdim - tempWingWdw1, BearingToHW, CulvertGapDist)
+        p(2) = Locate3DPoint(tmpapronw1, tmp_jdim - tempWingWdw1, BearingToHW, vertAng)
         Trace.WriteLine("frontinsidew1.x=" & p(2).X)
         Trace.WriteLine("frontinsidew1.y=" & p(2).Y)
         ' Splay of the wing inside face off the square bearing, from the inward step of the inner
@@ -163,13 +163,13 @@ Partial Module ProcessVolumes
         BearingToWing = apronAngle + aheadbearing
 
         'Now locate the point where this bearing intersects with the back of the headwall
-        GreaterThanDischargeRange = LBLBIntersect(wingF1, BearingToWing, backheadw1, m_AlignmentBearing, temppt1)
+        hasIntersect = LBLBIntersect(wingF1, BearingToWing, backheadw1, m_AlignmentBearing, temppt1)
         ' Point 9 sits K inboard of backheadw1; point 1 is F behind it, against the apron
         ' direction. Points 8 and 0 are the W2 equivalents.
-        tempBackHeadwallArray(1) = Locate3DPoint(tempBackHeadwallArray(9), cd.FDim_RCBC_PRECAST, apronAngle + Math.PI, CulvertGapDist)
+        tempBackHeadwallArray(1) = Locate3DPoint(tempBackHeadwallArray(9), cd.FDim_RCBC_PRECAST, apronAngle + Math.PI, vertAng)
         ' The wing's outer line meets the back-of-headwall line through point 1, parallel to the
         ' alignment; the headwall top and back faces are built on this corner.
-        GreaterThanDischargeRange = LBLBIntersect(wingF1, BearingToWing, tempBackHeadwallArray(1), m_AlignmentBearing, m_BackHeadwallW1)
+        hasIntersect = LBLBIntersect(wingF1, BearingToWing, tempBackHeadwallArray(1), m_AlignmentBearing, m_BackHeadwallW1)
         ' The intersection fixes plan position only; the height is set to the back top of the
         ' wing.
         m_BackHeadwallW1.Z = wingbacktopht
@@ -177,9 +177,9 @@ Partial Module ProcessVolumes
         ' tmploc is reused for the W2 construction corner further down, so this must stay ahead of
         ' the W2 block. Construction points sit the fixed invert_drop outside the wing front and
         ' back-of-headwall lines.
-        tmploc = Locate3DPoint(tempBackHeadwallArray(1), invert_drop, apronAngle + Math.PI, CulvertGapDist)
-        m_Construct(1) = Locate3DPoint(wingF1, invert_drop, BearingToHW, CulvertGapDist)
-        GreaterThanDischargeRange = LBLBIntersect(m_Construct(1), BearingToWing, tmploc, m_AlignmentBearing, m_Construct(2))
+        tmploc = Locate3DPoint(tempBackHeadwallArray(1), invert_drop, apronAngle + Math.PI, vertAng)
+        m_Construct(1) = Locate3DPoint(wingF1, invert_drop, BearingToHW, vertAng)
+        hasIntersect = LBLBIntersect(m_Construct(1), BearingToWing, tmploc, m_AlignmentBearing, m_Construct(2))
         m_Construct(3) = m_Construct(2)
 
         'collect all front wall points
@@ -192,20 +192,20 @@ Partial Module ProcessVolumes
             mp_W1RightBack = m_BackHeadwallW1
         End If
 
-        Dim T2 As Point3 = Locate3DPoint(p(2), cd.T2_dim_RCBC_PRECAST, apronAngle, CulvertGapDist)
+        Dim T2 As Point3 = Locate3DPoint(p(2), cd.T2_dim_RCBC_PRECAST, apronAngle, vertAng)
         '''''''''''''''''''''''''''''
         Dim T1 As Point3
         ' T1 stands T1 off the back of headwall at point 1 and T3 a further T3 back, both at
         ' backstop top height; T1A and T3A mirror them for W2 with the quarter turn reversed.
-        T1 = Locate3DPoint(tempBackHeadwallArray(1), cd.T1_dim_RCBC_PRECAST, apronAngle + Math.PI / 2, CulvertGapDist)
+        T1 = Locate3DPoint(tempBackHeadwallArray(1), cd.T1_dim_RCBC_PRECAST, apronAngle + Math.PI / 2, vertAng)
         T1.Z = BackstopTopHt
         Dim T3 As Point3
-        T3 = Locate3DPoint(T1, cd.T3_dim_RCBC_PRECAST, apronAngle - Math.PI, CulvertGapDist)
+        T3 = Locate3DPoint(T1, cd.T3_dim_RCBC_PRECAST, apronAngle - Math.PI, vertAng)
         T3.Z = BackstopTopHt
         Dim tempB1F1C2 As Point3
-        tempB1F1C2 = Locate3DPoint(tempBackHeadwallArray(9), cd.FDim_RCBC_PRECAST, apronAngle + Math.PI, CulvertGapDist)
+        tempB1F1C2 = Locate3DPoint(tempBackHeadwallArray(9), cd.FDim_RCBC_PRECAST, apronAngle + Math.PI, vertAng)
         Dim tempB1F1C1 As Point3
-        tempB1F1C1 = Locate3DPoint(tempBackHeadwallArray(9), cd.FDim_RCBC_PRECAST + cd.T3_dim_RCBC_PRECAST, apronAngle + Math.PI, CulvertGapDist)
+        tempB1F1C1 = Locate3DPoint(tempBackHeadwallArray(9), cd.FDim_RCBC_PRECAST + cd.T3_dim_RCBC_PRECAST, apronAngle + Math.PI, vertAng)
 
         createPrecastWingFaces("Wing1", backheadw1, temppt1, m_BackHeadwallW1, p(2), wingF1, wingfronttopht, wingbacktopht, bottomht)
 
@@ -217,16 +217,16 @@ Partial Module ProcessVolumes
 
         ' BearingToHW was turned half a turn, so W2 is laid out as the mirror of W1 from the same
         ' invert point, at m_Dist2_End.
-        backheadw2 = Locate3DPoint(m_InvertUnderHead, m_Dist2_End, BearingToHW, distcw1tow2)
+        backheadw2 = Locate3DPoint(m_InvertUnderHead, m_Dist2_End, BearingToHW, headVertAng)
 
-        tempBackHeadwallArray(8) = Locate3DPoint(m_InvertUnderHead, m_Dist2_End - cd.KDim_RCBC_PRECAST, BearingToHW, distcw1tow2)
+        tempBackHeadwallArray(8) = Locate3DPoint(m_InvertUnderHead, m_Dist2_End - cd.KDim_RCBC_PRECAST, BearingToHW, headVertAng)
 
-        tmpapronw2 = Locate3DPoint(backheadw2, tmp_apronL, apronAngle, CulvertGapDist)
+        tmpapronw2 = Locate3DPoint(backheadw2, tmp_apronL, apronAngle, vertAng)
         Trace.WriteLine("tmpapronw2.x=" & tmpapronw2.X)
         Trace.WriteLine("tmpapronw2.y=" & tmpapronw2.Y)
 
         'Walls calc for laid W2
-        wingF2 = Locate3DPoint(tmpapronw2, tmp_jdim, BearingToHW, CulvertGapDist)
+        wingF2 = Locate3DPoint(tmpapronw2, tmp_jdim, BearingToHW, vertAng)
         Trace.WriteLine("frontoutsidew2.x=" & wingF2.X)
         Trace.WriteLine("frontoutsidew2.y=" & wingF2.Y)
 
@@ -236,7 +236,7 @@ Partial Module ProcessVolumes
 
         Trace.WriteLine("bearing to W2=" & BearingToHW)
 
-        temppt3 = Locate3DPoint(tmpapronw2, tmp_jdim - tempWingWdw2, BearingToHW, CulvertGapDist)
+        temppt3 = Locate3DPoint(tmpapronw2, tmp_jdim - tempWingWdw2, BearingToHW, vertAng)
 
         Trace.WriteLine("frontinsidew2.x=" & temppt3.X)
         Trace.WriteLine("frontinsidew2.y=" & temppt3.Y)
@@ -247,17 +247,17 @@ Partial Module ProcessVolumes
 
 
         ' Uses the mirrored bearing apronAngle - aheadbearing set just above.
-        GreaterThanDischargeRange = LBLBIntersect(wingF2, BearingToWing, backheadw2, m_AlignmentBearing, temppt4)
-        tempBackHeadwallArray(0) = Locate3DPoint(tempBackHeadwallArray(8), cd.FDim_RCBC_PRECAST, apronAngle + Math.PI, CulvertGapDist)
+        hasIntersect = LBLBIntersect(wingF2, BearingToWing, backheadw2, m_AlignmentBearing, temppt4)
+        tempBackHeadwallArray(0) = Locate3DPoint(tempBackHeadwallArray(8), cd.FDim_RCBC_PRECAST, apronAngle + Math.PI, vertAng)
 
 
-        GreaterThanDischargeRange = LBLBIntersect(wingF2, BearingToWing, tempBackHeadwallArray(0), m_AlignmentBearing, m_BackHeadwallW2)
+        hasIntersect = LBLBIntersect(wingF2, BearingToWing, tempBackHeadwallArray(0), m_AlignmentBearing, m_BackHeadwallW2)
         m_BackHeadwallW2.Z = wingbacktopht
 
-        m_Construct(5) = Locate3DPoint(wingF2, invert_drop, BearingToHW, CulvertGapDist)
+        m_Construct(5) = Locate3DPoint(wingF2, invert_drop, BearingToHW, vertAng)
         ' Meets the line through tmploc from the W1 pass, so both construction corners share one
         ' back line.
-        GreaterThanDischargeRange = LBLBIntersect(m_Construct(5), BearingToWing, tmploc, m_AlignmentBearing, m_Construct(4))
+        hasIntersect = LBLBIntersect(m_Construct(5), BearingToWing, tmploc, m_AlignmentBearing, m_Construct(4))
 
         'collect all front wall points
         If m_Side = "L" Then
@@ -273,19 +273,19 @@ Partial Module ProcessVolumes
         Dim temp_Length As Double
 
         Dim T2A As Point3
-        T2A = Locate3DPoint(temppt3, cd.T2_dim_RCBC_PRECAST, apronAngle, CulvertGapDist)
+        T2A = Locate3DPoint(temppt3, cd.T2_dim_RCBC_PRECAST, apronAngle, vertAng)
 
         Dim T1A As Point3
-        T1A = Locate3DPoint(tempBackHeadwallArray(0), cd.T1_dim_RCBC_PRECAST, apronAngle - Math.PI / 2, CulvertGapDist)
+        T1A = Locate3DPoint(tempBackHeadwallArray(0), cd.T1_dim_RCBC_PRECAST, apronAngle - Math.PI / 2, vertAng)
         T1A.Z = BackstopTopHt
         Dim T3A As Point3
-        T3A = Locate3DPoint(T1A, cd.T3_dim_RCBC_PRECAST, apronAngle - Math.PI, CulvertGapDist)
+        T3A = Locate3DPoint(T1A, cd.T3_dim_RCBC_PRECAST, apronAngle - Math.PI, vertAng)
         T3A.Z = BackstopTopHt
 
         Dim tempB1F2C2 As Point3
-        tempB1F2C2 = Locate3DPoint(tempBackHeadwallArray(8), cd.FDim_RCBC_PRECAST, apronAngle + Math.PI, CulvertGapDist)
+        tempB1F2C2 = Locate3DPoint(tempBackHeadwallArray(8), cd.FDim_RCBC_PRECAST, apronAngle + Math.PI, vertAng)
         Dim tempB1F2C1 As Point3
-        tempB1F2C1 = Locate3DPoint(tempBackHeadwallArray(8), cd.FDim_RCBC_PRECAST + cd.T3_dim_RCBC_PRECAST, apronAngle + Math.PI, CulvertGapDist)
+        tempB1F2C1 = Locate3DPoint(tempBackHeadwallArray(8), cd.FDim_RCBC_PRECAST + cd.T3_dim_RCBC_PRECAST, apronAngle + Math.PI, vertAng)
 
         ' p(2), T2, temppt3 and T2A outline the cutoff wall: the inner front wing corners and the
         ' same points T2 further out along the apron.

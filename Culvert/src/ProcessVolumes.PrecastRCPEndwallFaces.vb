@@ -36,17 +36,17 @@ Partial Module ProcessVolumes
         ' intersections below use the unrotated alignment bearing.
         Dim bearing As Double = m_AlignmentBearing + m_RotateBy
         Dim p1 As Point3 'cul alignment point 1
-        Dim xx As Double = 0.0 'signifies orthogonal
+        Dim vertAng As Double = 0.0 'signifies orthogonal
         Dim distBtwnCellWalls As Double
         Dim p1r As Point3 'right cell wall
 
         Trace.WriteLine("m_dist1=" & CStr(m_Dist1))
-        p1 = Locate3DPoint(m_InvertUnderHead, m_Dist1, bearing, xx) 'btwn cl and headwall
+        p1 = Locate3DPoint(m_InvertUnderHead, m_Dist1, bearing, vertAng) 'btwn cl and headwall
         ' Half the slack between dimension D and the row of pipe cells, e.g. D=3.0, ExtWd=1.2,
         ' nCells=2, CellGap=0.3 gives (3.0-2.7)/2 = 0.15. With one cell the gap term is zero.
         distBtwnCellWalls = (cd.Ddim_RCP_PRECAST - (cd.ExtWd * cd.nCells + cd.CellGap * (cd.nCells - 1))) / 2.0#
 
-        p1r = Locate3DPoint(m_InvertUnderHead, m_Dist1 - distBtwnCellWalls, bearing, xx)
+        p1r = Locate3DPoint(m_InvertUnderHead, m_Dist1 - distBtwnCellWalls, bearing, vertAng)
 
         Dim invertht As Double = m_InvertUnderHead.Z
         Trace.WriteLine("invertht=" & CStr(invertht))
@@ -102,12 +102,12 @@ Partial Module ProcessVolumes
         Trace.WriteLine("jdim=" & CStr(jdim))
 
         Dim tmpapronw1 As Point3
-        tmpapronw1 = Locate3DPoint(p1, kdim, squarebearing, xx)
+        tmpapronw1 = Locate3DPoint(p1, kdim, squarebearing, vertAng)
         Trace.WriteLine("tmpapronw1.x=" & CStr(tmpapronw1.X))
         Trace.WriteLine("tmpapronw1.y=" & CStr(tmpapronw1.Y))
         'hs1
         Dim frontoutsidew1 As Point3 'w1 on face
-        frontoutsidew1 = Locate3DPoint(tmpapronw1, jdim, bearing, xx)
+        frontoutsidew1 = Locate3DPoint(tmpapronw1, jdim, bearing, vertAng)
         Trace.WriteLine("frontoutsidew1.x=" & CStr(frontoutsidew1.X))
         Trace.WriteLine("frontoutsidew1.y=" & CStr(frontoutsidew1.Y))
         'hs1
@@ -120,7 +120,7 @@ Partial Module ProcessVolumes
         Trace.WriteLine("squarebearing=" & CStr(squarebearing))
 
         Dim frontinsidew1 As Point3
-        frontinsidew1 = Locate3DPoint(tmpapronw1, jdim - wingwdw1, bearing, xx)
+        frontinsidew1 = Locate3DPoint(tmpapronw1, jdim - wingwdw1, bearing, vertAng)
         Trace.WriteLine("frontinsidew1.x=" & CStr(frontinsidew1.X))
         Trace.WriteLine("frontinsidew1.y=" & CStr(frontinsidew1.Y))
         'calc wing angle  must make sure wall ang more than 90 deg like 102 deg
@@ -137,7 +137,7 @@ Partial Module ProcessVolumes
         Dim bl1 As Point3 'outside head w1
         RB = LBLBIntersect(frontoutsidew1, wing_bearing, p1, m_AlignmentBearing, bl1)
         Dim h1 As Point3
-        h1 = Locate3DPoint(p1r, cd.Fdim_RCP_PRECAST, squarebearing + Math.PI, xx)
+        h1 = Locate3DPoint(p1r, cd.Fdim_RCP_PRECAST, squarebearing + Math.PI, vertAng)
         RB = LBLBIntersect(frontoutsidew1, wing_bearing, h1, m_AlignmentBearing, m_BackHeadwallW1)
         m_BackHeadwallW1.Z = wingbacktopht
         m_BackHeadwallSwing = m_BackHeadwallW1
@@ -146,8 +146,8 @@ Partial Module ProcessVolumes
         ' front.
         Dim ExtWallGap_RCP_PRECAST As Double = 0.4
         Dim p5 As Point3
-        p5 = Locate3DPoint(h1, ExtWallGap_RCP_PRECAST, squarebearing + Math.PI, xx)
-        m_Construct(1) = Locate3DPoint(frontoutsidew1, ExtWallGap_RCP_PRECAST, bearing, xx)
+        p5 = Locate3DPoint(h1, ExtWallGap_RCP_PRECAST, squarebearing + Math.PI, vertAng)
+        m_Construct(1) = Locate3DPoint(frontoutsidew1, ExtWallGap_RCP_PRECAST, bearing, vertAng)
         RB = LBLBIntersect(m_Construct(1), wing_bearing, p5, m_AlignmentBearing, m_Construct(2))
         m_Construct(3) = m_Construct(2)
         '6_27_07 added wingface to w1
@@ -160,20 +160,20 @@ Partial Module ProcessVolumes
         End If
 
         Dim hs1 As Point3    'horz surface 1
-        hs1 = Locate3DPoint(frontinsidew1, cd.T2_dim_RCP_PRECAST, squarebearing, xx)
+        hs1 = Locate3DPoint(frontinsidew1, cd.T2_dim_RCP_PRECAST, squarebearing, vertAng)
 
         Dim pext As Point3
         Dim frontinsideext As Point3
         ' T1 along the alignment, towards wing 1; pextw2 goes the opposite way, so both ends of
         ' the extension sit T1 beyond the headwall back points.
-        pext = Locate3DPoint(h1, cd.T1_dim_RCP_PRECAST, squarebearing + Math.PI / 2, xx)
+        pext = Locate3DPoint(h1, cd.T1_dim_RCP_PRECAST, squarebearing + Math.PI / 2, vertAng)
         pext.Z = WingBaseTopHt
-        frontinsideext = Locate3DPoint(pext, cd.T3_dim_RCP_PRECAST, squarebearing - Math.PI, xx)
+        frontinsideext = Locate3DPoint(pext, cd.T3_dim_RCP_PRECAST, squarebearing - Math.PI, vertAng)
         frontinsideext.Z = WingBaseTopHt
         Dim backinsideFWext As Point3
-        backinsideFWext = Locate3DPoint(p1r, cd.Fdim_RCP_PRECAST, squarebearing + Math.PI, xx)
+        backinsideFWext = Locate3DPoint(p1r, cd.Fdim_RCP_PRECAST, squarebearing + Math.PI, vertAng)
         Dim backoutsideFWext As Point3
-        backoutsideFWext = Locate3DPoint(p1r, cd.Fdim_RCP_PRECAST + cd.T3_dim_RCP_PRECAST, squarebearing + Math.PI, xx)
+        backoutsideFWext = Locate3DPoint(p1r, cd.Fdim_RCP_PRECAST + cd.T3_dim_RCP_PRECAST, squarebearing + Math.PI, vertAng)
 
 
         m_BackHeadwallExtW1.X = frontinsideext.X
@@ -190,16 +190,16 @@ Partial Module ProcessVolumes
         bearing += Math.PI
         Dim p2r As Point3 'left cell wall
         Trace.WriteLine("m_dist2_end=" & CStr(m_Dist2_End))
-        p2 = Locate3DPoint(m_InvertUnderHead, m_Dist2_End, bearing, xx)
-        p2r = Locate3DPoint(m_InvertUnderHead, m_Dist2_End - distBtwnCellWalls, bearing, xx)
+        p2 = Locate3DPoint(m_InvertUnderHead, m_Dist2_End, bearing, vertAng)
+        p2r = Locate3DPoint(m_InvertUnderHead, m_Dist2_End - distBtwnCellWalls, bearing, vertAng)
 
         Dim tmpapronw2 As Point3
-        tmpapronw2 = Locate3DPoint(p2, kdim, squarebearing, xx)
+        tmpapronw2 = Locate3DPoint(p2, kdim, squarebearing, vertAng)
         Trace.WriteLine("tmpapronw2.x=" & CStr(tmpapronw2.X))
         Trace.WriteLine("tmpapronw2.y=" & CStr(tmpapronw2.Y))
 
         Dim frontoutsidew2 As Point3 'hs1
-        frontoutsidew2 = Locate3DPoint(tmpapronw2, jdim, bearing, xx)
+        frontoutsidew2 = Locate3DPoint(tmpapronw2, jdim, bearing, vertAng)
         Trace.WriteLine("frontoutsidew2.x=" & CStr(frontoutsidew2.X))
         Trace.WriteLine("frontoutsidew2.y=" & CStr(frontoutsidew2.Y))
 
@@ -208,7 +208,7 @@ Partial Module ProcessVolumes
         Trace.WriteLine("bearing to W2=" & CStr(bearing))
 
         Dim frontinsidew2 As Point3
-        frontinsidew2 = Locate3DPoint(tmpapronw2, jdim - wingwdw2, bearing, xx)
+        frontinsidew2 = Locate3DPoint(tmpapronw2, jdim - wingwdw2, bearing, vertAng)
         Trace.WriteLine("frontinsidew2.x=" & CStr(frontinsidew2.X))
         Trace.WriteLine("frontinsidew2.y=" & CStr(frontinsidew2.Y))
         'calc wing angle  use one from above
@@ -217,28 +217,28 @@ Partial Module ProcessVolumes
         Dim tr2 As Point3
         RB = LBLBIntersect(frontoutsidew2, wing_bearing, p2, m_AlignmentBearing, tr2)
         Dim h2 As Point3
-        h2 = Locate3DPoint(p2r, cd.Fdim_RCP_PRECAST, squarebearing + Math.PI, xx)
+        h2 = Locate3DPoint(p2r, cd.Fdim_RCP_PRECAST, squarebearing + Math.PI, vertAng)
 
         RB = LBLBIntersect(frontoutsidew2, wing_bearing, h2, m_AlignmentBearing, m_BackHeadwallW2)
         m_BackHeadwallW2.Z = wingbacktopht
 
-        m_Construct(5) = Locate3DPoint(frontoutsidew2, ExtWallGap_RCP_PRECAST, bearing, xx)
+        m_Construct(5) = Locate3DPoint(frontoutsidew2, ExtWallGap_RCP_PRECAST, bearing, vertAng)
         RB = LBLBIntersect(m_Construct(5), wing_bearing, p5, m_AlignmentBearing, m_Construct(4))
 
         Dim hs2 As Point3
-        hs2 = Locate3DPoint(frontinsidew2, cd.T2_dim_RCP_PRECAST, squarebearing, xx)
+        hs2 = Locate3DPoint(frontinsidew2, cd.T2_dim_RCP_PRECAST, squarebearing, vertAng)
 
         Dim pextw2 As Point3
         Dim frontinsideextw2 As Point3
 
-        pextw2 = Locate3DPoint(h2, cd.T1_dim_RCP_PRECAST, squarebearing - Math.PI / 2, xx)
+        pextw2 = Locate3DPoint(h2, cd.T1_dim_RCP_PRECAST, squarebearing - Math.PI / 2, vertAng)
         pextw2.Z = WingBaseTopHt
-        frontinsideextw2 = Locate3DPoint(pextw2, cd.T3_dim_RCP_PRECAST, squarebearing - Math.PI, xx)
+        frontinsideextw2 = Locate3DPoint(pextw2, cd.T3_dim_RCP_PRECAST, squarebearing - Math.PI, vertAng)
         frontinsideextw2.Z = WingBaseTopHt
         Dim backinsideFWextw2 As Point3
-        backinsideFWextw2 = Locate3DPoint(p2r, cd.Fdim_RCP_PRECAST, squarebearing + Math.PI, xx)
+        backinsideFWextw2 = Locate3DPoint(p2r, cd.Fdim_RCP_PRECAST, squarebearing + Math.PI, vertAng)
         Dim backoutsideFWextw2 As Point3
-        backoutsideFWextw2 = Locate3DPoint(p2r, cd.Fdim_RCP_PRECAST + cd.T3_dim_RCP_PRECAST, squarebearing + Math.PI, xx)
+        backoutsideFWextw2 = Locate3DPoint(p2r, cd.Fdim_RCP_PRECAST + cd.T3_dim_RCP_PRECAST, squarebearing + Math.PI, vertAng)
 
 
         m_BackHeadwallExtW2.X = frontinsideextw2.X
@@ -330,8 +330,8 @@ Partial Module ProcessVolumes
         m_HeadW1Face(3).Z = invertht
 
         ' must do it this way because p1r is excavated in precast
-        Dim D, L1, L2, Angle2 As Double
-        Get_Headwall_Coords_LargePipeFrontHoles(D, L1, L2, Angle2)
+        Dim f1HeightFront, f1HeightBack, f2HeightFront, f2HeightBack As Double
+        Get_Headwall_Coords_LargePipeFrontHoles(f1HeightFront, f1HeightBack, f2HeightFront, f2HeightBack)
 
         ' Excavation floor under the cell walls is DeckThick + BedThick below the p1r/p2r height.
         ' Left fills slots 1 to 3 and right fills 4 to 6, with the middle slot repeating the

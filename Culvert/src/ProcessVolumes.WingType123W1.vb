@@ -6,9 +6,9 @@ Partial Module ProcessVolumes
 
     Private Sub Get_WingType1_2_3_W1(ByVal w1len As Double)
 
-        Dim b1var As Double
-        Dim b4var As Double
-        Dim b4var2 As Double
+        Dim wingBearing As Double
+        Dim alt As Double
+        Dim savedBearing As Double
 
         ' Sized for the eight points of a type 3 section, so one more footing step would run past
         ' the end.
@@ -26,9 +26,9 @@ Partial Module ProcessVolumes
         Dim pt As Point3
         Dim p_batter As Point3
 
-        Dim Px(CDbl(0)) As Double
-        Dim Py(CDbl(0)) As Double
-        Dim Pz(CDbl(0)) As Double
+        Dim Px(0) As Double
+        Dim Py(0) As Double
+        Dim Pz(0) As Double
 
         Dim mFace As ModelFaceClass
 
@@ -36,13 +36,13 @@ Partial Module ProcessVolumes
         w1ArearAvg = 0.0#
 
 
-        b1var = m_AlignmentBearing + m_RotateBy
+        wingBearing = m_AlignmentBearing + m_RotateBy
 
-        Trace.WriteLine("alignbear=" & b1var)
+        Trace.WriteLine("alignbear=" & wingBearing)
 
-        If cd.nCells = 1 And cd.Skewed Then b1var = b1var + cd.SkewAngle * m_Dir
+        If cd.nCells = 1 And cd.Skewed Then wingBearing = wingBearing + cd.SkewAngle * m_Dir
 
-        b4var = 0.0#
+        alt = 0.0#
 
         ' Sloped, skewed multi-cell RCBC culverts take the start point already worked out in
         ' m_W1_StartPt rather than locating it from the invert.
@@ -53,7 +53,7 @@ Partial Module ProcessVolumes
             Trace.WriteLine("new p_start=" & p_start.Z)
         Else
 
-            p_start = Locate3DPoint(m_InvertUnderHead, m_Dist1, b1var, b4var)
+            p_start = Locate3DPoint(m_InvertUnderHead, m_Dist1, wingBearing, alt)
 
             Trace.WriteLine("old p_start=" & p_start.X)
             Trace.WriteLine("old p_start=" & p_start.Y)
@@ -61,9 +61,9 @@ Partial Module ProcessVolumes
 
             ' Only this path records the wing foot point for the side.
             If m_Side = "L" Then
-                m_W1FootLeft = Locate3DPoint(p_start, cd.LegThick, b1var, b4var)
+                m_W1FootLeft = Locate3DPoint(p_start, cd.LegThick, wingBearing, alt)
             Else
-                m_W1FootRight = Locate3DPoint(p_start, cd.LegThick, b1var, b4var)
+                m_W1FootRight = Locate3DPoint(p_start, cd.LegThick, wingBearing, alt)
             End If
         End If
         p_temp(4) = p_start
@@ -75,28 +75,28 @@ Partial Module ProcessVolumes
         ' skew 0.2, wing angle 0.3 and m_Dir 1 give a wing bearing of 1.0 either way. The start
         ' point, however, is located along 0.7 for one cell and along 0.5 for several.
         If cd.nCells = 1 And cd.Skewed Then
-            b1var = b1var + m_W1Ang_use * m_Dir
+            wingBearing = wingBearing + m_W1Ang_use * m_Dir
         Else
-            b1var = b1var + (cd.SkewAngle + m_W1Ang_use) * m_Dir
+            wingBearing = wingBearing + (cd.SkewAngle + m_W1Ang_use) * m_Dir
         End If
 
         'bearing of wing at head
 
-        b4var2 = b1var
+        savedBearing = wingBearing
 
         'point 1 where wing 1 meets box end
 
-        p_temp(1) = Locate3DPoint(p_temp(4), m_WBWB, b1var, b4var)
+        p_temp(1) = Locate3DPoint(p_temp(4), m_WBWB, wingBearing, alt)
 
         p_temp(3) = p_start
 
         p_temp(3).Z = p_temp(3).Z + m_HeadHtFromInvert
 
-        Trace.WriteLine("bearing=" & b1var)
+        Trace.WriteLine("bearing=" & wingBearing)
         Trace.WriteLine("m_wbwb=" & m_WBWB)
 
         'TOP POINT
-        p_temp(2) = Locate3DPoint(p_temp(3), cd.WingWd, b1var, b4var)
+        p_temp(2) = Locate3DPoint(p_temp(3), cd.WingWd, wingBearing, alt)
 
         ' k counts the section points filled so far. After the closing repeat of point 1 it is 5
         ' for type 1, 7 for type 2 and 8 for type 3.
@@ -114,13 +114,13 @@ Partial Module ProcessVolumes
 
                 Case 3
 
-                    ' Half a turn, so the type 3 extension runs away from point 1. b4var2 keeps
+                    ' Half a turn, so the type 3 extension runs away from point 1. savedBearing keeps
                     ' the wing bearing for the restore below.
-                    b1var = b4var2 - Math.PI
+                    wingBearing = savedBearing - Math.PI
 
                     k = k + 1
 
-                    p_temp(k) = Locate3DPoint(p_temp(4), cd.WingCOWd, b1var, b4var)
+                    p_temp(k) = Locate3DPoint(p_temp(4), cd.WingCOWd, wingBearing, alt)
 
                     k = k + 1
 
@@ -132,14 +132,14 @@ Partial Module ProcessVolumes
 
             End Select
 
-            b1var = b4var2
+            wingBearing = savedBearing
 
             k = k + 1
 
             ' Type 2 steps WingCOWd along the wing bearing from the lowered point 4. Type 3 starts
             ' WingCOWd the other way, so it steps m_WBWB + WingCOWd to land below point 1.
             ' Example: m_WBWB 1.2 and WingCOWd 0.3 give a step of 1.5.
-            p_temp(k) = Locate3DPoint(p_temp(k - 1), width, b1var, b4var)
+            p_temp(k) = Locate3DPoint(p_temp(k - 1), width, wingBearing, alt)
 
         End If
 
@@ -181,13 +181,13 @@ Partial Module ProcessVolumes
         ' be non-zero. Example: WingWd 0.3, height 1.5 and WingSlope 5 give 0.6.
         batterWidth = cd.WingWd + m_HeadHtFromInvert / cd.WingSlope
 
-        b4var = 0.0#
+        alt = 0.0#
 
-        p_batter = Locate3DPoint(p_start, batterWidth, b4var2, b4var)
+        p_batter = Locate3DPoint(p_start, batterWidth, savedBearing, alt)
 
 
         m_CulvertObj.AddModelFace()
-        mFace = m_CulvertObj.Item(CInt(m_CulvertObj.NoOfModelFaces))
+        mFace = m_CulvertObj.Item(m_CulvertObj.NoOfModelFaces)
         mFace.ModelLabel = "Wing1_" & m_Side & "B" & cd.WingwallType
 
 
@@ -289,9 +289,9 @@ Partial Module ProcessVolumes
         ' matches k = 7.
         For i = 1 To k
 
-            ReDim Preserve Px(CDbl(i))
-            ReDim Preserve Py(CDbl(i))
-            ReDim Preserve Pz(CDbl(i))
+            ReDim Preserve Px(i)
+            ReDim Preserve Py(i)
+            ReDim Preserve Pz(i)
 
             Px(i) = mFace.Item(i).X
             Py(i) = mFace.Item(i).Y
@@ -299,7 +299,7 @@ Partial Module ProcessVolumes
 
         Next
 
-        Trace.WriteLine("save_bearing=" & b4var2)
+        Trace.WriteLine("save_bearing=" & savedBearing)
 
         For i = 1 To k
 
@@ -314,7 +314,7 @@ Partial Module ProcessVolumes
             ' Rotating by the complement of the wing bearing turns the section's plan offsets onto
             ' X. The rotated X is then paired with the unrotated Z to give the section area. The
             ' pivot point does not change the area.
-            pt = Rotate3DPoint(-(0.5 * Math.PI - b4var2), CDbl(0), p_temp(3), pt)
+            pt = Rotate3DPoint(-(0.5 * Math.PI - savedBearing), 0.0#, p_temp(3), pt)
 
             Px(i) = pt.X
 
@@ -327,28 +327,28 @@ Partial Module ProcessVolumes
         w1ArearAvg = Polygon_Area(Px, Pz)
 
         ' Cleared so that no back-section points remain in the arrays for the front section.
-        ReDim Px(CDbl(0))
-        ReDim Py(CDbl(0))
-        ReDim Pz(CDbl(0))
+        ReDim Px(0)
+        ReDim Py(0)
+        ReDim Pz(0)
 
         ' The wing runs a quarter turn from the section bearing, to the side set by m_Dir. Its
         ' front end lies w1len along this bearing.
-        b1var = b4var2 - 0.5 * Math.PI * m_Dir
-        m_W1Bearing = b1var
-        b4var = 0.0#
+        wingBearing = savedBearing - 0.5 * Math.PI * m_Dir
+        m_W1Bearing = wingBearing
+        alt = 0.0#
 
         ' From here on p_start is the front end of the wing, not the head start point.
-        p_start = Locate3DPoint(p_start, w1len, b1var, b4var)
+        p_start = Locate3DPoint(p_start, w1len, wingBearing, alt)
         p_front_temp(4) = p_start
         p_front_temp(4).Z = p_front_temp(4).Z - cd.DthBelowGrd
         m_W1ApronFront = p_start
 
-        b1var = b4var2
-        b4var = 0.0#
+        wingBearing = savedBearing
+        alt = 0.0#
 
         ' The front uses its own base width and WingFrHt, so the front section can differ from the
         ' head section.
-        p_front_temp(1) = Locate3DPoint(p_front_temp(4), m_WBWF, b1var, b4var)
+        p_front_temp(1) = Locate3DPoint(p_front_temp(4), m_WBWF, wingBearing, alt)
 
         m_ExcavEnd(2) = p_front_temp(1)
         m_ExcavEnd(3) = p_start
@@ -358,10 +358,10 @@ Partial Module ProcessVolumes
 
 
         'TOP POINT
-        b1var = b4var2
-        b4var = 0.0#
+        wingBearing = savedBearing
+        alt = 0.0#
 
-        p_front_temp(2) = Locate3DPoint(p_front_temp(3), cd.WingWd, b1var, b4var)
+        p_front_temp(2) = Locate3DPoint(p_front_temp(3), cd.WingWd, wingBearing, alt)
 
 
 
@@ -369,15 +369,15 @@ Partial Module ProcessVolumes
 
         'INSIDE FACE
 
-        b1var = b4var2
-        b4var = 0.0#
+        wingBearing = savedBearing
+        alt = 0.0#
 
         m_IO(1) = p_start
 
-        m_IO(2) = Locate3DPoint(p_start, batterWidth, b1var, b4var)
+        m_IO(2) = Locate3DPoint(p_start, batterWidth, wingBearing, alt)
 
         'TOP POINT construction line
-        m_Construct(1) = Locate3DPoint(m_IO(2), 0.4, b1var, b4var)
+        m_Construct(1) = Locate3DPoint(m_IO(2), 0.4, wingBearing, alt)
 
         m_Construct(1).Z = 0.0#
 
@@ -396,13 +396,13 @@ Partial Module ProcessVolumes
                     width = cd.WingCOWd
 
                 Case 3
-                    b1var = b4var2 - Math.PI
+                    wingBearing = savedBearing - Math.PI
 
-                    b4var = 0.0#
+                    alt = 0.0#
 
                     k = k + 1
 
-                    p_front_temp(k) = Locate3DPoint(p_front_temp(4), cd.WingCOWd, b1var, b4var)
+                    p_front_temp(k) = Locate3DPoint(p_front_temp(4), cd.WingCOWd, wingBearing, alt)
 
                     k = k + 1
 
@@ -414,12 +414,12 @@ Partial Module ProcessVolumes
 
             End Select
 
-            b1var = b4var2
-            b4var = 0.0#
+            wingBearing = savedBearing
+            alt = 0.0#
 
             k = k + 1
 
-            p_front_temp(k) = Locate3DPoint(p_front_temp(k - 1), width, b1var, b4var)
+            p_front_temp(k) = Locate3DPoint(p_front_temp(k - 1), width, wingBearing, alt)
 
         End If
 
@@ -444,7 +444,7 @@ Partial Module ProcessVolumes
         End If
 
         m_CulvertObj.AddModelFace()
-        mFace = m_CulvertObj.Item(CInt(m_CulvertObj.NoOfModelFaces))
+        mFace = m_CulvertObj.Item(m_CulvertObj.NoOfModelFaces)
         mFace.ModelLabel = "Wing1_" & m_Side & "F" & cd.WingwallType
 
         If cd.WingwallType = 2 Then
@@ -537,9 +537,9 @@ Partial Module ProcessVolumes
 
         For i = 1 To k
 
-            ReDim Preserve Px(CDbl(i))
-            ReDim Preserve Py(CDbl(i))
-            ReDim Preserve Pz(CDbl(i))
+            ReDim Preserve Px(i)
+            ReDim Preserve Py(i)
+            ReDim Preserve Pz(i)
 
             Px(i) = mFace.Item(i).X
             Py(i) = mFace.Item(i).Y
@@ -557,7 +557,7 @@ Partial Module ProcessVolumes
 
             Trace.WriteLine("old front y=" & Py(i))
 
-            pt = Rotate3DPoint(-(0.5 * Math.PI - b4var2), CDbl(0), p_front_temp(3), pt)
+            pt = Rotate3DPoint(-(0.5 * Math.PI - savedBearing), 0.0#, p_front_temp(3), pt)
 
             Px(i) = pt.X
 
@@ -599,13 +599,13 @@ Partial Module ProcessVolumes
 
         End If
 
-        ReDim Px(CDbl(0))
-        ReDim Py(CDbl(0))
-        ReDim Pz(CDbl(0))
+        ReDim Px(0)
+        ReDim Py(0)
+        ReDim Pz(0)
 
 
         m_CulvertObj.AddModelFace()
-        mFace = m_CulvertObj.Item(CInt(m_CulvertObj.NoOfModelFaces))
+        mFace = m_CulvertObj.Item(m_CulvertObj.NoOfModelFaces)
         mFace.ModelLabel = "Wing1_" & m_Side & "T" & cd.WingwallType
 
         'TOP
@@ -636,7 +636,7 @@ Partial Module ProcessVolumes
         End If
 
         m_CulvertObj.AddModelFace()
-        mFace = m_CulvertObj.Item(CInt(m_CulvertObj.NoOfModelFaces))
+        mFace = m_CulvertObj.Item(m_CulvertObj.NoOfModelFaces)
         mFace.ModelLabel = "Wing1_" & m_Side & "V1" & cd.WingwallType
 
         p_front_temp2(1) = p_temp(3)
@@ -663,7 +663,7 @@ Partial Module ProcessVolumes
         End If
 
         m_CulvertObj.AddModelFace()
-        mFace = m_CulvertObj.Item(CInt(m_CulvertObj.NoOfModelFaces))
+        mFace = m_CulvertObj.Item(m_CulvertObj.NoOfModelFaces)
         mFace.ModelLabel = "Wing1_" & m_Side & "S1" & cd.WingwallType
 
         'SIDE POINTS
@@ -693,7 +693,7 @@ Partial Module ProcessVolumes
         If cd.WingwallType = 2 Or cd.WingwallType = 3 Then
 
             m_CulvertObj.AddModelFace()
-            mFace = m_CulvertObj.Item(CInt(m_CulvertObj.NoOfModelFaces))
+            mFace = m_CulvertObj.Item(m_CulvertObj.NoOfModelFaces)
             mFace.ModelLabel = "Wing1_" & m_Side & "H1" & cd.WingwallType
 
             p_front_temp2(1) = p_temp(4)
@@ -722,7 +722,7 @@ Partial Module ProcessVolumes
             End If
 
             m_CulvertObj.AddModelFace()
-            mFace = m_CulvertObj.Item(CInt(m_CulvertObj.NoOfModelFaces))
+            mFace = m_CulvertObj.Item(m_CulvertObj.NoOfModelFaces)
             mFace.ModelLabel = "Wing1_" & m_Side & "V2" & cd.WingwallType
 
             p_front_temp2(1) = p_temp(5)
@@ -748,7 +748,7 @@ Partial Module ProcessVolumes
             End If
 
             m_CulvertObj.AddModelFace()
-            mFace = m_CulvertObj.Item(CInt(m_CulvertObj.NoOfModelFaces))
+            mFace = m_CulvertObj.Item(m_CulvertObj.NoOfModelFaces)
             mFace.ModelLabel = "Wing1_" & m_Side & "H2" & cd.WingwallType
 
             p_front_temp2(1) = p_temp(6)
@@ -778,7 +778,7 @@ Partial Module ProcessVolumes
             ' For type 1, point 5 is the closing copy of point 1, so this face is the base from
             ' the start to point 1.
             m_CulvertObj.AddModelFace()
-            mFace = m_CulvertObj.Item(CInt(m_CulvertObj.NoOfModelFaces))
+            mFace = m_CulvertObj.Item(m_CulvertObj.NoOfModelFaces)
             mFace.ModelLabel = "Wing1_" & m_Side & "H2" & cd.WingwallType
 
 
@@ -811,7 +811,7 @@ Partial Module ProcessVolumes
         If cd.WingwallType = 3 Then
 
             m_CulvertObj.AddModelFace()
-            mFace = m_CulvertObj.Item(CInt(m_CulvertObj.NoOfModelFaces))
+            mFace = m_CulvertObj.Item(m_CulvertObj.NoOfModelFaces)
             mFace.ModelLabel = "Wing1_" & m_Side & "V3" & cd.WingwallType
 
             p_front_temp2(1) = p_temp(7)

@@ -158,7 +158,7 @@ Partial Module ProcessVolumes
         With ModelFace
             ' The label is "Wing2_" + side + face code + type, e.g. "Wing2_LB3" for the left back
             ' face of type 3. The later faces use F, T, V1, S1, H1, V2, H2 and V3.
-            .ModelLabel = CStr("Wing2_" & m_Side & "B" & cd.WingwallType)
+            .ModelLabel = "Wing2_" & m_Side & "B" & cd.WingwallType
             ' Type 2 lists the same closed outline as the loops below, but starting at point 3.
             ' The area loop reads the first NoWingPts face points, which is the whole outline for
             ' every type.
@@ -382,7 +382,7 @@ Partial Module ProcessVolumes
         m_CulvertObj.AddModelFace()
         ModelFace = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
         With ModelFace
-            .ModelLabel = CStr("Wing2_" & m_Side & "F" & cd.WingwallType)
+            .ModelLabel = "Wing2_" & m_Side & "F" & cd.WingwallType
 
             If cd.WingwallType = 2 Then 'SINGLE 3D FACE CONTAINS ALL FACE POINTS
                 If m_Dir = 1 Then
@@ -548,7 +548,7 @@ Partial Module ProcessVolumes
         m_CulvertObj.AddModelFace()
         ModelFace = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
         With ModelFace
-            .ModelLabel = CStr("Wing2_" & m_Side & "T" & cd.WingwallType)
+            .ModelLabel = "Wing2_" & m_Side & "T" & cd.WingwallType
         End With
         ' The top face joins the top edges, points 2 and 3, of both sections.
         Excav(1) = Wing(2)
@@ -581,7 +581,7 @@ Partial Module ProcessVolumes
         m_CulvertObj.AddModelFace()
         ModelFace = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
         With ModelFace
-            .ModelLabel = CStr("Wing2_" & m_Side & "V1" & cd.WingwallType)
+            .ModelLabel = "Wing2_" & m_Side & "V1" & cd.WingwallType
         End With
         Excav(1) = Wing(3)
         Excav(2) = Wingpt(3)
@@ -616,7 +616,7 @@ Partial Module ProcessVolumes
         m_CulvertObj.AddModelFace()
         ModelFace = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
         With ModelFace
-            .ModelLabel = CStr("Wing2_" & m_Side & "S1" & cd.WingwallType)
+            .ModelLabel = "Wing2_" & m_Side & "S1" & cd.WingwallType
         End With
         ' The sloped face runs from the top edge at point 2 down to the base end at point 1, on
         ' both sections.
@@ -656,7 +656,7 @@ Partial Module ProcessVolumes
             m_CulvertObj.AddModelFace()
             ModelFace = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
             With ModelFace
-                .ModelLabel = CStr("Wing2_" & m_Side & "H1" & cd.WingwallType)
+                .ModelLabel = "Wing2_" & m_Side & "H1" & cd.WingwallType
             End With
             Excav(1) = Wing(4)
             Excav(2) = Wingpt(4)
@@ -695,7 +695,7 @@ Partial Module ProcessVolumes
             m_CulvertObj.AddModelFace()
             ModelFace = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
             With ModelFace
-                .ModelLabel = CStr("Wing2_" & m_Side & "V2" & cd.WingwallType)
+                .ModelLabel = "Wing2_" & m_Side & "V2" & cd.WingwallType
             End With
             Excav(1) = Wing(5)
             Excav(2) = Wingpt(5)
@@ -731,7 +731,7 @@ Partial Module ProcessVolumes
             m_CulvertObj.AddModelFace()
             ModelFace = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
             With ModelFace
-                .ModelLabel = CStr("Wing2_" & m_Side & "H2" & cd.WingwallType)
+                .ModelLabel = "Wing2_" & m_Side & "H2" & cd.WingwallType
             End With
 
             ' For type 2, Wing(7) is the closing copy of Wing(1), so this face ends at the base
@@ -771,7 +771,7 @@ Partial Module ProcessVolumes
             m_CulvertObj.AddModelFace()
             ModelFace = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
             With ModelFace
-                .ModelLabel = CStr("Wing2_" & m_Side & "H2" & cd.WingwallType)
+                .ModelLabel = "Wing2_" & m_Side & "H2" & cd.WingwallType
             End With
             ' For type 1, Wing(5) is the closing copy of Wing(1), so this face is the whole
             ' underside from Wing(4) to Wing(1).
@@ -812,7 +812,7 @@ Partial Module ProcessVolumes
             m_CulvertObj.AddModelFace()
             ModelFace = m_CulvertObj(m_CulvertObj.NoOfModelFaces)
             With ModelFace
-                .ModelLabel = CStr("Wing2_" & m_Side & "V3" & cd.WingwallType)
+                .ModelLabel = "Wing2_" & m_Side & "V3" & cd.WingwallType
             End With
             ' Type 3 only: a vertical face from the cut-off bottom at Wing(7) up to Wing(8), which
             ' equals Wing(1).

@@ -20,8 +20,8 @@ Partial Module ProcessVolumes
         Dim W2(8) As Point3
         Dim W3() As Point3 = New Point3(7) {}
         Dim ii As Short
-        Dim WingVolume As Double = 0
-        Dim WingVolume2 As Double = 0
+        Dim backArea As Double = 0
+        Dim frontArea As Double = 0
         '
         ' left side - the defult direction is upstream
         ' right side - the default direction is downstream
@@ -36,26 +36,26 @@ Partial Module ProcessVolumes
         ' call.
         If cd.nCells = 1 And cd.Skewed Then alb = alb + cd.SkewAngle * m_Dir
         '
-        Dim cellslope As Double = 0
+        Dim vertAng As Double = 0
         '
         If cd.CulvertType = "RCBC" And cd.nCells > 1 And cd.Skewed And System.Math.Abs(m_CulvertSlope) > 0.0001 Then
         Else
         'must use code below for slope of invert - works for skewed RCBC without slope
-        m_p_in = Locate3DPoint(m_InvertUnderHead, m_Dist2_In, alb, cellslope)
+        m_p_in = Locate3DPoint(m_InvertUnderHead, m_Dist2_In, alb, vertAng)
         End If
         
         ' The bearing is rebuilt here, and the skew is added for every cell count, so the points
         ' from W2(3) onward follow the skewed headwall line.
         alb = m_AlignmentBearing + Math.PI - m_RotateBy
         alb = alb + cd.SkewAngle * m_Dir
-        cellslope = 0
+        vertAng = 0
         'get left foot point - p3 is the projection of p4 on the barrel invert
-        W2(3) = Locate3DPoint(m_p_in, m_Dist2_End, alb, cellslope)
+        W2(3) = Locate3DPoint(m_p_in, m_Dist2_End, alb, vertAng)
         If m_Side = "L" Then
             ' The foot point lies LegThick beyond W2(3) along the skewed barrel bearing.
-            m_W2FootLeft = Locate3DPoint(W2(3), cd.LegThick, alb, cellslope)
+            m_W2FootLeft = Locate3DPoint(W2(3), cd.LegThick, alb, vertAng)
         Else
-            m_W2FootRight = Locate3DPoint(W2(3), cd.LegThick, alb, cellslope)
+            m_W2FootRight = Locate3DPoint(W2(3), cd.LegThick, alb, vertAng)
         End If
         '
         '
@@ -71,13 +71,13 @@ Partial Module ProcessVolumes
         'Store the face angle relative to the alignment bearing
         Dim firstbearing As Double = alb
         'p1 projects to the roadway from the intersection of the wing and the headwall
-        cellslope = 0
-        W2(1) = Locate3DPoint(W2(2), T_LENGTH, alb, cellslope)
+        vertAng = 0
+        W2(1) = Locate3DPoint(W2(2), T_LENGTH, alb, vertAng)
         ' extend the face of the wing2 to get the length of the wing2 footing
         alb = alb - PI
         m_W2FBearing = alb
-        cellslope = 0
-        W2(4) = Locate3DPoint(W2(3), F_Length, alb, cellslope)
+        vertAng = 0
+        W2(4) = Locate3DPoint(W2(3), F_Length, alb, vertAng)
         W2(5) = W2(4)
         ' W2(4) to W2(5) is the same drop as W2(6) below W2(1), so both footing corners sit
         ' T_LENGTH below invert level.
@@ -128,8 +128,8 @@ Partial Module ProcessVolumes
         If (m_Dir = 1) Then Reverse_Points(mf)
         '
         ' find area
-        WingVolume = areaOfVerticalFace(W2, firstbearing, W2(2))
-        Trace.WriteLine("backarea=" & WingVolume)
+        backArea = areaOfVerticalFace(W2, firstbearing, W2(2))
+        Trace.WriteLine("backarea=" & backArea)
         '
         ' -------------FRONT OF WING2 -----------------------
         '
@@ -137,10 +137,10 @@ Partial Module ProcessVolumes
         alb = alb - PI / 2 * m_Dir
         m_W2Bearing = alb
         'n6 is the inside front face of the wing2
-        cellslope = 0
+        vertAng = 0
         ' The front outline repeats the back outline's construction, shifted w2len along
         ' m_W2Bearing from W2(3).
-        W3(3) = Locate3DPoint(W2(3), w2len, alb, cellslope)
+        W3(3) = Locate3DPoint(W2(3), w2len, alb, vertAng)
         ' define the back face of the wing2 using the computed thickness
         W3(2) = W3(3)
         ' The front uses its own height and footing width (WingFrHt, WingFrWd) instead of head
@@ -148,11 +148,11 @@ Partial Module ProcessVolumes
         W3(2).Z = W3(2).Z + cd.WingFrHt
         ' measure the wing thickness
         alb = firstbearing
-        cellslope = 0
-        W3(1) = Locate3DPoint(W3(2), T_LENGTH, alb, cellslope)
+        vertAng = 0
+        W3(1) = Locate3DPoint(W3(2), T_LENGTH, alb, vertAng)
         alb = alb - PI
-        cellslope = 0
-        W3(4) = Locate3DPoint(W3(3), cd.WingFrWd, alb, cellslope)
+        vertAng = 0
+        W3(4) = Locate3DPoint(W3(3), cd.WingFrWd, alb, vertAng)
         W3(5) = W3(4)
         W3(5).Z = W3(5).Z - T_LENGTH
         W3(6) = W3(1)
@@ -176,7 +176,7 @@ Partial Module ProcessVolumes
         m_IO(11) = W3(4)
         '---------------------------------------------------------------
         ' compute the Construction line before adding the wing flare offset
-        m_Construct(5) = Locate3DPoint(W3(1), 0.4, firstbearing, cellslope)
+        m_Construct(5) = Locate3DPoint(W3(1), 0.4, firstbearing, vertAng)
         ' Z is forced to 0 so the construction line lies in plan.
         m_Construct(5).Z = 0
         '
@@ -196,10 +196,10 @@ Partial Module ProcessVolumes
         If (m_Dir = -1) Then Reverse_Points(mf)
         '
         ' find area
-        WingVolume2 = areaOfVerticalFace(W3, firstbearing, W3(2))
+        frontArea = areaOfVerticalFace(W3, firstbearing, W3(2))
         '
         ' compute the average area between wing front and wing back to compute reinforced volume
-        m_W2Vol_Reinforced = (WingVolume + WingVolume2) / 2.0 * w2len
+        m_W2Vol_Reinforced = (backArea + frontArea) / 2.0 * w2len
         Update_ModelValue(m_CulvertObj, "Wing2", m_Side, "RVol", m_W2Vol_Reinforced)
         '
         ' set up the cut line object for wing2

@@ -313,7 +313,7 @@ skip_wng_adj:
         Dim lv As Short
         Dim frontarea As Double = 0
         Dim backarea As Double = 0
-        Dim wBearing As Double, pointOnSkewedLine As Double
+        Dim wBearing As Double, vertAng As Double
         Dim angleb4 As Double
         Dim mFace As ModelFaceClass
 
@@ -325,17 +325,17 @@ skip_wng_adj:
         ' other layouts add both together below. Either way the wing bearing ends at skew plus
         ' m_W1Ang_use, but the start point is located on the skewed bearing only for one cell.
         If cd.nCells = 1 And cd.Skewed Then wBearing = wBearing + cd.SkewAngle * m_Dir
-        pointOnSkewedLine = 0
+        vertAng = 0
         ' On this path the foot points are not set, so m_W1FootLeft and m_W1FootRight keep their
         ' earlier values.
         If cd.CulvertType = "RCBC" And cd.nCells > 1 And cd.Skewed And Abs(m_CulvertSlope) > 0.0001 Then
             pts(3) = m_W1_StartPt
         Else
-            pts(3) = Locate3DPoint(m_InvertUnderHead, m_Dist1, wBearing, pointOnSkewedLine)
+            pts(3) = Locate3DPoint(m_InvertUnderHead, m_Dist1, wBearing, vertAng)
             If m_Side = "L" Then
-                m_W1FootLeft = Locate3DPoint(pts(3), cd.LegThick, wBearing, pointOnSkewedLine)
+                m_W1FootLeft = Locate3DPoint(pts(3), cd.LegThick, wBearing, vertAng)
             Else
-                m_W1FootRight = Locate3DPoint(pts(3), cd.LegThick, wBearing, pointOnSkewedLine)
+                m_W1FootRight = Locate3DPoint(pts(3), cd.LegThick, wBearing, vertAng)
             End If
 
         End If
@@ -352,12 +352,12 @@ skip_wng_adj:
             wBearing = wBearing + (cd.SkewAngle + m_W1Ang_use) * m_Dir
         End If
         angleb4 = wBearing
-        pts(1) = Locate3DPoint(pts(2), T_LENGTH, wBearing, pointOnSkewedLine)
+        pts(1) = Locate3DPoint(pts(2), T_LENGTH, wBearing, vertAng)
         'On labeled face of drawing
 
         'bottom points of back face
         wBearing = wBearing - PI
-        pts(4) = Locate3DPoint(pts(3), F_Length, wBearing, pointOnSkewedLine)
+        pts(4) = Locate3DPoint(pts(3), F_Length, wBearing, vertAng)
 
         pts(5) = pts(4)
         pts(5).Z = pts(5).Z - T_LENGTH
@@ -420,8 +420,8 @@ skip_wng_adj:
         ' w1len.
         wBearing = wBearing + PI / 2 * m_Dir
         m_W1Bearing = wBearing
-        pointOnSkewedLine = 0
-        cpts(3) = Locate3DPoint(pts(3), w1len, wBearing, pointOnSkewedLine)
+        vertAng = 0
+        cpts(3) = Locate3DPoint(pts(3), w1len, wBearing, vertAng)
 
         cpts(2) = cpts(3)
         ' The end face uses WingFrHt and WingFrWd in place of head height and F_Length, with the
@@ -429,13 +429,13 @@ skip_wng_adj:
         cpts(2).Z = cpts(2).Z + cd.WingFrHt
 
         wBearing = angleb4
-        pointOnSkewedLine = 0
-        cpts(1) = Locate3DPoint(cpts(2), T_LENGTH, wBearing, pointOnSkewedLine)
+        vertAng = 0
+        cpts(1) = Locate3DPoint(cpts(2), T_LENGTH, wBearing, vertAng)
 
         'bottom points of back face
         wBearing = wBearing - PI
-        pointOnSkewedLine = 0
-        cpts(4) = Locate3DPoint(cpts(3), cd.WingFrWd, wBearing, pointOnSkewedLine)
+        vertAng = 0
+        cpts(4) = Locate3DPoint(cpts(3), cd.WingFrWd, wBearing, vertAng)
         cpts(5) = cpts(4)
         cpts(5).Z = cpts(5).Z - T_LENGTH
 
@@ -448,7 +448,7 @@ skip_wng_adj:
         m_W1ApronFront = cpts(3)
         m_W1FLengthFront = cpts(4)
 
-        m_Construct(1) = Locate3DPoint(cpts(1), 0.4, angleb4, pointOnSkewedLine)
+        m_Construct(1) = Locate3DPoint(cpts(1), 0.4, angleb4, vertAng)
         m_Construct(1).Z = 0
 
         m_IO(1) = cpts(4)
