@@ -63,14 +63,14 @@ Partial Public Class ACADInterfaceDlg
         Dim tmpstring1, tmpstring2, tmpstring22 As String
         Dim i As Integer
 
-        Dim xoffset, yoffset1, yoffset2 As Double
+        Dim xoffset, yoffset1, rightXOffset As Double
         Dim yoffset0 As Integer
         Dim tmppoint40 As New PointClass
-        Dim searchBarrelStr, tagLayerName As String
+        Dim searchBarrelStr, tagText As String
 
         'create clones
         CulObj.CulvertXSection.CopyDataTo(tmptrimedgelist2)
-        tagLayerName = CulObj.CulvertData.CulvertTag
+        tagText = CulObj.CulvertData.CulvertTag
         yoffset0 = CInt(options.TextHeight * 3 / 2)
 
         tmptrimedgelist2.GetBoundingBox(tmppoint5, tmppoint6)
@@ -80,18 +80,18 @@ Partial Public Class ACADInterfaceDlg
         ' Widens the culvert extents to leave room for the tag on the left and for a "999.99"
         ' style value on each side. Example: tag "C12", TextHeight 2.5, ScaleFactor 1000 gives
         ' 3*2.5 = 7.5, plus 8*2.5*2/3 = 13.33, so 20.83 on the left and 13.33 on the right.
-        xoffset = tagLayerName.Length * options.TextHeight * options.ScaleFactor / 1000
+        xoffset = tagText.Length * options.TextHeight * options.ScaleFactor / 1000
 
         xoffset = xoffset + "999.99  ".Length * options.TextHeight * 2 / 3 * options.ScaleFactor / 1000
-        yoffset2 = "999.99  ".Length * options.TextHeight * 2 / 3 * options.ScaleFactor / 1000
+        rightXOffset = "999.99  ".Length * options.TextHeight * 2 / 3 * options.ScaleFactor / 1000
 
         tmppoint5.X = tmppoint5.X - xoffset
-        tmppoint6.X = tmppoint6.X + yoffset2
+        tmppoint6.X = tmppoint6.X + rightXOffset
 
         Dim tagmovedown As Boolean = False
         Dim tagstart As Integer
         Dim tagstartpoint As New Point3
-        Dim nonexistlayer As String
+        Dim dimLayer As String
 
         ' Only the first dotted line counts. The dimension below reads line tagstart + 1, so a
         ' dotted line must not be the last line in the list.
@@ -296,16 +296,16 @@ Partial Public Class ACADInterfaceDlg
             tmpacadobj2 = acadDoc.ModelSpace.AddDimAligned(tmppoint12.ToArray, tmppoint13.ToArray, tmppoint40.ToArray)
 
             'sometimes the drawing does not have the standard dimension layer
-            nonexistlayer = options.CulvertLayerName
+            dimLayer = options.CulvertLayerName
             ' The dimension goes on the culvert layer when "MR_DIM" is absent.
             For Each tmpacadobj11 In acadDoc.Layers
                 tmpstring2 = tmpacadobj11.Name
                 If Trim(tmpstring2) = "MR_DIM" Then
-                    nonexistlayer = "MR_DIM"
+                    dimLayer = "MR_DIM"
                     Exit For
                 End If
             Next tmpacadobj11
-            tmpacadobj2.Layer = nonexistlayer
+            tmpacadobj2.Layer = dimLayer
 
             tmpacadobj2.ExtensionLineOffset = 1
             tmpacadobj2.ExtensionLineExtend = 1
@@ -384,10 +384,10 @@ Partial Public Class ACADInterfaceDlg
         If (tmpedgelist6.Lines.Count > 0) Then
 
             ' offset the tag a little bit
-            xoffset = Len(tagLayerName) * options.TextHeight * 3 / 2 * options.ScaleFactor / 1000
+            xoffset = Len(tagText) * options.TextHeight * 3 / 2 * options.ScaleFactor / 1000
             Trace.WriteLine("wtag=" & CStr(xoffset))
             Trace.WriteLine("tmpedgelist4=" & tmpedgelist6.Lines.Count - 1)
-            tmpedgelist4.Strings.Add(New CulvertLibrary.StringClass(tmpedgelist6.Lines(tmpedgelist6.Lines.Count - 1).StartPoint, -1, 0, Trim(tagLayerName)))
+            tmpedgelist4.Strings.Add(New CulvertLibrary.StringClass(tmpedgelist6.Lines(tmpedgelist6.Lines.Count - 1).StartPoint, -1, 0, Trim(tagText)))
             tmpedgelist6.Lines(tmpedgelist6.Lines.Count - 1).StartPoint.X += xoffset
 
             For i = 0 To tmpedgelist4.Strings.Count - 1

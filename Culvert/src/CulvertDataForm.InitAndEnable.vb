@@ -230,9 +230,9 @@ Partial Public Class CulvertDataForm
         Dim i As Short
         Dim ctr As Short
         Dim j As Short
-        Dim newmattValue As String
-        Dim alignmentexists As Boolean
-        Dim exist As Boolean
+        Dim itemText As String
+        Dim isFirst As Boolean
+        Dim isNew As Boolean
 
         cboCulvertName.Items.Clear()
 
@@ -259,29 +259,29 @@ Partial Public Class CulvertDataForm
         ' Index 0 is always the blank entry. An alignment whose name is blank matches it and is
         ' not added again.
         cboMasterAlign.Items.Add("")                    ' begin the list with a blank entry
-        alignmentexists = True
+        isFirst = True
         ' The first cross-section's alignment is added without a duplicate check. Later ones are
         ' added only when their trimmed name is not already in the list, and the comparison is
         ' case-sensitive.
         For i = 1 To m_CulvertPrj.NoOfXSections
             'check if item exists
-            If alignmentexists Then
+            If isFirst Then
                 cboMasterAlign.Items.Add(m_CulvertPrj.XSection(i).MasterAlignment)
-                alignmentexists = False
+                isFirst = False
             End If
 
-            exist = True
+            isNew = True
             For ctr = 0 To cboMasterAlign.Items.Count - 1
-                newmattValue = cboMasterAlign.Items(ctr).ToString
-                If Trim(m_CulvertPrj.XSection(i).MasterAlignment) = newmattValue Then
-                    exist = False
+                itemText = cboMasterAlign.Items(ctr).ToString
+                If Trim(m_CulvertPrj.XSection(i).MasterAlignment) = itemText Then
+                    isNew = False
                     Exit For
                 End If
             Next ctr
             '1. if text not found end of for loop , CTR reaches count value,exists=true
             '2. if text found exists=false, Exit For reached before end of for loop CTR will less than count value
 
-            If exist Then
+            If isNew Then
                 cboMasterAlign.Items.Add(m_CulvertPrj.XSection(i).MasterAlignment)
 
             End If

@@ -227,16 +227,16 @@ Partial Public Class CulvertDataForm
     ''' </summary>
     Private Sub Update_NoOfCells()
         Dim i As Short
-        Dim Culvert As String = "0"
-        Dim CulvID As Boolean = False
+        Dim precastID As String = "0"
+        Dim isPrecastRcp As Boolean = False
 
         If cboCulvertName.SelectedIndex >= 0 Then
             With m_StdSpecData
                 For i = 1 To .NoOfCulverts
                     If m_StdSpecData(i).CulvertName = cboCulvertName.Text Then
                         If m_StdSpecData(i).CulvertType = "RCP_PRECAST" Then
-                            Culvert = m_StdSpecData(i).CulvertID
-                            CulvID = True
+                            precastID = m_StdSpecData(i).CulvertID
+                            isPrecastRcp = True
                             Exit For
                         End If
                     End If
@@ -247,8 +247,8 @@ Partial Public Class CulvertDataForm
                 For i = 1 To .NoOfCulverts
                     If m_NonStdSpecData(i).LikeCulvertName = cboNonStdCulvertName.Text Then
                         If m_NonStdSpecData(i).CulvertType = "RCP_PRECAST" Then
-                            Culvert = m_NonStdSpecData(i).CulvertID
-                            CulvID = True
+                            precastID = m_NonStdSpecData(i).CulvertID
+                            isPrecastRcp = True
                             Exit For
                         End If
                     End If
@@ -256,14 +256,14 @@ Partial Public Class CulvertDataForm
             End With
         End If
 
-        If CulvID Then
+        If isPrecastRcp Then
             ' Val turns non-numeric text into 0, which passes both caps below.
-            Dim diam As Short = CShort(Val(txtData(1).Text))
+            Dim cellCount As Short = CShort(Val(txtData(1).Text))
             ' CulvertID is compared as a number. IDs of 2250 and up allow one cell, and smaller
             ' IDs allow up to three. A count above the cap is cut down to the cap, and focus
             ' returns to box 1.
-            If CInt(Culvert) >= 2250 Then
-                If diam > 1 Then
+            If CInt(precastID) >= 2250 Then
+                If cellCount > 1 Then
                     txtData(1).Text = CStr(1)
                     MsgBox("Invalid Data: Only 1 cell allowed for Precast RCP when size >= " & CStr(2250), MsgBoxStyle.OKOnly,
                            "Error: Invalid Data")
@@ -271,7 +271,7 @@ Partial Public Class CulvertDataForm
                 End If
 
             Else
-                If diam > 3 Then
+                If cellCount > 3 Then
                     txtData(1).Text = CStr(3)
                     MsgBox("Invalid Data: Precast RCP can only have a maximum of 3 cells.", MsgBoxStyle.OKOnly,
                            "Error: Invalid Data")

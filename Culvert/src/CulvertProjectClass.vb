@@ -255,14 +255,14 @@ Public Class CulvertProjectClass
                 Dim xcoordy As Double = Math.Abs(CDbl(args(4).Trim))
 
                 Dim i As Short
-                Dim kout As Boolean = False
+                Dim sectionFound As Boolean = False
                 For i = 1 To NoOfXSections
                   If XSection(i).MasterPointNo = crosslab Then
-                    kout = True
+                    sectionFound = True
                     Exit For
                   End If
                 Next
-                If Not kout Then
+                If Not sectionFound Then
                   AddXSection()
                   i = NoOfXSections
                   XSection(i).MasterPointNo = crosslab
@@ -279,18 +279,18 @@ Public Class CulvertProjectClass
                 fileData = InFile.ReadLine.Trim()
                 ' The first field of the second line is stored as the point's offset across the
                 ' section. Y is always stored as 0.
-                Dim str As Double = Double.Parse(fileData.Substring(0, 23).Replace("D", "E"))
+                Dim pointOffset As Double = Double.Parse(fileData.Substring(0, 23).Replace("D", "E"))
                 ' Points are read until either absolute coordinate equals the one given in the
                 ' header record. That final point is not stored.
                 Do While Not (point3.X = xcoordx) And Not (point3.Y = xcoordy)
                   If DesignPoint = 1 Then
                     XSection(i).AddDesignPoint()
-                    XSection(i).DesignPoint(XSection(i).NoOfDesignPoints).X = str
+                    XSection(i).DesignPoint(XSection(i).NoOfDesignPoints).X = pointOffset
                     XSection(i).DesignPoint(XSection(i).NoOfDesignPoints).Y = 0
                     XSection(i).DesignPoint(XSection(i).NoOfDesignPoints).Z = point3.Z
                   ElseIf DesignPoint = 2 Then
                     XSection(i).AddExistPoint()
-                    XSection(i).ExistPoint(XSection(i).NoOfExistPoints).X = str
+                    XSection(i).ExistPoint(XSection(i).NoOfExistPoints).X = pointOffset
                     XSection(i).ExistPoint(XSection(i).NoOfExistPoints).Y = 0
                     XSection(i).ExistPoint(XSection(i).NoOfExistPoints).Z = point3.Z
 
@@ -300,7 +300,7 @@ Public Class CulvertProjectClass
                   point3.Y = Math.Abs(Double.Parse(fileData.Substring(23, 23).Replace("D", "E")))
                   point3.Z = Double.Parse(fileData.Substring(46, 23).Replace("D", "E"))
                   fileData = InFile.ReadLine.Trim()
-                  str = Double.Parse(fileData.Substring(0, 23).Replace("D", "E"))
+                  pointOffset = Double.Parse(fileData.Substring(0, 23).Replace("D", "E"))
                 Loop
               End If
 
@@ -333,15 +333,15 @@ Public Class CulvertProjectClass
               If args(5).IndexOf("7706") > 0 Then
                 FoundMasters = True
                 Dim masterALabel As String = GetArg(args(3), 2)
-                Dim SkewX As Double = Math.Abs(Double.Parse(masterALabel.Trim))
-                Dim SkewY As Double = Math.Abs(Double.Parse(args(4).Trim))
+                Dim masterEndX As Double = Math.Abs(Double.Parse(masterALabel.Trim))
+                Dim masterEndY As Double = Math.Abs(Double.Parse(args(4).Trim))
 
                 'Get the master co-ordinates and chainage and bearing
                 fileData = InFile.ReadLine.Trim
-                Dim xx As Point3
-                xx.X = Math.Abs(Double.Parse(fileData.Substring(0, 23).Replace("D", "E")))
-                xx.Y = Math.Abs(Double.Parse(fileData.Substring(23, 23).Replace("D", "E")))
-                xx.Z = Double.Parse(fileData.Substring(46, 23).Replace("D", "E"))
+                Dim masterPt As Point3
+                masterPt.X = Math.Abs(Double.Parse(fileData.Substring(0, 23).Replace("D", "E")))
+                masterPt.Y = Math.Abs(Double.Parse(fileData.Substring(23, 23).Replace("D", "E")))
+                masterPt.Z = Double.Parse(fileData.Substring(46, 23).Replace("D", "E"))
                 fileData = InFile.ReadLine.Trim()
                 Dim Chainagex As Double = Double.Parse(fileData.Substring(0, 23).Replace("D", "E"))
                 Dim Bearingx As Double = Double.Parse(fileData.Substring(23, 23).Replace("D", "E"))
@@ -351,12 +351,12 @@ Public Class CulvertProjectClass
                 Dim XSNoMaster As Short = 1
                 ' The n-th master point goes to the cross-section whose MasterPointNo is n. A
                 ' point with no such section is skipped.
-                Do While Not (xx.X = SkewX) And Not (xx.Y = SkewY)
+                Do While Not (masterPt.X = masterEndX) And Not (masterPt.Y = masterEndY)
                   For CrossSectionNo = 1 To NoOfXSections
                     If XSection(CrossSectionNo).MasterPointNo = XSNoMaster Then
                       XSection(CrossSectionNo).MasterPoint.X = 0
                       XSection(CrossSectionNo).MasterPoint.Y = 0
-                      XSection(CrossSectionNo).MasterPoint.Z = xx.Z
+                      XSection(CrossSectionNo).MasterPoint.Z = masterPt.Z
                       XSection(CrossSectionNo).MasterAlignment = MasterAlignment.Trim()
                       ' Chainage is stored as text with three decimals, so 1234.5 becomes
                       ' "1234.500".
@@ -368,9 +368,9 @@ Public Class CulvertProjectClass
                   Next
 
                   fileData = InFile.ReadLine.Trim
-                  xx.X = Math.Abs(Double.Parse(fileData.Substring(0, 23).Replace("D", "E")))
-                  xx.Y = Math.Abs(Double.Parse(fileData.Substring(23, 23).Replace("D", "E")))
-                  xx.Z = Double.Parse(fileData.Substring(46, 23).Replace("D", "E"))
+                  masterPt.X = Math.Abs(Double.Parse(fileData.Substring(0, 23).Replace("D", "E")))
+                  masterPt.Y = Math.Abs(Double.Parse(fileData.Substring(23, 23).Replace("D", "E")))
+                  masterPt.Z = Double.Parse(fileData.Substring(46, 23).Replace("D", "E"))
                   fileData = InFile.ReadLine.Trim()
                   Chainagex = Double.Parse(fileData.Substring(0, 23).Replace("D", "E"))
                   Bearingx = Double.Parse(fileData.Substring(23, 23).Replace("D", "E"))
@@ -449,19 +449,19 @@ Public Class CulvertProjectClass
             ' The left batter slope is rise over run between the first two design points, with the
             ' run scaled by cos(skew - 90 degrees). A rise of 1 over a run of 2 gives 0.5 at skew
             ' 90. At skew 60 the run becomes 2 * 0.866 = 1.732 and the slope 0.577.
-            Dim risepoint3 As Double = XSection(NoOfXSections).DesignPoint(2).Z - XSection(NoOfXSections).DesignPoint(1).Z
-            Dim runpoint3 As Double = XSection(NoOfXSections).DesignPoint(2).X - XSection(NoOfXSections).DesignPoint(1).X
-            Dim runSqB As Double = runpoint3 * Math.Cos((XSection(NoOfXSections).SkewNumber - 90) / 180 * Math.PI)
+            Dim rise As Double = XSection(NoOfXSections).DesignPoint(2).Z - XSection(NoOfXSections).DesignPoint(1).Z
+            Dim run As Double = XSection(NoOfXSections).DesignPoint(2).X - XSection(NoOfXSections).DesignPoint(1).X
+            Dim skewedRun As Double = run * Math.Cos((XSection(NoOfXSections).SkewNumber - 90) / 180 * Math.PI)
             ' A run of 0.0001 or less leaves the slope unchanged. A slope of zero or less falls
             ' back to 0.5.
-            If runSqB > 0.0001 Then XSection(NoOfXSections).LeftBatterSlope = risepoint3 / runSqB
+            If skewedRun > 0.0001 Then XSection(NoOfXSections).LeftBatterSlope = rise / skewedRun
             If XSection(NoOfXSections).LeftBatterSlope <= 0 Then XSection(NoOfXSections).LeftBatterSlope = 0.5
 
             'Set the right BatterSlope by the horizontal distance between the last two design points
-            risepoint3 = XSection(NoOfXSections).DesignPoint(XSection(NoOfXSections).NoOfDesignPoints - 1).Z - XSection(NoOfXSections).DesignPoint(XSection(NoOfXSections).NoOfDesignPoints).Z
-            runpoint3 = XSection(NoOfXSections).DesignPoint(XSection(NoOfXSections).NoOfDesignPoints).X - XSection(NoOfXSections).DesignPoint(XSection(NoOfXSections).NoOfDesignPoints - 1).X
-            runSqB = runpoint3 * Math.Cos((XSection(NoOfXSections).SkewNumber - 90) / 180 * Math.PI)
-            If runSqB > 0.0001 Then XSection(NoOfXSections).RightBatterSlope = risepoint3 / runSqB
+            rise = XSection(NoOfXSections).DesignPoint(XSection(NoOfXSections).NoOfDesignPoints - 1).Z - XSection(NoOfXSections).DesignPoint(XSection(NoOfXSections).NoOfDesignPoints).Z
+            run = XSection(NoOfXSections).DesignPoint(XSection(NoOfXSections).NoOfDesignPoints).X - XSection(NoOfXSections).DesignPoint(XSection(NoOfXSections).NoOfDesignPoints - 1).X
+            skewedRun = run * Math.Cos((XSection(NoOfXSections).SkewNumber - 90) / 180 * Math.PI)
+            If skewedRun > 0.0001 Then XSection(NoOfXSections).RightBatterSlope = rise / skewedRun
             If XSection(NoOfXSections).RightBatterSlope <= 0 Then XSection(NoOfXSections).RightBatterSlope = 0.5
           End If
 
@@ -520,15 +520,15 @@ Public Class CulvertProjectClass
             End If
 
             'The chainage is the sixth argument from the end
-            Dim argss = GetArg(fileData, CShort(noargs - 5))
+            Dim chainageText = GetArg(fileData, CShort(noargs - 5))
 
             ' The last six arguments are chainage, skew number, master X, Y, Z and bearing. All
             ' text before the chainage is kept as the alignment name.
-            Dim masterstring = fileData.IndexOf(argss)
-            XSection(NoOfXSections).MasterAlignment = fileData.Substring(0, masterstring - 1).Trim()
+            Dim chainagePos = fileData.IndexOf(chainageText)
+            XSection(NoOfXSections).MasterAlignment = fileData.Substring(0, chainagePos - 1).Trim()
             Trace.WriteLine("xsection.masteralignment=" & XSection(NoOfXSections).MasterAlignment)
             Trace.WriteLine("In getAlignment NoOfXSections=" & CStr(NoOfXSections))
-            XSection(NoOfXSections).Chainage = Format(CDbl(argss), "F3")
+            XSection(NoOfXSections).Chainage = Format(CDbl(chainageText), "F3")
             Trace.WriteLine("xsection.chainage=" & XSection(NoOfXSections).Chainage)
             'GET SKEWNUMBER TO SKEWANGLE
             XSection(NoOfXSections).SkewNumber = CDbl(GetArg(fileData, CShort(noargs - 4)))

@@ -248,12 +248,11 @@ Public Class HydraulicsPreviewDlg
 
     Private Sub DrawProject(ByRef g As Graphics)
         Dim text As String
-        Dim lHT As Double
+        Dim labelX As Double
         Dim curCulvert As CulvertClass
 
-        ' Despite the name, lHT holds the x position of the first vertical line. Labels start
-        ' there and values start 30 mm further right.
-        lHT = m_VertLine(1)
+        ' Labels start at the first vertical line and values 30 mm further right.
+        labelX = m_VertLine(1)
         curCulvert = m_CulvertPrj.Item(m_IdxSelCulvert)
         ' 1. Project Name
         text = "PROJECT:    " + curCulvert.CulvertData.ProjectName
@@ -261,24 +260,24 @@ Public Class HydraulicsPreviewDlg
 
         ' 2. Designer Information
         text = "Designer: "
-        DrawString(g, text, New PointF(lHT, m_yEdge), New PointF(135, 4))
+        DrawString(g, text, New PointF(labelX, m_yEdge), New PointF(135, 4))
         text = curCulvert.CulvertData.DesignerName
-        DrawString(g, text, New PointF(lHT + 30, m_yEdge), New PointF(135, 4))
+        DrawString(g, text, New PointF(labelX + 30, m_yEdge), New PointF(135, 4))
 
         ' 3. Checker Information
         text = "Checker/Reviewer:"
         ' The 4.5 mm row step is rounded during conversion, so with m_yEdge = 2 this row lands at
         ' 6 mm, not 6.5 mm.
-        DrawString(g, text, New PointF(lHT, m_yEdge + 4.5), New PointF(135, 4))
+        DrawString(g, text, New PointF(labelX, m_yEdge + 4.5), New PointF(135, 4))
         text = curCulvert.CulvertData.CheckerName
-        DrawString(g, text, New PointF(lHT + 30, m_yEdge + 4.5), New PointF(135, 4))
+        DrawString(g, text, New PointF(labelX + 30, m_yEdge + 4.5), New PointF(135, 4))
 
         ' 4. Current Date
         text = "Date: "
-        DrawString(g, text, New PointF(lHT, m_yEdge + 9), New PointF(135, 4))
+        DrawString(g, text, New PointF(labelX, m_yEdge + 9), New PointF(135, 4))
         ' Prints the time of rendering, not a stored project date.
         text = Format(Now, "dddd,  MMMM  d  yyyy")
-        DrawString(g, text, New PointF(lHT + 30, m_yEdge + 9), New PointF(135, 4))
+        DrawString(g, text, New PointF(labelX + 30, m_yEdge + 9), New PointF(135, 4))
 
         ' 5. Page of XX
         text = "Sheet of  "
@@ -386,7 +385,7 @@ Public Class HydraulicsPreviewDlg
 
         DrawString(g, text, New PointF(XPos, oYPos), New PointF(150, 5))
 
-        Dim dTail As Double = 0.0
+        Dim controllingHW As Double = 0.0
 
         ' Uses the greater of tailwater and (dc + D) / 2, with IntHt as D. For example, dc 0.6 and
         ' D 1.2 give 0.9, so a tailwater of 0.5 uses 0.9 and a tailwater of 1.0 uses 1.0.
@@ -399,23 +398,23 @@ Public Class HydraulicsPreviewDlg
         End If
 
         ' HW = H + ho - L x |S|. For example, 0.3 + 0.9 - 20 x 0.01 = 1.0.
-        dTail = curCulvert.CulvertData.OutletHead + dOutlet - curCulvert.CulvertData.CulvertLength * Math.Abs(culvertSlope)
+        controllingHW = curCulvert.CulvertData.OutletHead + dOutlet - curCulvert.CulvertData.CulvertLength * Math.Abs(culvertSlope)
 
         ' Controlling headwater cannot be less than the inlet headwater
-        If dTail < curCulvert.CulvertData.InletHeadwater Then
-            dTail = curCulvert.CulvertData.InletHeadwater
+        If controllingHW < curCulvert.CulvertData.InletHeadwater Then
+            controllingHW = curCulvert.CulvertData.InletHeadwater
         End If
 
 
         oYPos = oYPos + 5
-        text = "Controlling HW =  " & Format(dTail, "#0.0#")
+        text = "Controlling HW =  " & Format(controllingHW, "#0.0#")
         DrawString(g, text, New PointF(XPos, oYPos), New PointF(150, 5))
 
         oYPos = oYPos + 4  ' Post increment by 4
-        If dTail > curCulvert.CulvertData.IntHt Then
-            text = "( " & Format(dTail - curCulvert.CulvertData.IntHt, "0.0#") & " above obvert )"
+        If controllingHW > curCulvert.CulvertData.IntHt Then
+            text = "( " & Format(controllingHW - curCulvert.CulvertData.IntHt, "0.0#") & " above obvert )"
         Else
-            text = "( " & Format(curCulvert.CulvertData.IntHt - dTail, "0.0#") & " below obvert )"
+            text = "( " & Format(curCulvert.CulvertData.IntHt - controllingHW, "0.0#") & " below obvert )"
         End If
         DrawString(g, text, New PointF(XPos, oYPos), New PointF(150, 5))
 

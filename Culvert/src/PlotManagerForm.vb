@@ -354,7 +354,7 @@ Public Class PlotManagerForm
         Dim LowerSubGrade As New CulvertLibrary.PointClass
         Dim UperSubgrade As New CulvertLibrary.PointClass
         Dim lnIdx As Short
-        Dim tag As Short
+        Dim dottedIdx As Short
         Dim captions() As String
         Dim allCaptions As String = ""
         Dim tagText As String
@@ -419,7 +419,7 @@ Public Class PlotManagerForm
         If IsExistingCulvert Then
             For lnIdx = 0 To CulvertEdges.Lines.Count - 1
                 If CulvertEdges.Lines(lnIdx).LineType = DashStyle.Dot Then
-                    tag = lnIdx
+                    dottedIdx = lnIdx
                     Exit For
                 End If
             Next
@@ -427,28 +427,28 @@ Public Class PlotManagerForm
         If IsExistingCulvert Then
             ' The marker spans from the first dotted culvert line to the line after it. Without
             ' such a following line no marker is built and the culvert is drawn as not existing.
-            If CulvertEdges.Lines.Count - 1 > tag + 1 Then
+            If CulvertEdges.Lines.Count - 1 > dottedIdx + 1 Then
                 ExistingDesignation.Initialize()
                 ExistingDesignation.AddLineEdge()
                 ExistingDesignation.AddLineEdge()
-                ExistingDesignation.Lines(1).StartPoint.X = CulvertEdges.Lines(tag).StartPoint.X
+                ExistingDesignation.Lines(1).StartPoint.X = CulvertEdges.Lines(dottedIdx).StartPoint.X
                 ' These marks are filled here and drawn by PlotCulvert, which also reads
                 ' IsExistingCulvert, so this must run for a culvert before PlotCulvert draws it,
                 ' as PlotCulverts does. Offsets are multiplied by VerticalScale and later divided
                 ' by it, so on paper they are fixed: 0.004 × scale × 1000 / scale = 4 mm below the
                 ' datum bottom, with ticks from 1 mm to 5 mm.
                 ExistingDesignation.Lines(1).StartPoint.Z = LowerDatum.Z - 0.004 * ComVariables.Options.Print.VerticalScale
-                ExistingDesignation.Lines(1).EndPoint.X = CulvertEdges.Lines(tag + 1).StartPoint.X
+                ExistingDesignation.Lines(1).EndPoint.X = CulvertEdges.Lines(dottedIdx + 1).StartPoint.X
                 ExistingDesignation.Lines(1).EndPoint.Z = LowerDatum.Z - 0.004 * ComVariables.Options.Print.VerticalScale
                 ExistingDesignation.AddLineEdge()
-                ExistingDesignation.Lines(2).StartPoint.X = CulvertEdges.Lines(tag).StartPoint.X
+                ExistingDesignation.Lines(2).StartPoint.X = CulvertEdges.Lines(dottedIdx).StartPoint.X
                 ExistingDesignation.Lines(2).StartPoint.Z = LowerDatum.Z - 0.001 * ComVariables.Options.Print.VerticalScale
-                ExistingDesignation.Lines(2).EndPoint.X = CulvertEdges.Lines(tag).StartPoint.X
+                ExistingDesignation.Lines(2).EndPoint.X = CulvertEdges.Lines(dottedIdx).StartPoint.X
                 ExistingDesignation.Lines(2).EndPoint.Z = LowerDatum.Z - 0.005 * ComVariables.Options.Print.VerticalScale
                 ExistingDesignation.AddLineEdge()
-                ExistingDesignation.Lines(3).StartPoint.X = CulvertEdges.Lines(tag + 1).StartPoint.X
+                ExistingDesignation.Lines(3).StartPoint.X = CulvertEdges.Lines(dottedIdx + 1).StartPoint.X
                 ExistingDesignation.Lines(3).StartPoint.Z = LowerDatum.Z - 0.001 * ComVariables.Options.Print.VerticalScale
-                ExistingDesignation.Lines(3).EndPoint.X = CulvertEdges.Lines(tag + 1).StartPoint.X
+                ExistingDesignation.Lines(3).EndPoint.X = CulvertEdges.Lines(dottedIdx + 1).StartPoint.X
                 ExistingDesignation.Lines(3).EndPoint.Z = LowerDatum.Z - 0.005 * ComVariables.Options.Print.VerticalScale
                 LowerDatum.Z = LowerDatum.Z - 0.005 * ComVariables.Options.Print.VerticalScale
                 If LowerDatum.Z < LowerPnt.Z Then LowerPnt.Z = LowerDatum.Z
@@ -486,13 +486,13 @@ Public Class PlotManagerForm
         Dim UperSubgrade As New CulvertLibrary.PointClass
         Dim ptObj As CulvertLibrary.Point3
         Dim iTxtHt As Integer = GetHeightInMM(g, TextFont)
-        Dim orderNo As Short, sLineNo As Short
+        Dim lineCount As Short, sLineNo As Short
         Dim X1 As Single, Y1 As Single, X2 As Single, Y2 As Single
         Dim aryCaptions As System.Collections.Specialized.StringCollection
         Dim tagText As String
         Dim datumLabelWidth As Double
-        Dim prevWidth As Double
-        Dim nextWidth As Double
+        Dim tagModelWidth As Double
+        Dim existingModelWidth As Double
         Dim insertDatumPnt As New CulvertLibrary.PointClass
         Dim textHt As Double
         Dim linCnt As Int16
@@ -540,15 +540,15 @@ Public Class PlotManagerForm
         ptObj = location
         X1 = ptObj.X
         aryCaptions = culvert.GetXSectionDesc.ToLines
-        orderNo = aryCaptions.Count
-        For sLineNo = 0 To orderNo - 1
+        lineCount = aryCaptions.Count
+        For sLineNo = 0 To lineCount - 1
             ' Captions are left-aligned with y as their bottom, and the last line's bottom sits at
             ' the location, so the caption block lies under the section. Example: line i of n has
             ' its bottom (n − 1 − i) line heights above the location.
-            Y1 = SheetHeight - iTxtHt * (orderNo - sLineNo) - ptObj.Z + iTxtHt
+            Y1 = SheetHeight - iTxtHt * (lineCount - sLineNo) - ptObj.Z + iTxtHt
             DrawText(g, aryCaptions(sLineNo), X1, Y1, -1, 1)
         Next
-        textHt = iTxtHt * orderNo
+        textHt = iTxtHt * lineCount
         ' The section is drawn above the captions. Example: 3 lines of 4 mm plus the 3.5 mm gap
         ' lift it by 15.5 mm.
         ptObj.Z = ptObj.Z + textHt + DescToXSectGap
@@ -619,10 +619,10 @@ Public Class PlotManagerForm
         If DatumEdges.Lines.Count > 0 Then
 
             tagWidth = GetWidthInMM(g, TextFont, Trim(tagText) & "  ")
-            prevWidth = tagWidth * (ComVariables.Options.Print.HorizontalScale / 1000)
+            tagModelWidth = tagWidth * (ComVariables.Options.Print.HorizontalScale / 1000)
             ' The last datum line starts to the right of the tag label so the line does not run
             ' through the text.
-            DatumEdges.Lines(DatumEdges.Lines.Count - 1).StartPoint.X += prevWidth
+            DatumEdges.Lines(DatumEdges.Lines.Count - 1).StartPoint.X += tagModelWidth
             OtherEdges.AddTextEntity()
             OtherEdges.LastString.InsertPoint.X = LowerPnt.X
             OtherEdges.LastString.InsertPoint.Z = DatumEdges.Lines(DatumEdges.Lines.Count - 1).StartPoint.Z
@@ -656,13 +656,13 @@ Public Class PlotManagerForm
             tagWidth = GetWidthInMM(g, TextFont, "Existing")
             ' The word's width is converted to model units so the label can be centred between the
             ' two ticks in model space.
-            nextWidth = tagWidth / 1000 * ComVariables.Options.Print.HorizontalScale
+            existingModelWidth = tagWidth / 1000 * ComVariables.Options.Print.HorizontalScale
             Dim relativePos As Double
             Dim remainingWidth As Double
             Dim ExistingTitleX As Single, ExistingEndX As Single, ExistingTitleY As Single
             With ExistingDesignation.Lines(1)
                 relativePos = .EndPoint.X - .StartPoint.X
-                remainingWidth = (relativePos - nextWidth) / 2
+                remainingWidth = (relativePos - existingModelWidth) / 2
                 ExistingTitleX = CType((.StartPoint.X + remainingWidth - LowerPnt.X) * 1000 / ComVariables.Options.Print.HorizontalScale + ptObj.X, Single)
                 ExistingTitleY = CType(SheetHeight - ((.EndPoint.Z - LowerPnt.Z) * 1000 / ComVariables.Options.Print.VerticalScale + ptObj.Z), Single)
             End With

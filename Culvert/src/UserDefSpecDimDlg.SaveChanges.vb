@@ -20,20 +20,20 @@ Partial Public Class UserDefSpecDimDlg
         '==========================================================
         'savechanges to CulvertDim object
         'get name in
-        Dim t_CurveLbl As String
+        Dim likeTypeLabel As String
         ' The name is always stored wrapped in square brackets. An empty name becomes "[]", and
         ' "ABC" becomes "[ABC]".
-        t_CurveLbl = Trim(TextCulvertName.Text)
-        If (Mid(t_CurveLbl, 1, 1) <> "[") Then t_CurveLbl = "[" & t_CurveLbl
+        likeTypeLabel = Trim(TextCulvertName.Text)
+        If (Mid(likeTypeLabel, 1, 1) <> "[") Then likeTypeLabel = "[" & likeTypeLabel
 
         ' The length is taken after the "[" may have been added, so it points at the last
         ' character of the prefixed string.
-        Dim DimLen As Int16 = Len(t_CurveLbl)
+        Dim DimLen As Int16 = Len(likeTypeLabel)
 
-        If (Mid(t_CurveLbl, DimLen, 1) <> "]") Then t_CurveLbl = t_CurveLbl & "]"
+        If (Mid(likeTypeLabel, DimLen, 1) <> "]") Then likeTypeLabel = likeTypeLabel & "]"
         ' The edited name goes to LikeCulvertType. The branches below are chosen by CulvertType,
         ' so editing the name does not change which rows are read.
-        m_SelCulvertDim.LikeCulvertType = t_CurveLbl
+        m_SelCulvertDim.LikeCulvertType = likeTypeLabel
         m_SelCulvertDim.CulvertID = Trim(CStr(txtCulvertId.Text))
 
         'get dim
