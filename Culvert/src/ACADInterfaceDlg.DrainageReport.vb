@@ -107,7 +107,7 @@ Partial Public Class ACADInterfaceDlg
             ColumnWidths(8) = 20 * DimScale  'Conc/uu m3
             ColumnWidths(9) = 20 * DimScale  'Conc/R
             ColumnWidths(10) = 20 * DimScale  'Reo/mm
-            ColumnWidths(11) = OLM * DimScale
+            ColumnWidths(11) = 20 * DimScale
             ColumnWidths(12) = 20 * DimScale
             ColumnWidths(13) = 20 * DimScale
             ColumnWidths(14) = 20 * DimScale
@@ -123,13 +123,13 @@ Partial Public Class ACADInterfaceDlg
             ColumnWidths(24) = 20 * DimScale
             ColumnWidths(25) = 20 * DimScale
             ColumnWidths(26) = 20 * DimScale
-            ColumnWidths(27) = 20 * DimScale
-            ColumnWidths(28) = 20 * DimScale
-            ColumnWidths(29) = 15 * DimScale
-            ColumnWidths(30) = 15 * DimScale
+            ColumnWidths(27) = OLM * DimScale
+            ColumnWidths(28) = FBM * DimScale
+            ColumnWidths(29) = BHM * DimScale
+            ColumnWidths(30) = BSP * DimScale
             ColumnWidths(31) = 15 * DimScale
             ColumnWidths(32) = 20 * DimScale
-            ColumnWidths(33) = 70 * DimScale
+            ColumnWidths(33) = Remarks * DimScale
 
             ' At DIMSCALE 1 the widths sum to 730.
             TableWidth = 0

@@ -26,8 +26,8 @@ Partial Public Class ACADInterfaceDlg
         ' Column widths in unscaled units, k(1) at the left through k(33) at the right. Element 0
         ' is never used. Every x position below is a running sum of these, so changing one width
         ' shifts every column to its right.
-        k(1) = 15 * DimScale
-        k(2) = 25 * DimScale
+        k(1) = No * DimScale
+        k(2) = CHAINAGE * DimScale
         k(3) = 90 * DimScale
         k(4) = 10 * DimScale
         k(5) = 10 * DimScale
@@ -50,17 +50,15 @@ Partial Public Class ACADInterfaceDlg
         k(22) = 20 * DimScale
         k(23) = 15 * DimScale
         k(24) = 20 * DimScale
-        ' This entry is the width of the middle Excavation column ("Ends"), and is read back
-        ' through the same CHAINAGE index wherever that column is laid out.
-        k(CHAINAGE) = 20 * DimScale
+        k(25) = 20 * DimScale
         k(26) = 20 * DimScale
-        k(27) = 20 * DimScale
-        k(28) = 20 * DimScale
-        k(29) = 15 * DimScale
-        k(30) = 15 * DimScale
+        k(27) = OLM * DimScale
+        k(28) = FBM * DimScale
+        k(29) = BHM * DimScale
+        k(30) = BSP * DimScale
         k(31) = 15 * DimScale
         k(32) = 20 * DimScale
-        k(33) = 70 * DimScale
+        k(33) = Remarks * DimScale
         Dim tWidth As Double
         tWidth = 0
         Dim tx As Double, ty As Double
@@ -68,9 +66,7 @@ Partial Public Class ACADInterfaceDlg
         Dim mtOut As Double
         Dim tch As Double
         Dim i As Integer
-        ' The full heading width is the sum of k(1) to k(33). Before scaling, the entries other
-        ' than k(CHAINAGE) add up to 710 units. At DIMSCALE 1 that is 710 drawing units plus
-        ' k(CHAINAGE) when its index is within 1 to 33.
+        ' The full heading width is the sum of k(1) to k(33): 730 units before scaling.
         For i = 1 To 33
             tWidth = tWidth + k(i)
         Next i
@@ -505,15 +501,15 @@ Partial Public Class ACADInterfaceDlg
         y2 = y1 - sh * 5 * DimScale
         MR_DrawLine(acadDoc, x1, y1, x2, y2, True, drawSpace, ColumnsLayer)
 
-        ' Excavation spans k(24), k(CHAINAGE) and k(26). Its caption sits on the sh * 1 line,
+        ' Excavation spans k(24), k(25) and k(26). Its caption sits on the sh * 1 line,
         ' above the underline at sh * 2.
-        tx = pt(0) + tch + (k(24) + k(CHAINAGE) + k(26)) / 2
+        tx = pt(0) + tch + (k(24) + k(25) + k(26)) / 2
         ty = pt(1) - (hh + vh + sh * 1) * DimScale
         MR_InsertText(acadDoc, "Excavation (m3)", tx, ty, th, 0, drawSpace, "M", textStyle, ValueLayer, "", False)
 
         x1 = pt(0) + tch
         y1 = pt(1) - (hh + vh + sh * 2) * DimScale
-        x2 = x1 + k(24) + k(CHAINAGE) + k(26)
+        x2 = x1 + k(24) + k(25) + k(26)
         y2 = y1
         MR_DrawLine(acadDoc, x1, y1, x2, y2, True, drawSpace, ColumnsLayer)
 
@@ -528,11 +524,11 @@ Partial Public Class ACADInterfaceDlg
         y2 = y1 - sh * 3 * DimScale
         MR_DrawLine(acadDoc, x1, y1, x2, y2, True, drawSpace, ColumnsLayer)
 
-        tx = pt(0) + tch + k(CHAINAGE) / 2
+        tx = pt(0) + tch + k(25) / 2
         ty = pt(1) - (hh + vh + sh * 2.5) * DimScale
         MR_InsertText(acadDoc, "Ends", tx, ty, th, 0, drawSpace, "M", textStyle, ValueLayer, "", False)
 
-        tch = tch + k(CHAINAGE)
+        tch = tch + k(25)
         x1 = pt(0) + tch
         y1 = pt(1) - (hh + vh + sh * 2) * DimScale
         x2 = x1

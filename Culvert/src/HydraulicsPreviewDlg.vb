@@ -220,12 +220,8 @@ Public Class HydraulicsPreviewDlg
     End Sub
 
     Private Sub pdHydraulics_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles pdHydraulics.PrintPage
-        Dim grDrawArea As Graphics
-        grDrawArea = e.Graphics
-
-
         ' Draw content
-        DrawHydraulicsTable(grDrawArea)
+        DrawHydraulicsTable(e.Graphics)
 
     End Sub
 
@@ -588,7 +584,7 @@ Public Class HydraulicsPreviewDlg
         DrawString(g, text, New PointF(m_VertLine(7), m_HorzLine(4) - 17), New PointF(13, 7.5), ALIGNMENT_TOP, ALIGNMENT_BOTTOM)
 
         text = "(1)"
-        DrawString(g, text, New PointF(m_VertLine(7), m_HorzLine(4) - 17), New PointF(11, 16), 2, ALIGNMENT_BOTTOM)
+        DrawString(g, text, New PointF(m_VertLine(7), m_HorzLine(4) - 17), New PointF(11, 16), ALIGNMENT_BOTTOM, ALIGNMENT_BOTTOM)
 
         text = "   K|e"
         DrawString(g, text, New PointF(m_VertLine(8), m_HorzLine(4) - 17), New PointF(13, 7.5), ALIGNMENT_TOP, ALIGNMENT_BOTTOM)
@@ -606,13 +602,13 @@ Public Class HydraulicsPreviewDlg
         text = " _____" & vbNewLine & "2"
         DrawString(g, text, New PointF(m_VertLine(11), m_HorzLine(4) - 17), New PointF(13, 13), ALIGNMENT_CENTER, ALIGNMENT_BOTTOM)
         text = "(2)"
-        DrawString(g, text, New PointF(m_VertLine(11), m_HorzLine(4) - 17), New PointF(11, 16), 2, ALIGNMENT_BOTTOM)
+        DrawString(g, text, New PointF(m_VertLine(11), m_HorzLine(4) - 17), New PointF(11, 16), ALIGNMENT_BOTTOM, ALIGNMENT_BOTTOM)
 
         text = "TW"
         DrawString(g, text, New PointF(m_VertLine(12), m_HorzLine(4) - 13), New PointF(13, 7.5), ALIGNMENT_CENTER, ALIGNMENT_BOTTOM)
 
         text = "(3)"
-        DrawString(g, text, New PointF(m_VertLine(12), m_HorzLine(4) - 17), New PointF(11, 16), 2, ALIGNMENT_BOTTOM)
+        DrawString(g, text, New PointF(m_VertLine(12), m_HorzLine(4) - 17), New PointF(11, 16), ALIGNMENT_BOTTOM, ALIGNMENT_BOTTOM)
 
         text = "   h|o"
         DrawString(g, text, New PointF(m_VertLine(13), m_HorzLine(4) - 17), New PointF(13, 7.5), ALIGNMENT_TOP, ALIGNMENT_BOTTOM)
@@ -623,7 +619,7 @@ Public Class HydraulicsPreviewDlg
         text = "  HW|o"
         DrawString(g, text, New PointF(m_VertLine(15), m_HorzLine(4) - 17), New PointF(13, 7.5), ALIGNMENT_TOP, ALIGNMENT_BOTTOM)
         text = "(4)"
-        DrawString(g, text, New PointF(m_VertLine(15), m_HorzLine(4) - 17), New PointF(11, 16), 2, ALIGNMENT_BOTTOM)
+        DrawString(g, text, New PointF(m_VertLine(15), m_HorzLine(4) - 17), New PointF(11, 16), ALIGNMENT_BOTTOM, ALIGNMENT_BOTTOM)
 
         ' Comments
         text = "Comments" & vbNewLine & vbNewLine & "(Incl.Cost)"
@@ -802,90 +798,90 @@ Public Class HydraulicsPreviewDlg
         YPos = m_HorzLine(10)
         text = "Levee/Block HG"
 
-        DrawString(g, text, New PointF(XPos, YPos), New PointF(75, 16), 0, 0)
+        DrawString(g, text, New PointF(XPos, YPos), New PointF(75, 16), ALIGNMENT_TOP, ALIGNMENT_TOP)
 
         YPos = m_HorzLine(11)
         text = "Energy Dissipator"
 
-        DrawString(g, text, New PointF(XPos, YPos), New PointF(75, 16), 0, 0)
+        DrawString(g, text, New PointF(XPos, YPos), New PointF(75, 16), ALIGNMENT_TOP, ALIGNMENT_TOP)
 
         YPos = m_HorzLine(12)
         text = "Summary and Recommendations :    " + curCulvert.CulvertData.Summary
 
-        DrawString(g, text, New PointF(XPos, YPos), New PointF(250, 10), 0, 0)
+        DrawString(g, text, New PointF(XPos, YPos), New PointF(250, 10), ALIGNMENT_TOP, ALIGNMENT_TOP)
 
 
         XPos = m_VertLine(18)
         YPos = m_HorzLine(10)
         text = "Inlet Control"
 
-        DrawString(g, text, New PointF(XPos, YPos), New PointF(55, 16), 0, 0)
+        DrawString(g, text, New PointF(XPos, YPos), New PointF(55, 16), ALIGNMENT_TOP, ALIGNMENT_TOP)
 
 
         XPos = m_VertLine(18)
         YPos = m_HorzLine(11)
         text = "Outlet Control: V = Q/A" & vbNewLine & "where A corresponds to D, dc or TW" & vbNewLine & "as appropriate"
 
-        DrawString(g, text, New PointF(XPos, YPos), New PointF(55, 16), 0, 0)
+        DrawString(g, text, New PointF(XPos, YPos), New PointF(55, 16), ALIGNMENT_TOP, ALIGNMENT_TOP)
 
         XPos = m_VertLine(6)
         YPos = m_HorzLine(12)
         text = "Flags 4B.1 to 4B.4"
 
-        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), 0)
+        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), ALIGNMENT_TOP)
 
         XPos = m_VertLine(7)
         YPos = m_HorzLine(12)
         text = "HWi = HW/D x D"
 
-        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), 0)
+        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), ALIGNMENT_TOP)
 
         XPos = m_VertLine(8)
         YPos = m_HorzLine(12)
         text = "Table 10 - 1950"
 
-        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), 0)
+        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), ALIGNMENT_TOP)
 
         XPos = m_VertLine(9)
         YPos = m_HorzLine(12)
         text = "Flags 4B.5 and 4B.6"
 
-        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), 0)
+        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), ALIGNMENT_TOP)
 
         XPos = m_VertLine(10)
         YPos = m_HorzLine(12)
         text = "Flags 4B.13 to 4B.15"
 
-        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), 0)
+        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), ALIGNMENT_TOP)
 
         XPos = m_VertLine(12)
         YPos = m_HorzLine(12)
         text = "From Manning's" & vbNewLine & "Formula or flood" & vbNewLine & "records(>1m3/sec)"
 
-        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), 0)
+        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), ALIGNMENT_TOP)
 
         XPos = m_VertLine(13)
         YPos = m_HorzLine(12)
         text = "Greater of (2)&(3)"
-        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), 0)
+        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), ALIGNMENT_TOP)
 
         XPos = m_VertLine(14)
         YPos = m_HorzLine(12)
         text = "Length x Slope"
 
-        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), 0)
+        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), ALIGNMENT_TOP)
 
         XPos = m_VertLine(15)
         YPos = m_HorzLine(12)
         text = "From" & vbNewLine & "HW=Ho + ho - LSo"
 
-        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), 0)
+        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), ALIGNMENT_TOP)
 
         XPos = m_VertLine(16)
         YPos = m_HorzLine(12)
         text = "Greater of (1)&(4)"
 
-        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), 0)
+        DrawStringV(g, text, New PointF(XPos, YPos), New PointF(13, 32), ALIGNMENT_TOP)
 
 
     End Sub

@@ -26,8 +26,7 @@ Public Class StdSpecDataClass
     Private Const NOOFDIMENSIONS_RCP_PRECAST As Short = 35	 'Culvert Dimension
     Private Const NOOFDIMENSIONS_RCBC_PRECAST As Short = 32	 'Culvert Dimension
     ''' <summary>
-    ''' Exact field count for a wing reo set. Add_WingwallReoSet checks the same count as the
-    ''' literal 16.
+    ''' Exact field count for a wing reo set.
     ''' </summary>
     Private Const NOOFDIMENSIONS_WingwallReoSet As Short = 16
     Private Const NOOFDIMENSIONS_WingwallAngles As Short = 4
@@ -468,7 +467,7 @@ Public Class StdSpecDataClass
 
     Private Sub Add_WingwallReoSet(ByRef i As Short, ByRef strText As String)
         'wingtype + data
-        If GetNoOfArgs(strText) <> 16 Then Return
+        If GetNoOfArgs(strText) <> NOOFDIMENSIONS_WingwallReoSet Then Return
         ' A reo set needs exactly 16 fields, and any other count drops the line without error. The
         ' new set is the last one, so j is its index.
         m_WingwallData(i).AddReoSet()
