@@ -408,8 +408,7 @@ Public Class CulvertDataClass
         destObj.NonStdCulvert = NonStdCulvert
 
         destObj.EType = EType
-        Dim n As Short = Me.NoExtraUnitTypes
-        For i As Short = 1 To n
+        For i As Short = 1 To NoExtraUnitTypes
             destObj.AddExtraUnitType()
             destObj.ExtraUnitType(i) = Me.ExtraUnitType(i)
         Next i

@@ -172,7 +172,7 @@ Partial Public Class CulvertDataForm
 
 
         'no of slab links
-        If Trim(txtData(2).Text) <> CStr("N/A") Then
+        If Trim(txtData(2).Text) <> "N/A" Then
             'if txtdata(2).text = "N/A" then do not update value
             culdata.nSlabs = CShort(txtData(2).Text)
         End If

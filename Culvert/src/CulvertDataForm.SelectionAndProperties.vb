@@ -230,8 +230,8 @@ Partial Public Class CulvertDataForm
             txtData(enmTXT.RightEndPointHeight).Text = Format(m_CurDatum(cboChainage.SelectedIndex), "0.00")
             ' Stored batter values are shown inverted, e.g. 0.25 is shown as 4.0. This is Double
             ' division, so a stored 0 gives an infinite value rather than an error.
-            txtData(enmTXT.LeftBatterSlope).Text = Format(CDbl(1 / m_CurLeftBatter(cboChainage.SelectedIndex)), "0.0")
-            txtData(enmTXT.RightBatterSlope).Text = Format(CDbl(1 / m_curRightBatter(cboChainage.SelectedIndex)), "0.0")
+            txtData(enmTXT.LeftBatterSlope).Text = Format(1 / m_CurLeftBatter(cboChainage.SelectedIndex), "0.0")
+            txtData(enmTXT.RightBatterSlope).Text = Format(1 / m_curRightBatter(cboChainage.SelectedIndex), "0.0")
 
             'apron ground offset values
             txtData(enmTXT.LeftExistingEndOffset).Text = "-2"
@@ -279,11 +279,11 @@ Partial Public Class CulvertDataForm
                 ReDim Preserve m_CurDatum(UBound(m_CurDatum) + 1)
                 m_CurDatum(UBound(m_CurDatum)) = m_CulvertPrj.XSection(i).DatumHeight
                 ReDim Preserve m_CurSkew(UBound(m_CurSkew) + 1)
-                m_CurSkew(UBound(m_CurSkew)) = CDbl(m_CulvertPrj.XSection(i).SkewNumber)
+                m_CurSkew(UBound(m_CurSkew)) = m_CulvertPrj.XSection(i).SkewNumber
                 ReDim Preserve m_CurLeftBatter(UBound(m_CurLeftBatter) + 1)
-                m_CurLeftBatter(UBound(m_CurLeftBatter)) = CDbl(m_CulvertPrj.XSection(i).LeftBatterSlope)
+                m_CurLeftBatter(UBound(m_CurLeftBatter)) = m_CulvertPrj.XSection(i).LeftBatterSlope
                 ReDim Preserve m_curRightBatter(UBound(m_curRightBatter) + 1)
-                m_curRightBatter(UBound(m_curRightBatter)) = CDbl(m_CulvertPrj.XSection(i).RightBatterSlope)
+                m_curRightBatter(UBound(m_curRightBatter)) = m_CulvertPrj.XSection(i).RightBatterSlope
             End If
         Next i
 
@@ -313,7 +313,7 @@ Partial Public Class CulvertDataForm
     Private Sub tabControl1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tabControl1.SelectedIndexChanged
         ' Every visit to the apron tab re-enables the apron fields and checks the apron length
         ' again.
-        Select Case CType(tabControl1, TabControl).SelectedIndex
+        Select Case tabControl1.SelectedIndex
 
             Case CType(enmTAB.General, Integer)
                 ConstList.lngHelpTopic = 2005

@@ -193,7 +193,7 @@ Partial Public Class CulvertDataForm
 #Region "'Data Validation Routines - needed here "
     Private Function ValidateCulvertData() As Boolean
         ' Switches to the first tab before any Focus call below.
-        CType(Me.tabControl1, TabControl).SelectedIndex = 0
+        Me.tabControl1.SelectedIndex = 0
         ' Validate the culvert name
 
         If cboCulvertName.SelectedIndex < 0 And cboNonStdCulvertName.SelectedIndex < 0 Then

@@ -35,7 +35,7 @@ Partial Public Class CulvertDataForm
             End With
         Else
             With m_NonStdSpecData
-                For i = 1 To CShort(.NoOfCulverts)
+                For i = 1 To .NoOfCulverts
                     If m_NonStdSpecData(i).LikeCulvertName = cboNonStdCulvertName.Text Then
                         RCBCMaxCoverfill = m_NonStdSpecData.BackfillData.RCBCMaxBackfillCov * 1000
                         Exit For

@@ -73,13 +73,9 @@ Public Class CulvertModelDlg
         For intCount = 0 To intMax
             Dim CulvertData As CulvertDataClass = m_CulvertPrj.Culvert(intCount + 1).CulvertData
             ' Right-aligns to a fixed width, e.g. tag 7 becomes " 7".
-            Dim strId As String = String.Format("{0,2}", CulvertData.CulvertTag)
-            Dim strChainage As String = String.Format("{0,11}", CulvertData.Chainage)
-
-
-            strTemp(0) = strId
+            strTemp(0) = String.Format("{0,2}", CulvertData.CulvertTag)
             strTemp(1) = CulvertData.CulvertName
-            strTemp(2) = strChainage
+            strTemp(2) = String.Format("{0,11}", CulvertData.Chainage)
 
             dgCulverts.Rows.Add(strTemp)
         Next

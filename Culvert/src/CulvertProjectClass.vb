@@ -107,7 +107,7 @@ Public Class CulvertProjectClass
     d = 0
     For LabsCount = 2 To 4
       ' Only the first character of the Mid result reaches Asc.
-      Xtemp = Asc(CStr(Mid(Xlab, LabsCount, LabsCount)))
+      Xtemp = Asc(Mid(Xlab, LabsCount, LabsCount))
       Select Case Xtemp
         Case 48 To 57
           a = CShort(Xtemp - 48)
@@ -1294,7 +1294,7 @@ Public Class CulvertProjectClass
     PopulateDrainageScheduleTable(drainageSchedule)
     scheduleTable = CType(drainageSchedule.Tables("DrainageSchedule"), DsDrainageSchedule.DrainageScheduleDataTable)
 
-    For Each col As DataColumn In CType(scheduleTable.Columns, DataColumnCollection)
+    For Each col As DataColumn In scheduleTable.Columns
       colc += 1
       With CType(sheet.Cells(1, colc), Range)
         .WrapText = False
@@ -1306,12 +1306,12 @@ Public Class CulvertProjectClass
     firstControlColumn = colc
 
     'Create the data rows
-    For ir As Integer = 0 To CInt(scheduleTable.Rows.Count - 1)
+    For ir As Integer = 0 To scheduleTable.Rows.Count - 1
       colc = 0
       rowc += 1
 
-      For jc As Integer = 0 To CInt(scheduleTable.Columns.Count - 1)
-        Dim dt As Object = CType(scheduleTable.Rows(ir).Item(jc), Object)
+      For jc As Integer = 0 To scheduleTable.Columns.Count - 1
+        Dim dt As Object = scheduleTable.Rows(ir).Item(jc)
         colc += 1
         With CType(sheet.Cells(rowc, colc), Range)
           .Value2 = dt
@@ -1326,10 +1326,10 @@ Public Class CulvertProjectClass
 
       'Create references in the test sheet to the control sheet
       rowc = 1
-      For ir As Integer = 0 To CInt(scheduleTable.Rows.Count - 1)
+      For ir As Integer = 0 To scheduleTable.Rows.Count - 1
         colc = firstControlColumn + 1
         rowc += 1
-        For jc As Integer = 0 To CInt(scheduleTable.Columns.Count - 1)
+        For jc As Integer = 0 To scheduleTable.Columns.Count - 1
           colc += 1
           ' The control copy of schedule column k goes in column N+1+k, where N is the number of
           ' schedule columns, so column N+1 stays empty. With 40 columns, column 42 reads Control
@@ -1345,10 +1345,10 @@ Public Class CulvertProjectClass
       rowc = 1
       Dim rng As Microsoft.Office.Interop.Excel.Range = Nothing
       Dim fc As FormatCondition = Nothing
-      For ir As Integer = 0 To CInt(scheduleTable.Rows.Count - 1)
+      For ir As Integer = 0 To scheduleTable.Rows.Count - 1
         colc = 0
         rowc += 1
-        For jc As Integer = 0 To CInt(scheduleTable.Columns.Count - 1)
+        For jc As Integer = 0 To scheduleTable.Columns.Count - 1
           colc += 1
           ' Each visible cell is compared with its hidden copy in column N+1+k, the same offset
           ' the reference formulas use, so the two offsets must change together. Cells that differ

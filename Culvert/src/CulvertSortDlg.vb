@@ -185,7 +185,7 @@ Public Class CulvertSortDlg
     Private Sub ApplyChanges()
         For ix As Short = 1 To ListView1.Items.Count
             Dim nNo As Integer = Trim(ListView1.Items(ix - 1).SubItems(4).Text)
-            Dim project As CulvertClass = m_CulvertPrj(CShort(ix))
+            Dim project As CulvertClass = m_CulvertPrj(ix)
             ' Data is read from the snapshot, not from m_CulvertPrj, because earlier passes of
             ' this loop overwrite slots in m_CulvertPrj. If row 1 shows original culvert 3,
             ' culvert 3's data is copied into slot 1.

@@ -363,7 +363,6 @@ Public Class PlotManagerForm
         Dim captionHt As Double
         Dim insertDatumPnt As New CulvertLibrary.PointClass
         Dim TextWidth As Double
-        Dim ret As SizeF
 
         ' Split the description into captions and find the longest one
         captions = Split(culvert.GetXSectionDesc, Environment.NewLine)
@@ -463,8 +462,7 @@ Public Class PlotManagerForm
         If captionWidth < Math.Abs(UperPnt.X - LowerPnt.X) * 1000 / ComVariables.Options.Print.HorizontalScale Then
             captionWidth = Math.Abs(UperPnt.X - LowerPnt.X) * 1000 / ComVariables.Options.Print.HorizontalScale
         End If
-        ret = New SizeF(captionWidth, captionHt)
-        Return ret
+        Return New SizeF(captionWidth, captionHt)
     End Function
 
     Private Sub PlotCulvert(ByVal g As Graphics, ByVal culvert As CulvertClass, _

@@ -487,11 +487,7 @@ Public Class StdSpecDimDlg
             End If '-------RCP_PRECAST
 
             If .CulvertType = "RCBC" Then
-                ' SD refers to the same object as SelCulvertDim, so the inner With reads the same
-                ' values.
-                Dim SD As CulvertDimClass
-                SD = SelCulvertDim
-                With SD
+                With SelCulvertDim
                     rowIndex = DataGridView1.Rows.Add
                     row = DataGridView1.Rows.Item(rowIndex)
                     row.Cells(0).Value = "Total width"
@@ -637,10 +633,7 @@ Public Class StdSpecDimDlg
             End If  '---------RCBC
 
             If .CulvertType = "RCBC_PRECAST" Then
-                Dim SD As CulvertDimClass
-                SD = SelCulvertDim
-
-                With SD
+                With SelCulvertDim
                     rowIndex = DataGridView1.Rows.Add
                     row = DataGridView1.Rows.Item(rowIndex)
                     row.Cells(0).Value = "Total width"

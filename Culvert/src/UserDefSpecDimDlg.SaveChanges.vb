@@ -34,7 +34,7 @@ Partial Public Class UserDefSpecDimDlg
         ' The edited name goes to LikeCulvertType. The branches below are chosen by CulvertType,
         ' so editing the name does not change which rows are read.
         m_SelCulvertDim.LikeCulvertType = likeTypeLabel
-        m_SelCulvertDim.CulvertID = Trim(CStr(txtCulvertId.Text))
+        m_SelCulvertDim.CulvertID = Trim(txtCulvertId.Text)
 
         'get dim
         'rcp
