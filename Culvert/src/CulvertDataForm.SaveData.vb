@@ -32,23 +32,23 @@ Partial Public Class CulvertDataForm
         'option group optBackfillType()
         Select Case culdata.BackfillType
             Case 1
-                optBackfillType(1).Checked = True
+                optBackfillType(OPT_BackfillType_Embankment).Checked = True
             Case 2
-                optBackfillType(2).Checked = True
+                optBackfillType(OPT_BackfillType_Trench).Checked = True
             ' Values other than 1 or 2 show option 1.
             Case Else
-                optBackfillType(1).Checked = True 'for default value
-                optBackfillType(2).Checked = False
+                optBackfillType(OPT_BackfillType_Embankment).Checked = True 'for default value
+                optBackfillType(OPT_BackfillType_Trench).Checked = False
         End Select
         'option group optBackfillSupport()
         Select Case culdata.BackfillSupport
             Case 1
-                optBackfillSupport(1).Checked = True
+                optBackfillSupport(OPT_BackfillSupport_H2).Checked = True
             Case 2
-                optBackfillSupport(2).Checked = True
+                optBackfillSupport(OPT_BackfillSupport_HS3).Checked = True
             Case Else
-                optBackfillSupport(1).Checked = True 'for default value
-                optBackfillSupport(2).Checked = False
+                optBackfillSupport(OPT_BackfillSupport_H2).Checked = True 'for default value
+                optBackfillSupport(OPT_BackfillSupport_HS3).Checked = False
         End Select
         'rcp overlay cover textbox
         If culdata.RCPOverlayCov > m_StdSpecData.BackfillData.RCPMinOverlayCov Then
@@ -84,13 +84,13 @@ Partial Public Class CulvertDataForm
         ' Values other than 1 or 2 leave the option buttons and offset textbox as they were.
         Select Case culdata.CSPIPBackfillType
             Case 1
-                optCSPIPBackfillType(1).Checked = True
+                optCSPIPBackfillType(OPT_CSPIPEmbankment).Checked = True
                 ' The embankment offset is shown but cannot be edited.
                 txtData(12).Enabled = False
                 txtData(12).Text = CStr(m_CSPIPBedOh_Emb)
                 labData(21).Text = "Trench Side Zone Width:"
             Case 2
-                optCSPIPBackfillType(2).Checked = True
+                optCSPIPBackfillType(OPT_CSPIPTrench).Checked = True
                 txtData(12).Enabled = True
                 txtData(12).Visible = True
                 labData(21).Enabled = True
@@ -99,12 +99,12 @@ Partial Public Class CulvertDataForm
                 labData(21).Text = "Trench Side Zone Width:" & Environment.NewLine & "(min 550mm max 650mm)"
         End Select
         'option group optCSPIPBedMat()
-        optCSPIPBedMat(1).Checked = True 'set default
+        optCSPIPBedMat(OPT_CSPIPBedMatFirm).Checked = True 'set default
         Select Case culdata.CSPIPBedMat
             Case 2
-                optCSPIPBedMat(2).Checked = True
+                optCSPIPBedMat(OPT_CSPIPBedMatRock).Checked = True
             Case 1
-                optCSPIPBedMat(1).Checked = True
+                optCSPIPBedMat(OPT_CSPIPBedMatFirm).Checked = True
         End Select
     End Sub
 #End Region
@@ -139,9 +139,9 @@ Partial Public Class CulvertDataForm
         End If
 
         'option group optCSPIPStyle()
-        If optCSPIPStyle(1).Checked Then
+        If optCSPIPStyle(OPT_CSPIPHelical).Checked Then
             culdata.CSPIPStyle = 1
-        ElseIf optCSPIPStyle(2).Checked Then
+        ElseIf optCSPIPStyle(OPT_CSPIPNestable).Checked Then
             culdata.CSPIPStyle = 2
         Else
             culdata.CSPIPStyle = 2 'set as default
@@ -149,9 +149,9 @@ Partial Public Class CulvertDataForm
         'pipe class combobox
         culdata.PipeClass = cboPipeClass.Text
         'option group optJointtype()
-        If optJointtype(1).Checked Then
+        If optJointtype(OPT_Butt).Checked Then
             culdata.JointType = "Butt Joint"
-        ElseIf optJointtype(2).Checked Then
+        ElseIf optJointtype(OPT_RubberRing).Checked Then
             culdata.JointType = "Rubber Ring"
         Else
             culdata.JointType = "Butt Joint" 'set as default
@@ -350,18 +350,18 @@ Partial Public Class CulvertDataForm
 
     Private Sub SaveData_Fill(ByRef culdata As CulvertDataClass)
         'option group optBackfillType()
-        If optBackfillType(1).Checked Then
+        If optBackfillType(OPT_BackfillType_Embankment).Checked Then
             culdata.BackfillType = 1 'fill beneath
-        ElseIf optBackfillType(2).Checked Then
+        ElseIf optBackfillType(OPT_BackfillType_Trench).Checked Then
             culdata.BackfillType = 2 'fill on top
         Else
             culdata.BackfillType = 1 'set default backfill type as fill beneath culvert
         End If
 
         'option group optBackfillSupport()
-        If optBackfillSupport(1).Checked Then
+        If optBackfillSupport(OPT_BackfillSupport_H2).Checked Then
             culdata.BackfillSupport = 1 'no
-        ElseIf optBackfillSupport(2).Checked Then
+        ElseIf optBackfillSupport(OPT_BackfillSupport_HS3).Checked Then
             culdata.BackfillSupport = 2 'yes
         Else
             culdata.BackfillSupport = 1 'set default backfill below carriage as no
@@ -374,10 +374,10 @@ Partial Public Class CulvertDataForm
         culdata.BackfillBedDth = CDbl(txtData(15).Text) / 1000 'convert mm  to m
         'option group optCSPIPBackfillType()
         culdata.CSPIPBackfillType = 1
-        If optCSPIPBackfillType(1).Checked Then
+        If optCSPIPBackfillType(OPT_CSPIPEmbankment).Checked Then
             culdata.CSPIPBackfillType = 1 'backfill beneath
             culdata.CSPIPBedOh = CDbl(m_CSPIPBedOh_Emb) / 1000
-        ElseIf optCSPIPBackfillType(2).Checked Then
+        ElseIf optCSPIPBackfillType(OPT_CSPIPTrench).Checked Then
             culdata.CSPIPBackfillType = 2 'backfill on top
             culdata.CSPIPBedOh = CDbl(m_CSPIPBedOh_Emb) / 1000
             Dim dblCSPIPBedOffset As Double = 0
@@ -396,9 +396,9 @@ Partial Public Class CulvertDataForm
         End If
         'option group optCSPIPBedMat()
         culdata.CSPIPBedMat = 1 'backfill sand
-        If optCSPIPBedMat(1).Checked Then
+        If optCSPIPBedMat(OPT_CSPIPBedMatFirm).Checked Then
             culdata.CSPIPBedMat = 1
-        ElseIf optCSPIPBedMat(2).Checked Then
+        ElseIf optCSPIPBedMat(OPT_CSPIPBedMatRock).Checked Then
             culdata.CSPIPBedMat = 2
         End If
     End Sub

@@ -80,7 +80,7 @@ Partial Public Class CulvertDataForm
                         txtData(enmTXT.CellGap).Text = CStr((.Culvert(CShort(i)).gap * 1000))
                     Else
                         ' Option 1 selects the helical gap; otherwise the nestable gap is used.
-                        If optCSPIPStyle(1).Checked Then
+                        If optCSPIPStyle(OPT_CSPIPHelical).Checked Then
                             txtData(enmTXT.CellGap).Text = CStr((.Culvert(CShort(i)).CSPIPGapHelical * 1000))
                         Else
                             txtData(enmTXT.CellGap).Text = CStr((.Culvert(CShort(i)).CSPIPGapNestable * 1000))
@@ -98,7 +98,7 @@ Partial Public Class CulvertDataForm
                         ' With option 1 checked, the allowed range collapses to the single Emb
                         ' value. Otherwise it runs from the trench minimum to the trench maximum.
                         ' CShort throws OverflowException if a scaled value is above 32767.
-                        If optCSPIPBackfillType(1).Checked Then
+                        If optCSPIPBackfillType(OPT_CSPIPEmbankment).Checked Then
                             m_CSPIPBedOh_Min = CShort(m_CSPIPBedOh_Emb)
                             m_CSPIPBedOh_Max = CShort(m_CSPIPBedOh_Emb)
 
@@ -175,7 +175,7 @@ Partial Public Class CulvertDataForm
                     If cul_type = "RCP" Or cul_type = "RCP_PRECAST" Or cul_type = "RCBC" Then
                         txtData(enmTXT.CellGap).Text = CStr((.Culvert(CShort(j)).gap * 1000))
                     Else
-                        If optCSPIPStyle(1).Checked Then
+                        If optCSPIPStyle(OPT_CSPIPHelical).Checked Then
                             txtData(enmTXT.CellGap).Text = CStr((m_StdSpecData.Culvert(CShort(j)).CSPIPGapHelical * 1000))
                         Else
                             txtData(enmTXT.CellGap).Text = CStr((m_StdSpecData.Culvert(CShort(j)).CSPIPGapNestable * 1000))

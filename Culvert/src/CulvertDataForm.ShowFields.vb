@@ -152,7 +152,7 @@ Partial Public Class CulvertDataForm
         Me.fraData(26).Location = New Point(10, 10)
         Me.fraData(26).Enabled = True
         Me.fraData(26).Visible = True
-        If Me.optCSPIPBackfillType(2).Checked Then
+        If Me.optCSPIPBackfillType(OPT_CSPIPTrench).Checked Then
             Me.txtData(12).Enabled = True
             Me.txtData(12).Visible = True
             Me.labData(21).Enabled = True
@@ -166,7 +166,7 @@ Partial Public Class CulvertDataForm
         Else
             ' Any backfill other than option 2 is switched to option 1. The width box stays
             ' visible but disabled and shows the embankment value.
-            Me.optCSPIPBackfillType(1).Checked = True ' otherwise set it to the embankment backfill type.
+            Me.optCSPIPBackfillType(OPT_CSPIPEmbankment).Checked = True ' otherwise set it to the embankment backfill type.
             Me.txtData(12).Enabled = False
             Me.txtData(12).Visible = True
             Me.labData(21).Visible = True
@@ -494,12 +494,12 @@ Partial Public Class CulvertDataForm
         SelectItemByName(cboUnitLengths, culdata.UnitType)
 
         'jointtype for CSPIP
-        Me.optCSPIPStyle(1).Checked = True
+        Me.optCSPIPStyle(OPT_CSPIPHelical).Checked = True
         Select Case culdata.CSPIPStyle
             Case 1
-                Me.optCSPIPStyle(1).Checked = True ' "Helical Pipe"
+                Me.optCSPIPStyle(OPT_CSPIPHelical).Checked = True ' "Helical Pipe"
             Case 2
-                Me.optCSPIPStyle(2).Checked = True ' "Nestable pipe"
+                Me.optCSPIPStyle(OPT_CSPIPNestable).Checked = True ' "Nestable pipe"
         End Select
 
         ' Index 0 is the fallback pipe class. Setting SelectedIndex to 0 throws if the list is
@@ -508,12 +508,12 @@ Partial Public Class CulvertDataForm
         SelectItemByName(cboPipeClass, culdata.PipeClass)
 
         ' Butt joint is the fallback for any JointType other than the two names below.
-        Me.optJointtype(1).Checked = True ' button 1 is checked if joint type is butt joint
+        Me.optJointtype(OPT_Butt).Checked = True ' button 1 is checked if joint type is butt joint
         Select Case culdata.JointType
             Case "Butt Joint"
-                Me.optJointtype(1).Checked = True
+                Me.optJointtype(OPT_Butt).Checked = True
             Case "Rubber Ring"
-                Me.optJointtype(2).Checked = True
+                Me.optJointtype(OPT_RubberRing).Checked = True
         End Select
 
         Me.txtData(17).Text = culdata.CulvertTag
@@ -576,7 +576,7 @@ Partial Public Class CulvertDataForm
                             ' Non-RCP/RCBC types take the helical or nestable gap according to the
                             ' style set above. That is why the style must be loaded before this
                             ' block.
-                            If Me.optCSPIPStyle(1).Checked Then ' Helical Pipe
+                            If Me.optCSPIPStyle(OPT_CSPIPHelical).Checked Then ' Helical Pipe
                                 Me.txtData(21).Text = m_StdSpecData(i).CSPIPGapHelical * 1000.0    ' m to mm
                             Else
                                 Me.txtData(21).Text = m_StdSpecData(i).CSPIPGapNestable * 1000.0    ' m to mm
@@ -596,7 +596,7 @@ Partial Public Class CulvertDataForm
                         culdata.CulvertType = "RCBC" Then
                             Me.txtData(21).Text = m_NonStdSpecData(i).gap * 1000.0    ' m to mm
                         Else
-                            If Me.optCSPIPStyle(1).Checked Then ' Helical Pipe
+                            If Me.optCSPIPStyle(OPT_CSPIPHelical).Checked Then ' Helical Pipe
                                 Me.txtData(21).Text = m_NonStdSpecData(i).CSPIPGapHelical * 1000.0   ' m to mm
                             Else
                                 Me.txtData(21).Text = m_NonStdSpecData(i).CSPIPGapNestable * 1000.0  ' m to mm

@@ -87,7 +87,7 @@ Partial Public Class CulvertDataForm
     ''' to the minimum.
     ''' </summary>
     Private Sub Validate_CSPIPBedOh()
-        If optCSPIPBackfillType(2).Checked = True Then
+        If optCSPIPBackfillType(OPT_CSPIPTrench).Checked = True Then
             If IsNumeric(txtData(12).Text) Then
                 If CDbl(txtData(12).Text) < m_CSPIPBedOh_Trench_Min Then
                     MsgBox("Invalid Data: Bedding overhang must be specified as a numeric value greater than " & m_CSPIPBedOh_Trench_Min, MsgBoxStyle.OKOnly, "Error: Invalid Data")
@@ -449,12 +449,12 @@ Partial Public Class CulvertDataForm
         ' CheckedChanged fires for both the button being cleared and the button being set, so this
         ' runs twice per switch. Deciding from the current Checked states makes both runs give the
         ' same result.
-        If optCSPIPBackfillType(1).Checked = True Then
+        If optCSPIPBackfillType(OPT_CSPIPEmbankment).Checked = True Then
             txtData(12).Enabled = False
             ' Embankment backfill fixes the overhang at m_CSPIPBedOh_Emb and locks the box.
             txtData(12).Text = CStr(m_CSPIPBedOh_Emb)
             labData(21).Text = "Trench Side Zone Width:"
-        ElseIf optCSPIPBackfillType(2).Checked = True Then
+        ElseIf optCSPIPBackfillType(OPT_CSPIPTrench).Checked = True Then
 
             txtData(12).Enabled = True
             txtData(12).Visible = True
@@ -522,7 +522,7 @@ Partial Public Class CulvertDataForm
         ' The IndexSTD() > -1 test limits the update to standard culverts; for other culverts box
         ' 21 keeps its value. Gaps are scaled by 1000, so a stored 0.05 shows as 50.
         If IndexSTD() > -1 Then
-            If optCSPIPStyle(1).Checked = True Then
+            If optCSPIPStyle(OPT_CSPIPHelical).Checked = True Then
                 txtData(21).Text = CStr(m_StdSpecData(CShort(IndexSTD())).CSPIPGapHelical * 1000)
             Else
                 txtData(21).Text = CStr(m_StdSpecData(CShort(IndexSTD())).CSPIPGapNestable * 1000)
