@@ -610,9 +610,7 @@ Partial Public Class CulvertDataForm
     End Sub
 
     Private Sub UpdateData4LocationTab(ByRef culdata As CulvertDataClass, ByRef CulvertObj As CulvertClass)
-        Dim DefaultCulvert As CulvertDataClass
         System.Diagnostics.Trace.WriteLine("Enter updateDataforlocationTab")
-        DefaultCulvert = culdata
         Me.cboMasterAlign.SelectedIndex = -1
         SelectItemByName(cboMasterAlign, culdata.DataMasterAlignment)
         System.Diagnostics.Trace.WriteLine("masteralign.selectedindex=" & cboMasterAlign.SelectedIndex)
@@ -621,23 +619,23 @@ Partial Public Class CulvertDataForm
         SelectItemByName(cboChainage, culdata.Chainage)
         System.Diagnostics.Trace.WriteLine("cbochainage.selectedindex=" & cboChainage.SelectedIndex)
         SetupFieldsAfterChangingChainage()
-        Me.txtData(4).Text = DefaultCulvert.SkewNo
-        Me.txtData(36).Text = Format(DefaultCulvert.InputCulvertLength, "0.000")
+        Me.txtData(4).Text = culdata.SkewNo
+        Me.txtData(36).Text = Format(culdata.InputCulvertLength, "0.000")
         ' The slope is stored as a fraction and shown as a percentage, for example 0.025 gives
         ' "2.5".
-        Me.txtData(37).Text = Format(DefaultCulvert.InputCulvertSlope * 100.0#, "0.0#")
+        Me.txtData(37).Text = Format(culdata.InputCulvertSlope * 100.0#, "0.0#")
 
-        Me.chkLeftEndPointFixed.Checked = DefaultCulvert.LeftEndFixed
+        Me.chkLeftEndPointFixed.Checked = culdata.LeftEndFixed
         System.Diagnostics.Trace.WriteLine("LeftInvertPoint (2)=" & CulvertObj.LeftInvertPoint.X)
 
         ' Invert points come from CulvertObj, not from culdata.
         Me.txtData(5).Text = Format(CulvertObj.LeftInvertPoint.X, "0.000")
         Me.txtData(6).Text = Format(CulvertObj.LeftInvertPoint.Z, "0.000")
-        Me.txtData(22).Text = Format(DefaultCulvert.LeftExistingEnd.X, "0.000")
-        Me.txtData(23).Text = Format(DefaultCulvert.LeftExistingEnd.Z, "0.000")
+        Me.txtData(22).Text = Format(culdata.LeftExistingEnd.X, "0.000")
+        Me.txtData(23).Text = Format(culdata.LeftExistingEnd.Z, "0.000")
 
 
-        Me.chkRightEndPointFixed.Checked = DefaultCulvert.RightEndFixed
+        Me.chkRightEndPointFixed.Checked = culdata.RightEndFixed
         Me.txtData(7).Text = Format(CulvertObj.RightInvertPoint.X, "0.000")
         Me.txtData(8).Text = Format(CulvertObj.RightInvertPoint.Z, "0.000")
 
@@ -654,24 +652,24 @@ Partial Public Class CulvertDataForm
         End If
 
         ' Length and slope are written again after their enabled state is set.
-        Me.txtData(36).Text = Format(DefaultCulvert.InputCulvertLength, "0.000")
-        Me.txtData(37).Text = Format(DefaultCulvert.InputCulvertSlope * 100.0#, "0.0#")
+        Me.txtData(36).Text = Format(culdata.InputCulvertLength, "0.000")
+        Me.txtData(37).Text = Format(culdata.InputCulvertSlope * 100.0#, "0.0#")
 
-        Me.txtData(24).Text = Format(DefaultCulvert.RightExistingEnd.X, "0.000")
-        Me.txtData(25).Text = Format(DefaultCulvert.RightExistingEnd.Z, "0.000")
+        Me.txtData(24).Text = Format(culdata.RightExistingEnd.X, "0.000")
+        Me.txtData(25).Text = Format(culdata.RightExistingEnd.Z, "0.000")
 
         'add to culvert tag
-        Me.chkAddToCulvert.Checked = DefaultCulvert.AddToCulvert
+        Me.chkAddToCulvert.Checked = culdata.AddToCulvert
 
         'CSPIP ends
-        Me.chkCSPIPLeftEnd.Checked = DefaultCulvert.CSPIPLeftEnd
-        Me.chkCSPIPRightEnd.Checked = DefaultCulvert.CSPIPRightEnd
+        Me.chkCSPIPLeftEnd.Checked = culdata.CSPIPLeftEnd
+        Me.chkCSPIPRightEnd.Checked = culdata.CSPIPRightEnd
 
         'catchment details
-        Me.txtData(18).Text = Format(DefaultCulvert.CatchmentArea, "0.00")
-        Me.txtData(19).Text = Format(DefaultCulvert.Discharge, "0.00")
-        System.Diagnostics.Trace.WriteLine(".ari=" & DefaultCulvert.ARI.ToString)
-        Me.txtData(20).Text = DefaultCulvert.ARI.ToString
+        Me.txtData(18).Text = Format(culdata.CatchmentArea, "0.00")
+        Me.txtData(19).Text = Format(culdata.Discharge, "0.00")
+        System.Diagnostics.Trace.WriteLine(".ari=" & culdata.ARI.ToString)
+        Me.txtData(20).Text = culdata.ARI.ToString
 
 
         If m_NewFrom12D Then
@@ -696,7 +694,6 @@ Partial Public Class CulvertDataForm
             Me.cboChainage.Enabled = False
             Me.cboMasterAlign.Enabled = False
         End If
-        DefaultCulvert = Nothing
 
     End Sub
 

@@ -122,7 +122,7 @@ Partial Module ProcessVolumes
                 ' turn direction set by m_Dir. So ptb1y lies cd.ApronCOWd away from the back edge,
                 ' square to it. The line through ptb1y at hangle runs parallel to the back edge
                 ' and bounds the cutoff strip.
-                ptb1y = LocatePoint(TempApronBackWingArrayW1, cd.ApronCOWd, hangle - 1.5707963267948966 * m_Dir)
+                ptb1y = LocatePoint(TempApronBackWingArrayW1, cd.ApronCOWd, hangle - Math.PI / 2 * m_Dir)
                 If cd.WingwallType = WingwallTypes.FlaredWingWalls Then
                     ' ptf2 is taken on the W1 wing line and ptf1 on the W2 wing line. Every face
                     ' below therefore pairs ptf2 with wgTopElev_w1 and ptf1 with wgTopElev_w2.
