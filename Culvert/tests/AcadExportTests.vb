@@ -57,14 +57,10 @@ Public Class AcadExportTests
             dlg.txtScaleFactor.DataBindings(0).WriteValue()
             Assert.Equal(500.0, options.ScaleFactor)
             ' Under a comma-decimal culture the typed point still marks the decimals.
-            Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-            Try
-                dlg.txtOffset.Text = "2.5"
-                dlg.txtOffset.DataBindings(0).WriteValue()
-            Finally
-                Threading.Thread.CurrentThread.CurrentCulture = culture
-            End Try
+            InCulture("de-DE", Sub()
+                                   dlg.txtOffset.Text = "2.5"
+                                   dlg.txtOffset.DataBindings(0).WriteValue()
+                               End Sub)
             Assert.Equal(2.5, options.ExtraOffset)
             dlg.btnCancel.PerformClick()
         End Using

@@ -84,17 +84,13 @@ Public Class PlotManagerTests
             Assert.True(options.Monochrome)
         End Using
         ' Under a comma-decimal culture the typed point still marks the decimals.
-        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-        Try
-            Using dlg As New FrmPrintOptions(options)
-                dlg.Show()
-                dlg.Controls("txtVerticalGap").Text = "2.5"
-                CType(dlg.Controls("btnOk"), Button).PerformClick()
-            End Using
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = culture
-        End Try
+        InCulture("de-DE", Sub()
+                               Using dlg As New FrmPrintOptions(options)
+                                   dlg.Show()
+                                   dlg.Controls("txtVerticalGap").Text = "2.5"
+                                   CType(dlg.Controls("btnOk"), Button).PerformClick()
+                               End Using
+                           End Sub)
         Assert.Equal(2.5, options.VerticalGap)
     End Sub
 

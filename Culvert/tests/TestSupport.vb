@@ -56,4 +56,17 @@ Module TestSupport
     Public Sub AnswerNextMessageBox(ByVal answer As DialogResult)
         WhenDialogShows(Sub(box) box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = answer.ToString()).PerformClick())
     End Sub
+
+    ''' <summary>
+    ''' Runs the action under the named culture, then gives the thread its own culture back.
+    ''' </summary>
+    Public Sub InCulture(ByVal name As String, ByVal action As Action)
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(name)
+        Try
+            action()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
 End Module
