@@ -330,7 +330,7 @@ Partial Public Class ACADInterfaceDlg
         x1 = pt(0) + tch
         y1 = pt(1) - (hh + vh + sh * 2) * DimScale
         x2 = x1
-        y2 = y1 - sh * 5 * DimScale
+        y2 = y1 - sh * 3 * DimScale
         MR_DrawLine(acadDoc, x1, y1, x2, y2, True, drawSpace, ColumnsLayer)
 
         tx = pt(0) + tch + k(14) / 2
@@ -341,7 +341,7 @@ Partial Public Class ACADInterfaceDlg
         x1 = pt(0) + tch
         y1 = pt(1) - (hh + vh + sh * 2) * DimScale
         x2 = x1
-        y2 = y1 - sh * 5 * DimScale
+        y2 = y1 - sh * 3 * DimScale
         MR_DrawLine(acadDoc, x1, y1, x2, y2, True, drawSpace, ColumnsLayer)
 
         tx = pt(0) + tch + k(15) / 2
