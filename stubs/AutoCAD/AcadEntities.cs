@@ -68,6 +68,7 @@ namespace AutoCAD
         public string StyleName { get; set; } = "Standard";
         public double Height { get; set; }
         public double ScaleFactor { get; set; } = 1;
+        public double Rotation { get; set; }
 
         /// <summary>Left-aligned text sits at its insertion point, any other at its alignment point.</summary>
         private double[] At { get { return Alignment == AcAlignment.acAlignmentLeft || TextAlignmentPoint == null ? InsertionPoint : TextAlignmentPoint; } }

@@ -30,8 +30,7 @@ namespace AutoCAD
 
     public enum AcLineWeight
     {
-        acLnWt018 = 18, acLnWt025 = 25, acLnWt035 = 35, acLnWt050 = 50, acLnWt070 = 70, acLnWt100 = 100, acLnWt140 = 140, acLnWt200 = 200,
-        ac018 = 18, ac025 = 25, ac035 = 35, ac050 = 50, ac070 = 70, ac100 = 100, ac140 = 140, ac200 = 200
+        acLnWt018 = 18, acLnWt025 = 25, acLnWt035 = 35, acLnWt050 = 50, acLnWt070 = 70, acLnWt100 = 100, acLnWt140 = 140, acLnWt200 = 200
     }
 
     public enum ACAD_LWEIGHT { acLnWt025 = 25, acLnWt035 = 35, acLnWt050 = 50 }
