@@ -151,6 +151,7 @@ Partial Public Class ACADInterfaceDlg
         ' The insertion point is set again after the attachment point and direction, so the chosen
         ' attachment point sits at insertPtX, insertPtY.
         mtext.insertionPoint = insertionPoint
+        mtext.Rotation = rotation
         ' The object must be regenerated before GetBoundingBox so the box reflects the new height,
         ' alignment and direction.
         mtext.Update()

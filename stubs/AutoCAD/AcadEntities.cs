@@ -87,6 +87,7 @@ namespace AutoCAD
         public AcLineSpacingStyle LineSpacingStyle { get; set; } = AcLineSpacingStyle.acLineSpacingStyleAtLeast;
         public string StyleName { get; set; } = "Standard";
         public double Height { get; set; } = 2.5;
+        public double Rotation { get; set; }
 
         /// <summary>Paragraphs (\P) wrap at Width when it isn't 0; lines are 5/3 of the height apart.
         /// Format codes ({, }, \x...;) take no room, \U+xxxx one character.</summary>
