@@ -153,6 +153,7 @@ Partial Public Class ACADInterfaceDlg
         ' This final box is the origin for every translated point below. Anything added to
         ' tmpedgelist2 after this would not move the origin.
         tmpedgelist2.GetBoundingBox(tmppoint1, tmppoint2)
+        tmppoint1.Z = Math.Min(tmppoint1.Z, tmppoint5.Z)
 
         tmppoint14 = insertPt
         ' Left-aligns the description with the culvert outline rather than with the widened
