@@ -280,8 +280,9 @@ Public Class CulvertClass
 
         ' standard drawing details
         destObj.SD1174 = Me.SD1174
-        destObj.SD1303 = False
-        destObj.SD1305 = False
+        destObj.SD1303 = Me.SD1303
+        destObj.SD1304 = Me.SD1304
+        destObj.SD1305 = Me.SD1305
         destObj.SD1316 = Me.SD1316
         destObj.SD1317 = Me.SD1317
         destObj.SD1318 = Me.SD1318
