@@ -518,8 +518,8 @@ Public Class CulvertDataClass
         ReDim Preserve m_ExtraUnitType(NoExtraUnitTypes + 1)
     End Sub
     Public Sub AddAvailMattThick()
-        ' The parentheses pass WingwallType by value, so the callee cannot change it.
-        m_ApronData.AddAvailMattThick((WingwallType))
+        ' The parentheses pass ApronType by value, so the callee cannot change it.
+        m_ApronData.AddAvailMattThick((ApronType))
     End Sub
     ''' <summary>
     ''' The index is passed ByRef, so the callee can change the caller's variable.
@@ -2578,6 +2578,7 @@ Public Class CulvertDataClass
         Dim leftEndStr As String
         Dim rightEndStr As String
         '---General information---
+        Desc = inFile.GetString(section, CULVERT_Desc, "")
         CulvertTag = inFile.GetString(section, CULVERT_CulvertTag, "")
         DataMasterAlignment = inFile.GetString(section, CULVERT_MasterAlignment, "-1")
         Chainage = inFile.GetString(section, CULVERT_Chainage, "0")
@@ -2785,7 +2786,7 @@ Public Class CulvertDataClass
                 Case 2
                     .CSPIPBedMat = BEDMAT_ROCK
                 Case Else
-                    .BackfillType = 0
+                    .CSPIPBedMat = 0
             End Select
             .CSPIPBedOh = CDbl(inFile.GetString(section, CULVERT_CSPIPBackfillBedOH, "0"))
             ' Unknown or missing apron types become NO_APRON, and 2 is stored as MATTRESS.
