@@ -165,6 +165,7 @@ Partial Public Class CulvertDataForm
             EnableApplicableData()
 
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub btnDimensions_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDimensions.Click
@@ -237,6 +238,7 @@ Partial Public Class CulvertDataForm
 
         Finally
             CulvertDims = Nothing
+            dlg.Dispose()
             dlg = Nothing
 
             'Reset the current help topic
