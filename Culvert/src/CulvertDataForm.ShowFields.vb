@@ -592,7 +592,7 @@ Partial Public Class CulvertDataForm
                 If m_NonStdSpecData(i).LikeCulvertName = Me.cboNonStdCulvertName.Text Then
 
                     If CDbl(Me.txtData(21).Text) <= 0 Then
-                        If culdata.CulvertType = "RCP" Or
+                        If culdata.CulvertType = "RCP" Or culdata.CulvertType = "RCP_PRECAST" Or
                         culdata.CulvertType = "RCBC" Then
                             Me.txtData(21).Text = m_NonStdSpecData(i).gap * 1000.0    ' m to mm
                         Else
