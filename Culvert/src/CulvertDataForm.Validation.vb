@@ -317,6 +317,11 @@ Partial Public Class CulvertDataForm
     End Sub
     Private Function Validate_SkewNumber(Optional ByVal CulType As String = "") As Boolean
         Validate_SkewNumber = True
+        If Not Information.IsNumeric(txtData(4).Text) Then
+            MsgBox("Invalid Data: Skew number must be specified as a numeric value", MsgBoxStyle.OkOnly, "Error: Invalid Data")
+            txtData(4).Focus()
+            Return False
+        End If
         ' Precast types must be 90 within 0.0001. When CulType is left empty, the general range
         ' rules apply.
         If CulType = "RCP_PRECAST" Or _
