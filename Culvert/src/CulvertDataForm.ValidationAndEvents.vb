@@ -422,7 +422,7 @@ Partial Public Class CulvertDataForm
         Select Case chk.Name
             Case "chkAggressEnv"
                 lngHelpTopic = 2051
-            Case "chkLeftEndPointFixed", "chkRightEndPointFixed", "chkCSPIPLeftEnd", "chkCSPIPRightEnd", "chkAddToCulvert", "chkLengthAndSlope_Use"
+            Case "chkLeftEndPointFixed", "chkRightEndPointFixed", "chkCSPIPLeftEnd", "chkCSPIPRightEnd", "chkAddToCulvert", "chkUseLengthAndSlope"
                 lngHelpTopic = 2017
             Case "chkLeftApronCOWall", "chkRightApronCOWall"
                 lngHelpTopic = 2055
@@ -579,8 +579,8 @@ Partial Public Class CulvertDataForm
 
             If chkRightEndPointFixed.Checked = True Then
                 ' Setting chkRightEndPointFixed.Checked to False below raises its CheckedChanged
-                ' handler. That handler negates box 37 once more and clears chkUseLengthAndSlope,
-                ' so box 37 leaves this branch carrying both negations.
+                ' handler. With the left box already checked, that handler leaves box 37 alone and
+                ' clears chkUseLengthAndSlope, so box 37 leaves this branch negated once.
                 txtData(37).Text = CStr(-CDbl(txtData(37).Text))
                 chkRightEndPointFixed.Checked = False
             End If
@@ -603,14 +603,15 @@ Partial Public Class CulvertDataForm
 
         If chkRightEndPointFixed.Checked = True Then
 
-            ' Box 37 is negated on every change of this box, whether checked or unchecked. CDbl
+            ' Box 37 is negated on every change of this box, except when it is cleared while the
+            ' left box is checked. CDbl
             ' needs box 37 to hold numeric text at that moment.
             txtData(37).Text = CStr(-CDbl(txtData(37).Text))
             ' If the left box was checked, clearing it raises its handler. Because the left box is
             ' then unchecked, that handler only refreshes chkUseLengthAndSlope.Enabled.
             chkLeftEndPointFixed.Checked = False
 
-        Else
+        ElseIf chkLeftEndPointFixed.Checked = False Then
 
             txtData(37).Text = CStr(-CDbl(txtData(37).Text))
 
