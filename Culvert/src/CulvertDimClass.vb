@@ -212,6 +212,7 @@ Public Class CulvertDimClass
         m_CSPIPBedOh_Trench_Min = 0.0R
         m_CSPIPBedOh_Trench_Max = 0.0R
 
+        m_CSPIPOverlayCover = 0.0R
         m_CSPIPOverlayCover_nestable = 0.0R
         m_CSPIPOverlayCover_helical = 0.0R
         m_CSPIPApronLen = 0.0R
@@ -237,6 +238,20 @@ Public Class CulvertDimClass
         m_KDim_RCBC_PRECAST = 0.0R
 
         m_BaseThick_Precast = 0.0R
+
+        m_T1_dim_RCP_PRECAST = 0.0R
+        m_T2_dim_RCP_PRECAST = 0.0R
+        m_T3_dim_RCP_PRECAST = 0.0R
+        m_T4_dim_RCP_PRECAST = 0.0R
+        m_T5_dim_RCP_PRECAST = 0.0R
+        m_T6_dim_RCP_PRECAST = 0.0R
+
+        m_T1_dim_RCBC_PRECAST = 0.0R
+        m_T2_dim_RCBC_PRECAST = 0.0R
+        m_T3_dim_RCBC_PRECAST = 0.0R
+        m_T4_dim_RCBC_PRECAST = 0.0R
+        m_T5_dim_RCBC_PRECAST = 0.0R
+        m_T6_dim_RCBC_PRECAST = 0.0R
     End Sub
     Public Sub CopyDataTo(ByRef destObj As Culvert.CulvertDimClass)
         ' The destination is reset first, so it starts from the defaults and none of its earlier
@@ -313,6 +328,7 @@ Public Class CulvertDimClass
         destObj.CSPIPBedOhTrenchMin = CSPIPBedOhTrenchMin
         destObj.CSPIPBedOhTrenchMax = CSPIPBedOhTrenchMax
 
+        destObj.CSPIPOverlayCover = CSPIPOverlayCover
         destObj.CSPIPOverlayCoverNestable = CSPIPOverlayCoverNestable
         destObj.CSPIPOverlayCoverHelical = CSPIPOverlayCoverHelical
         destObj.CSPIPApronLen = CSPIPApronLen
