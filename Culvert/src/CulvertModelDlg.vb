@@ -53,6 +53,7 @@ Public Class CulvertModelDlg
             m_ExportDirectory = ExportDirBrowser.SelectedPath
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
+        ExportDirBrowser.Dispose()
         Me.Close()
     End Sub
 
