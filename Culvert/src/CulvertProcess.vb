@@ -800,7 +800,7 @@ handler:
         Dim kstep As Short = 1
         ' The right extension counts unit types in reverse order while still stepping from its
         ' left end.
-        If iSection = 3 Then
+        If iSection = 3 And Not cd.UnitContinuous Then
             stUnit = cd.nUnitTypes
             EndUnit = 1
             kstep = -1
