@@ -212,7 +212,7 @@ Partial Public Class CulvertMainForm
         End If
         CulvertProject = New CulvertProjectClass
         CulvertProject.LoadFromFile(fileSpec, StdSpecData, NonStdSpecData, progressBar)
-        CurrentFileSpec = fileSpec
+        CurrentFileSpec = CulvertProject.Filespec
         AddRecentFile(fileSpec)
         SaveSetting(SettingsAppName, DEF_General, GENERAL_DataDir, IO.Path.GetDirectoryName(fileSpec))
         UpdateTitle()

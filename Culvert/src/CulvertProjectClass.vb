@@ -96,7 +96,7 @@ Public Class CulvertProjectClass
   Private Function CrossLabs(ByRef Xlab As String) As Integer
     ' Converts the base-36 characters 2 to 4 of a point label to a number
     Dim a As Short
-    Dim b As Short
+    Dim b As Integer
     Dim c As Short
     Dim d As Short
     Dim LabsCount As Short
@@ -308,6 +308,7 @@ Public Class CulvertProjectClass
           End If
         Loop
       Catch ex As Exception
+        readError = 1
         MessageBox.Show("Error in loading cross-section file: " & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
       Finally
         ' Close the StreamReader object on exit
@@ -330,7 +331,7 @@ Public Class CulvertProjectClass
               Dim args() As String = fileData.Split(CChar(","))
               ' Only the first matching record is used. The Exit Do below ends the search after
               ' its point list.
-              If args(5).IndexOf("7706") > 0 Then
+              If args(5).IndexOf("7706") >= 0 Then
                 FoundMasters = True
                 Dim masterALabel As String = GetArg(args(3), 2)
                 Dim masterEndX As Double = Math.Abs(Double.Parse(masterALabel.Trim))
@@ -386,6 +387,7 @@ Public Class CulvertProjectClass
           End If
         End If
       Catch ex As Exception
+        readError = 1
         MessageBox.Show("Error in loading cross-section file: " & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
       Finally
         ' Close the StreamReader object on exit
@@ -474,6 +476,7 @@ Public Class CulvertProjectClass
         End If 'fileData
       Loop
     Catch ex As Exception
+      ErrInFile = 1
       MessageBox.Show("Error loading 12D cross-section file: " & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
     Finally
       ' Close the StreamReader object on exit
@@ -785,6 +788,8 @@ Public Class CulvertProjectClass
       ' This runs last because it matches culvert chainages against the loaded cross-sections.
       CheckAlignments()
     Catch ex As Exception
+      Initialize()
+      Filespec = Nothing
       MessageBox.Show("Error in loading Culvert project file: " & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
     Finally
       progressBar.Visible = False
@@ -900,8 +905,8 @@ Public Class CulvertProjectClass
   Public Sub MakeTestWorkbook()
     Dim missingValue = Missing.Value
     Dim rowc As Integer = 1
-    ' Every ".cpj" in the path is replaced, so "Road.cpj" becomes "Road_Test.xls".
-    Dim testworkbook As String = Filespec.Replace(".cpj", "_Test.xls")
+    ' Every ".cpj" in the path, in any case, is replaced, so "Road.cpj" becomes "Road_Test.xls".
+    Dim testworkbook As String = Microsoft.VisualBasic.Strings.Replace(Filespec, ".cpj", "_Test.xls", Compare:=CompareMethod.Text)
     If File.Exists(testworkbook) Then
       If MessageBox.Show("A regression test workbook already exists for this project. Do you want to replace it?",
                          "Culvert",
@@ -981,7 +986,7 @@ Public Class CulvertProjectClass
   <EnvironmentPermission(SecurityAction.LinkDemand, Unrestricted:=True)>
   Public Sub ReplaceTestSheet()
     Dim missingValue = Missing.Value
-    Dim testworkbook As String = Filespec.Replace(".cpj", "_Test.xls")
+    Dim testworkbook As String = Microsoft.VisualBasic.Strings.Replace(Filespec, ".cpj", "_Test.xls", Compare:=CompareMethod.Text)
 
     If Not File.Exists(testworkbook) Then
       MessageBox.Show("A test workbook for this project does not exist. Please make a test workbook first.", "Culvert", MessageBoxButtons.OK, MessageBoxIcon.Warning)
