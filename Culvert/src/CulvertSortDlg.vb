@@ -144,6 +144,12 @@ Public Class CulvertSortDlg
     Private Sub MoveItems(ByVal bUp As Boolean)
         Dim bMoved As Boolean
 
+        If Me.ListView1.FocusedItem Is Nothing Then
+            Exit Sub
+        End If
+        ' A manual move replaces any column sort, so the list must not re-sort on insert.
+        Me.ListView1.ListViewItemSorter = Nothing
+
         Dim nIndex As Integer = Me.ListView1.FocusedItem.Index
         Dim oPrevItem As ListViewItem = Me.ListView1.FocusedItem
         ' The clone carries every subitem, including the hidden original position, to the new
