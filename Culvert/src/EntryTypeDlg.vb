@@ -42,6 +42,15 @@ Public Class EntryTypeDlg
 
     End Sub
 
+    Private Sub EntryTypeDlg_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+
+        ' Any close other than OK (including the title-bar close box) counts as cancelled.
+        If Me.DialogResult <> System.Windows.Forms.DialogResult.OK Then
+            m_want_cross_sections = -1
+        End If
+
+    End Sub
+
     Public Property Want_Cross_Sections() As Short
         Get
             Return m_want_cross_sections
