@@ -262,8 +262,7 @@ Public Class HydraulicsPreviewDlg
 
         ' 3. Checker Information
         text = "Checker/Reviewer:"
-        ' The 4.5 mm row step is rounded during conversion, so with m_yEdge = 2 this row lands at
-        ' 6 mm, not 6.5 mm.
+        ' With m_yEdge = 2 and the 4.5 mm row step, this row lands at 6.5 mm.
         DrawString(g, text, New PointF(labelX, m_yEdge + 4.5), New PointF(135, 4))
         text = curCulvert.CulvertData.CheckerName
         DrawString(g, text, New PointF(labelX + 30, m_yEdge + 4.5), New PointF(135, 4))
@@ -970,7 +969,9 @@ Public Class HydraulicsPreviewDlg
 
             ' The em size of 12 is in page units, about 0.12 inch tall on a printer. The path is
             ' filled rather than drawn as text so it can be rotated.
-            pSource.AddString(text, New FontFamily("Times New Roman"), FontStyle.Regular, 12, New PointF(pt.X + 5, pt.Y + 5), strFormat)
+            Using fntFamily As New FontFamily("Times New Roman")
+                pSource.AddString(text, fntFamily, FontStyle.Regular, 12, New PointF(pt.X + 5, pt.Y + 5), strFormat)
+            End Using
 
             ' Rotate it by rotation degree.
             curMatrix.RotateAt(270, New PointF(pt.X, pt.Y))
@@ -1114,10 +1115,10 @@ Public Class HydraulicsPreviewDlg
 
     End Sub
     'Converts mm to pixels.
-    Private Function MMToPixel(ByVal gr As Graphics, ByVal ValInMm As Integer) As Double
+    Private Function MMToPixel(ByVal gr As Graphics, ByVal ValInMm As Double) As Double
         ' Converts millimetres to hundredths of an inch, which is what GraphicsUnit.Display means
-        ' on a printer. For example, 10 mm gives 39.37. The Integer parameter rounds fractional
-        ' millimetres before converting, so 4.5 becomes 4, 7.5 becomes 8 and 6.5 becomes 6.
+        ' on a printer. For example, 10 mm gives 39.37. Fractional millimetres are kept as
+        ' given.
         Return 100 * ValInMm / 25.4
 
     End Function
