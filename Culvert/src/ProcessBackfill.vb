@@ -79,7 +79,6 @@ Module ProcessBackfill
             Excavation_Volumes()
         End If
 
-        If cd.IsCulvertLarge Then Excavation_ends()
         Excavation_ends()
         Trace.WriteLine("cs.fbm out=" & cs.FBM)
         'put schd values into model
@@ -551,7 +550,7 @@ Module ProcessBackfill
         If cd.CSPIPBedMat = 2 Then tmpbedthick = cd.CSPIPBedThickRock
         cs.BSP = Totwd * tmpbedthick * m_dist_bet_foots
 
-        m_dist_bet_heads = Math.Sqrt(((CulvertObj.RightInvertUnderHeadWall.X - CulvertObj.LeftInvertUnderHeadWall.X) ^ 2) + ((CulvertObj.RightInvertUnderHeadWall.Z - CulvertObj.LeftInvertUnderHeadWall.Z) ^ 2))
+        m_dist_bet_heads = Math.Sqrt(((CulvertObj.RightInvertUnderHeadWall.X - CulvertObj.LeftInvertUnderHeadWall.X) ^ 2) + ((CulvertObj.RightInvertUnderHeadWall.Z - CulvertObj.LeftInvertUnderHeadWall.Z) ^ 2)) - cs.ActualLength_Existing
         totht = cd.ExtWd - cd.LegThick + m_OverlayCover
         area = (Totwd * totht) - (cd.nCells * Math.PI * ((cd.ExtWd / 2) ^ 2))
 
@@ -1033,9 +1032,10 @@ Module ProcessBackfill
         End If
         For i = 1 To m_No_of_Xsect_Points
             If m_Xsect_NatDth(i).X > temp_right_point.X Then
-                ' At the first ground point beyond the existing end, the ground is interpolated at
-                ' that end and span is added for the depth below the invert.
-                left_nat_at_exist_edge = span + (m_Xsect_NatDth(i - 1).Z + (((temp_right_point.X - m_Xsect_NatDth(i - 1).X) / (m_Xsect_NatDth(i).X - m_Xsect_NatDth(i - 1).X)) * (m_Xsect_NatDth(i).Z - m_Xsect_NatDth(i - 1).Z))) - temp_right_point.Y
+                ' At the first ground point beyond the existing end, when a ground point precedes
+                ' it, the ground is interpolated at that end and span is added for the depth below
+                ' the invert.
+                If i > 1 Then left_nat_at_exist_edge = span + (m_Xsect_NatDth(i - 1).Z + (((temp_right_point.X - m_Xsect_NatDth(i - 1).X) / (m_Xsect_NatDth(i).X - m_Xsect_NatDth(i - 1).X)) * (m_Xsect_NatDth(i).Z - m_Xsect_NatDth(i - 1).Z))) - temp_right_point.Y
                 Exit For
             Else
                 Trace.WriteLine("m_xsect_natdth(i).x" & m_Xsect_NatDth(i).X)
