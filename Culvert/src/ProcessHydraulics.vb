@@ -49,7 +49,7 @@ Else
 End If
 Y = KA + KB * X + KC * X ^ 2 + KD * X ^ 3 + Ke * X ^ 4 + KF * X ^ 5
 ' 30.48/100 converts feet to metres.
-HW3 = d * (Y - Slope * SC) * 30.48 / 100
+HW3 = d * (Y - Math.Abs(Slope) * SC) * 30.48 / 100
 If Fs Then
   cdx.InletHeadwater = CulvertObj.LeftInvertPoint.Z + HW3
 Else
