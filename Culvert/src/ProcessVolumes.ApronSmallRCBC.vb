@@ -209,6 +209,7 @@ Partial Module ProcessVolumes
                         With m_CulvertObj(m_CulvertObj.NoOfModelFaces)
                             .ModelLabel = "Apron_" & m_Side & "1T"
                             NewModelPoint(m_CulvertObj(m_CulvertObj.NoOfModelFaces), ApronTop(7))
+                            NewModelPoint(m_CulvertObj(m_CulvertObj.NoOfModelFaces), ApronTop(8))
                             NewModelPoint(m_CulvertObj(m_CulvertObj.NoOfModelFaces), ptmp)
                             NewModelPoint(m_CulvertObj(m_CulvertObj.NoOfModelFaces), ApronTop(5))
                             NewModelPoint(m_CulvertObj(m_CulvertObj.NoOfModelFaces), ApronTop(6))
@@ -735,7 +736,7 @@ Partial Module ProcessVolumes
                         NewModelPoint(m_CulvertObj(m_CulvertObj.NoOfModelFaces), ApronOrigBase(i))
                     Next i
 
-                    If m_Dir = -1 Then
+                    If m_Dir = 1 Then
                         Reverse_Points(m_CulvertObj(m_CulvertObj.NoOfModelFaces))
                     End If
 
@@ -747,7 +748,7 @@ Partial Module ProcessVolumes
                         NewModelPoint(m_CulvertObj(m_CulvertObj.NoOfModelFaces), ApronNewBase(i))
                     Next i
 
-                    If m_Dir = -1 Then
+                    If m_Dir = 1 Then
                         Reverse_Points(m_CulvertObj(m_CulvertObj.NoOfModelFaces))
                     End If
 
