@@ -218,16 +218,16 @@ skip_wng_adj:
             LD2(N) = 0
         Next N
         ' Steps along the wing from the head by the bar centres of the set for the current height.
-        ' The height is recomputed as (head height - WingFrHt) x (length - distance) / length, and
-        ' the walk ends once it is at or below WingFrHt. Example: head 3.0, WingFrHt 1.0, length
-        ' 5.0 and centres 0.2 give 2.0 x 4.8 / 5 = 1.92 after the first step. Bar centres must be
-        ' positive or the loop never ends.
+        ' The height is recomputed as WingFrHt + (head height - WingFrHt) x (length - distance) /
+        ' length, and the walk ends once it is at or below WingFrHt. Example: head 3.0, WingFrHt
+        ' 1.0, length 5.0 and centres 0.2 give 1.0 + 2.0 x 4.8 / 5 = 2.92 after the first step.
+        ' Bar centres must be positive or the loop never ends.
         Do While (CURR_HT > cd.WingFrHt)
             ' The set found before the step gives the spacing, and the set found after it gives
             ' the bar counted. An index of 0 still advances the walk but counts no bar.
             N = cd.WingwallData(4).GetReoSetIndex(CURR_HT)
             D1 += cd.WingD1BarC(N)
-            CURR_HT = (m_HeadHtFromInvert - cd.WingFrHt) * (WING_LENGTH - D1) / WING_LENGTH
+            CURR_HT = cd.WingFrHt + (m_HeadHtFromInvert - cd.WingFrHt) * (WING_LENGTH - D1) / WING_LENGTH
             N = cd.WingwallData(4).GetReoSetIndex(CURR_HT)
             If N > 0 Then
                 ' The deduction from the bar's A + B length is larger for 20 diameter bars.
@@ -267,7 +267,7 @@ skip_wng_adj:
         Do While (CURR_HT > cd.WingFrHt)
             N = cd.WingwallData(4).GetReoSetIndex(CURR_HT)
             D2 += cd.WingD2BarC(N)
-            CURR_HT = (m_HeadHtFromInvert - cd.WingFrHt) * (WING_LENGTH - D2) / WING_LENGTH
+            CURR_HT = cd.WingFrHt + (m_HeadHtFromInvert - cd.WingFrHt) * (WING_LENGTH - D2) / WING_LENGTH
             N = cd.WingwallData(4).GetReoSetIndex(CURR_HT)
             If N > 0 Then
                 'compute reo added
