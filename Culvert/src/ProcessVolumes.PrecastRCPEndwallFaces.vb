@@ -388,7 +388,7 @@ Partial Module ProcessVolumes
         cs.RightW2Len = cs.w2len
 
         ' store the headwall type 
-        Update_ModelValue_Text(m_CulvertObj, "Headwall", "L", "Type", "Precast")
+        Update_ModelValue_Text(m_CulvertObj, "Headwall", m_Side, "Type", "Precast")
 
     End Sub
 
