@@ -106,10 +106,10 @@ Partial Module ProcessVolumes
         ' The offset changes sign with the side, so the cover distance is applied in the opposite
         ' sense on R; e.g. (1.0 + 0.3) * 0.02 = 0.026 on L and -0.026 on R.
         If m_Side = "L" Then
-            tempSw = cd.HeadWd + cd.T3_dim_RCP_PRECAST
+            tempSw = cd.HeadWd + cd.T3_dim_RCBC_PRECAST
             temp_cover_dist = tempSw * m_CulvertSlope
         Else
-            tempSw = -(cd.HeadWd + cd.T3_dim_RCP_PRECAST)
+            tempSw = -(cd.HeadWd + cd.T3_dim_RCBC_PRECAST)
             temp_cover_dist = tempSw * m_CulvertSlope
         End If
 
@@ -384,7 +384,7 @@ Partial Module ProcessVolumes
 
 
         End If
-        Update_ModelValue_Text(m_CulvertObj, "Headwall", "L", "Type", "Precast")
+        Update_ModelValue_Text(m_CulvertObj, "Headwall", m_Side, "Type", "Precast")
 
     End Sub
 
