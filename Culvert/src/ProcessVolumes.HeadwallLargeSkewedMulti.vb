@@ -99,6 +99,7 @@ Partial Module ProcessVolumes
             ' Sloped wings add the horizontal run of the wall height on the wing slope. For
             ' example, HeadHeight + tmpDepth of 0.5 and WingSlope 2 give 0.4 + 0.25 = 0.65. A
             ' WingSlope of 0 gives an infinite length, not an error.
+            tmpDepth = -m_CulvertSlope * HeadWidth
             tmpLength = 0.4 + (HeadHeight + tmpDepth) / cd.WingSlope
         End If
 
@@ -241,7 +242,7 @@ Partial Module ProcessVolumes
         tmpPt_front.Z = dTopHt_W1
         NewModelPoint(mf, tmpPt_front)
 
-        tmpPt_front.Z = dTopHt_W1 - HeadHeight
+        tmpPt_front.Z = dTopHt_W1 - HeadHeight - tmpDepth
 
         NewModelPoint(mf, tmpPt_front)
         'reverse head end - typically this is B1 unless in the perp roadway case - then it is B2
@@ -269,7 +270,7 @@ Partial Module ProcessVolumes
         tmpPt_Top.Z = dTopHt_W2
         NewModelPoint(mf, tmpPt_Top)
 
-        tmpPt_Top.Z = dTopHt_W2 - HeadHeight
+        tmpPt_Top.Z = dTopHt_W2 - HeadHeight - tmpDepth
         NewModelPoint(mf, tmpPt_Top)
 
 
