@@ -361,7 +361,6 @@ Partial Module ProcessVolumes
       Get_Headwall_Coords_LargePipeBackHoles(bkpoint, HW_width, F1Height_Back, F2Height_Back)
 
       If cd.CulvertType = "RCP_PRECAST" Then
-         Get_Headwall_Coords_LargePipeBackHoles(bkpoint, HW_width, F1Height_Back, F2Height_Back)
 
          If (m_Side = "L") Then
             ' The precast extension widens the offset by T3_dim_RCP_PRECAST, and the sign still
