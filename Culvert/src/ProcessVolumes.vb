@@ -213,8 +213,9 @@ e_handler:
 
     Private Sub SetStandardDrawingFlags()
 
-        ' Only these flags are cleared on each run. SD1243_1 and SD1243_2 are not in this list;
-        ' they are only ever set to True.
+        ' These flags are cleared on each run.
+        m_CulvertObj.SD1243_1 = False
+        m_CulvertObj.SD1243_2 = False
         m_CulvertObj.SD1174 = False
         m_CulvertObj.SD1303 = False
         m_CulvertObj.SD1304 = False
