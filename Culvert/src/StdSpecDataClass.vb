@@ -803,7 +803,7 @@ Public Class StdSpecDataClass
                                         m_Standard_Item.End_UnReinforced_Concrete = CShort(strTemp.Substring(30))
                                     ElseIf strTemp.ToUpper Like "APRON_REINFORCED_CONCRETE*=*" Then
                                         m_Standard_Item.Apron_Reinforced_Concrete = CShort(strTemp.Substring(30))
-                                    ElseIf strTemp Like "APRON_UNREINFORCED_CONCRETE*=*" Then
+                                    ElseIf strTemp.ToUpper Like "APRON_UNREINFORCED_CONCRETE*=*" Then
                                         m_Standard_Item.Apron_UnReinforced_Concrete = CShort(strTemp.Substring(30))
                                     ElseIf strTemp.ToUpper Like "APRON_ROCK*=*" Then
                                         m_Standard_Item.Apron_Rock = CShort(strTemp.Substring(30))
