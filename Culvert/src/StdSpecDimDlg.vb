@@ -583,7 +583,7 @@ Public Class StdSpecDimDlg
 
                         rowIndex = DataGridView1.Rows.Add
                         row = DataGridView1.Rows.Item(rowIndex)
-                        row.Cells(0).Value = "Inside leg to edge of headwall (skew 22-45)"
+                        row.Cells(0).Value = "Inside leg to edge of headwall (skew 31-45)"
                         row.Cells(1).Value = (.X3Dim * 1000.0#)
 
                     End If
