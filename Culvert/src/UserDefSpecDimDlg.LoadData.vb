@@ -360,7 +360,7 @@ Partial Public Class UserDefSpecDimDlg
                         r.Cells(1).Value = m_to_mm(.X2Dim)
                         j = DataGridView1.Rows.Add()
                         r = DataGridView1.Rows(j)
-                        r.Cells(0).Value = "Inside leg to edge of headwall (skew 22-45)"
+                        r.Cells(0).Value = "Inside leg to edge of headwall (skew 31-45)"
                         r.Cells(1).Value = m_to_mm(.X3Dim)
                     End If
                     'Nibs

@@ -207,7 +207,7 @@ Partial Public Class UserDefSpecDimDlg
                     m_SelCulvertDim.X1Dim = CInt(Item.Cells.Item(1).Value) / 1000
                 ElseIf (ItmDim = "Inside leg to edge of headwall (skew 21-30)") Then
                     m_SelCulvertDim.X2Dim = CInt(Item.Cells.Item(1).Value) / 1000
-                ElseIf (ItmDim = "Inside leg to edge of headwall (skew 22-45)") Then
+                ElseIf (ItmDim = "Inside leg to edge of headwall (skew 31-45)") Then
                     m_SelCulvertDim.X3Dim = CInt(Item.Cells.Item(1).Value) / 1000
                 ElseIf (ItmDim = "Nib width") Then
                     m_SelCulvertDim.NibWd = CInt(Item.Cells.Item(1).Value) / 1000
