@@ -43,11 +43,9 @@ Partial Public Class UserDefSpecDimDlg
             If String.IsNullOrEmpty(e.FormattedValue.ToString()) Then
                 DataGridView1.Rows(e.RowIndex).ErrorText = "Value must not be empty"
                 e.Cancel = True
-            End If
-
-            ' This check also runs on an empty value, which is not numeric, so an empty cell ends
-            ' up showing this message.
-            If Not (IsNumeric(e.FormattedValue.ToString)) Then
+            ' This check runs only on a non-empty value, so an empty cell keeps the message
+            ' above.
+            ElseIf Not (IsNumeric(e.FormattedValue.ToString)) Then
                 DataGridView1.Rows(e.RowIndex).ErrorText = "Value must be numeric"
                 e.Cancel = True
             End If
