@@ -104,6 +104,7 @@ Public Class XSectionClass
         '-- Copy the easy stuff
         '--
         Me.MasterPoint.CopyDataTo(destObj.m_MasterPoint)
+        destObj.MasterPointNo = MasterPointNo
         destObj.MasterAlignment = MasterAlignment
         destObj.Masterindex = Masterindex
         destObj.Chainage = Chainage
