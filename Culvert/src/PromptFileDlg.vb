@@ -43,6 +43,15 @@ Public Class PromptFileDlg
         Me.Close()
     End Sub
 
+    Private Sub PromptFileDlg_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+
+        ' Any close other than OK (including the title-bar close box) reports no file.
+        If Me.DialogResult <> System.Windows.Forms.DialogResult.OK Then
+            m_want_cross_sections = PromptFileDlg.XSectionFileType.NotRequired
+        End If
+
+    End Sub
+
     Public Property Want_Cross_Sections() As Short
         Get
             Want_Cross_Sections = m_want_cross_sections
