@@ -444,7 +444,7 @@ Partial Module ProcessVolumes
                 face(face.NoofModelPoints).X = face(1).X
                 face(face.NoofModelPoints).Y = face(1).Y
                 face(face.NoofModelPoints).Z = face(1).Z
-                If m_Dir = -1 Then Reverse_Points(face)
+                If m_Dir = 1 Then Reverse_Points(face)
                 'The second double face is bottomback that is the wall facing the structural apron base
                 m_CulvertObj.AddModelFace()
 
@@ -879,7 +879,7 @@ Partial Module ProcessVolumes
                 End If
             End If
             Change_Order(face, i)
-            If m_Dir = -1 Then Reverse_Points(face)
+            If m_Dir = 1 Then Reverse_Points(face)
 
 
             For i = 1 To 3
