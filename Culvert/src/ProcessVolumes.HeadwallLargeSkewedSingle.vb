@@ -158,7 +158,7 @@ Partial Module ProcessVolumes
 		tmpdropW2 = m_BackHeadwallW2 : tmpdropW2.Z = TopHt - cd.HeadHt - Drop : NewModelPoint(mf, tmpdropW2)
 		tmpdropW2.Z = TopHt : NewModelPoint(mf, tmpdropW2)
 		tmpdropW1.Z = TopHt : NewModelPoint(mf, tmpdropW1)
-		tmpdropW1.Z = TopHt - cd.HeadHt : NewModelPoint(mf, tmpdropW1)
+		tmpdropW1.Z = TopHt - cd.HeadHt - Drop : NewModelPoint(mf, tmpdropW1)
 		If m_Dir = -1 Then Reverse_Points(mf)
 
 
