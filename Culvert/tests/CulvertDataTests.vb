@@ -41,6 +41,14 @@ Public Class CulvertDataTests
             form.CulvertProject.LoadXSectionFile_GENIO(DataFile("xs_genio.txt"))
             Dim xs As XSectionClass = AssertSampleSection(form.CulvertProject, 1.5708)
             Assert.Equal(0, xs.NoOfSubgradePoints)
+            ' The master record's code may also follow its comma directly.
+            Dim file As String = CopyOfDataFile("xs_genio.txt")
+            IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace(", 7706", ",7706"))
+            form.CulvertProject.InitializeXSections()
+            Using refused As Timer = AnswerNextMessageBox(DialogResult.OK)
+                form.CulvertProject.LoadXSectionFile_GENIO(file)
+            End Using
+            AssertSampleSection(form.CulvertProject, 1.5708)
         End Using
     End Sub
 

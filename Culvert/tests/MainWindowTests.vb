@@ -63,6 +63,24 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub OpeningKeepsTheBackfillTypeAndLeavesNoPathToAFileItCannotRead()
+        Dim file As String = CopyOfDataFile("two.cpj")
+        Dim text As String = IO.File.ReadAllText(file)
+        Using form As CulvertMainForm = StartMainForm()
+            ' A CSP bed material other than firm or rock leaves the backfill type as read.
+            IO.File.WriteAllText(file, text.Replace("Backfill_Type=1", "Backfill_Type=1" & vbLf & "CSPIPBackfill_BEDMAT=0"))
+            form.OpenProject(file)
+            Assert.Equal(1, form.CulvertProject(1).CulvertData.BackfillType)
+            ' A file that fails part way is not kept, so Save can't write the part over it.
+            IO.File.WriteAllText(file, text.Replace("TrialCurrent=0" & vbLf & "[XSection_1]", "TrialCurrent=x" & vbLf & "[XSection_1]"))
+            AnswerNextMessageBox(DialogResult.OK)
+            form.OpenProject(file)
+            Assert.Equal("Culvert 6 - Untitled", form.Text)
+            Assert.Equal(0, form.CulvertProject.NoOfCulverts)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExitAsksBeforeLosingChanges()
         Using form As CulvertMainForm = StartMainForm()
             form.OpenProject(DataFile("two.cpj"))

@@ -54,6 +54,9 @@ Public Class QuantityTests
             ' RCP - 750 with type 4 wings: wing fabric by reo set.
             Dim s As CulvertScheduleClass = form.CulvertProject(2).CulvertSchedule
             Assert.True(s.EndReo(1) > 0)
+            ' D1 bars walk the whole 1.909 m wing (head 1.275 down to 0.3) at 0.3 centres: 6 bars.
+            Dim values As IEnumerable(Of ModelValueClass) = Enumerable.Range(1, form.CulvertProject(2).NoOfModelValues).Select(Function(i) form.CulvertProject(2).ModelValue(CShort(i)))
+            Assert.Equal(6.0, values.Where(Function(v) v.Label Like "Wing1_Left_nD1#").Sum(Function(v) CDbl(v.Value)))
             Assert.Equal("SL72", s.EndFabric(1))
             Assert.Equal("SL82", s.FabricMain)
             ' CSP, trench on rock: bedding (2 * 0.6 + 1.2) wide, 0.3 thick; mattress apron.
@@ -81,13 +84,18 @@ Public Class QuantityTests
             ' CSPl.P - 1200, one cell, skew 90, batter 0.5: cell width 1.2 + 0 + 1 = 2.2;
             ' R = Sqrt(1.2^2 + (1.2 / 0.5)^2); end reo 2.2 * (HeadDist 0.3 + R) - pi * R/2 * 0.6.
             Dim endReo As Double = 2.2 * (0.3 + Math.Sqrt(7.2)) - Math.PI * Math.Sqrt(7.2) / 2 * 0.6
+            Dim bothPits As Double = Processed(form, 4).EndsExcav
             d.CSPIPRightEnd = True
             Assert.Equal(endReo, Processed(form, 4).CSPIPEndReo, 3)
+            Dim leftPit As Double = form.CulvertProject(4).CulvertSchedule.EndsExcav
             d.CSPIPLeftEnd = True
             Dim s As CulvertScheduleClass = Processed(form, 4)
             ' Each end: mattress apron 2.2 * ApronLen 1.5; headwall end reo * 0.15 (no apron depth).
             Assert.Equal(2 * 3.3, s.ApronMattArea, 3)
             Assert.Equal(2 * endReo * 0.15, s.EndConc_Reinforced, 3)
+            ' A bevelled end has no end pit, and the other end's pit counts once.
+            d.CSPIPRightEnd = False
+            Assert.Equal(bothPits - leftPit, Processed(form, 4).EndsExcav, 3)
         End Using
     End Sub
 

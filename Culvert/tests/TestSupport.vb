@@ -35,8 +35,9 @@ Module TestSupport
 
     ''' <summary>
     ''' Runs the action on the next modal window shown on this thread, as a user would answer it.
+    ''' Disposing the timer given back stops the waiting.
     ''' </summary>
-    Public Sub WhenDialogShows(ByVal action As Action(Of Form))
+    Public Function WhenDialogShows(ByVal action As Action(Of Form)) As Timer
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    For Each open As Form In Application.OpenForms
@@ -48,14 +49,15 @@ Module TestSupport
                                    Next
                                End Sub
         timer.Start()
-    End Sub
+        Return timer
+    End Function
 
     ''' <summary>
     ''' Clicks the button of the next message box that gives this answer.
     ''' </summary>
-    Public Sub AnswerNextMessageBox(ByVal answer As DialogResult)
-        WhenDialogShows(Sub(box) box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = answer.ToString()).PerformClick())
-    End Sub
+    Public Function AnswerNextMessageBox(ByVal answer As DialogResult) As Timer
+        Return WhenDialogShows(Sub(box) box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = answer.ToString()).PerformClick())
+    End Function
 
     ''' <summary>
     ''' Runs the action under the named culture, then gives the thread its own culture back.

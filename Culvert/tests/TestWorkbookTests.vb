@@ -29,4 +29,16 @@ Public Class TestWorkbookTests
             End Using
         End Using
     End Sub
+
+    <Fact>
+    Public Sub MakeBesideAnUpperCaseProjectNameLeavesTheProjectAlone()
+        Dim project As String = Path.Combine(Path.GetDirectoryName(CopyOfDataFile("two.cpj")), "ROAD.CPJ")
+        IO.File.Copy(DataFile("two.cpj"), project)
+        Using form As CulvertMainForm = StartMainForm(), replaceAsked As Timer = AnswerNextMessageBox(DialogResult.No)
+            form.OpenProject(project)
+            form.mnuMakeTestWorkbook.PerformClick()
+        End Using
+        Assert.True(IO.File.Exists(Path.Combine(Path.GetDirectoryName(project), "ROAD_Test.xls")))
+        Assert.StartsWith("[General]", IO.File.ReadAllText(project))
+    End Sub
 End Class
