@@ -906,7 +906,7 @@ Public Class CulvertProjectClass
     Dim missingValue = Missing.Value
     Dim rowc As Integer = 1
     ' Every ".cpj" in the path, in any case, is replaced, so "Road.cpj" becomes "Road_Test.xls".
-    Dim testworkbook As String = Microsoft.VisualBasic.Strings.Replace(Filespec, ".cpj", "_Test.xls", Compare:=CompareMethod.Text)
+    Dim testworkbook As String = Replace(Filespec, ".cpj", "_Test.xls", Compare:=CompareMethod.Text)
     If File.Exists(testworkbook) Then
       If MessageBox.Show("A regression test workbook already exists for this project. Do you want to replace it?",
                          "Culvert",
@@ -986,7 +986,7 @@ Public Class CulvertProjectClass
   <EnvironmentPermission(SecurityAction.LinkDemand, Unrestricted:=True)>
   Public Sub ReplaceTestSheet()
     Dim missingValue = Missing.Value
-    Dim testworkbook As String = Microsoft.VisualBasic.Strings.Replace(Filespec, ".cpj", "_Test.xls", Compare:=CompareMethod.Text)
+    Dim testworkbook As String = Replace(Filespec, ".cpj", "_Test.xls", Compare:=CompareMethod.Text)
 
     If Not File.Exists(testworkbook) Then
       MessageBox.Show("A test workbook for this project does not exist. Please make a test workbook first.", "Culvert", MessageBoxButtons.OK, MessageBoxIcon.Warning)
