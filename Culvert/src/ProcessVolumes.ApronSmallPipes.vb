@@ -18,7 +18,7 @@ Partial Module ProcessVolumes
         Dim arraysize As Short, TPx() As Double, TPy() As Double, TPz() As Double
         Dim dApronLen As Double, dCOWLen As Double
         Dim dInvertApron As Double, dInvertCOW As Double
-        Dim d1 As Double, CutoffBearing As Double, FrontBearing As Double, AroundCorner As Double
+        Dim limitBearing As Double, CutoffBearing As Double, FrontBearing As Double, AroundCorner As Double
         Dim LastPtsApronTopFace(5) As Point3
         Dim bSides As Boolean, bIntersects As Boolean
         Dim dApronDepth As Double, CutoffWall As Point3, dTx As Double
@@ -216,12 +216,12 @@ Partial Module ProcessVolumes
 
 
                 m_Construct(4) = LocatePoint(m_tmpConstructS2, 0.4, Slope + PI)
-                ' d1 turns 85 degrees from the reversed alignment bearing toward the side given by
-                ' m_Dir, and gets one full turn added when negative. m_Construct(5) is where that
-                ' ray from m_Construct(4) meets the front edge.
-                d1 = m_AlignmentBearing + PI - m_RotateBy + (85 * PI / 180 * m_Dir)
-                If d1 < 0 Then d1 += 2 * PI
-                bSides = LSLBIntersect(m_IO(1), m_IO(11), m_Construct(4), d1, m_Construct(5))
+                ' limitBearing turns 85 degrees from the reversed alignment bearing toward the side
+                ' given by m_Dir, and gets one full turn added when negative. m_Construct(5) is where
+                ' that ray from m_Construct(4) meets the front edge.
+                limitBearing = m_AlignmentBearing + PI - m_RotateBy + (85 * PI / 180 * m_Dir)
+                If limitBearing < 0 Then limitBearing += 2 * PI
+                bSides = LSLBIntersect(m_IO(1), m_IO(11), m_Construct(4), limitBearing, m_Construct(5))
                 m_Construct(5).Z = 0
 
             End If
@@ -584,10 +584,10 @@ Partial Module ProcessVolumes
             m_Construct(2) = LocatePoint(m_tmpConstructS1, 0.4, Slope)
             m_Construct(2).Z = 0
 
-            d1 = m_AlignmentBearing + PI - m_RotateBy + (85 * PI / 180 * m_Dir)
-            If d1 < 0 Then d1 += 2 * PI
+            limitBearing = m_AlignmentBearing + PI - m_RotateBy + (85 * PI / 180 * m_Dir)
+            If limitBearing < 0 Then limitBearing += 2 * PI
 
-            bSides = LSLBIntersect(m_IO(1), m_IO(10), m_Construct(4), d1, m_Construct(5))
+            bSides = LSLBIntersect(m_IO(1), m_IO(10), m_Construct(4), limitBearing, m_Construct(5))
             m_Construct(5).Z = 0
             'DEFINES THE BOTTOM FACE
             m_CulvertObj.AddModelFace()

@@ -289,7 +289,7 @@ Partial Module ProcessVolumes
                     m_Construct(4) = LocatePoint(m_tmpConstructS2, 0.4, dtempb2 + Math.PI)
                     m_Construct(4).Z = 0
                 Else
-                    Dim tmpangle As Double
+                    Dim limitBearing As Double
                     CalcDistAndAngle(m_IO(11), m_IO(1), dtempb1, dtempb2)
 
                     ' Here the offset past corner 5 is 0.4, not 0.6. m_Construct(5) is placed
@@ -303,10 +303,10 @@ Partial Module ProcessVolumes
                     ' This has the same form as dHeadBearing, with a fixed 85 degrees turned by
                     ' m_Dir in place of SkewAngle. Adding 2*Pi once brings values between -2*Pi
                     ' and 0 into range; for example -0.3 becomes about 5.983.
-                    tmpangle = m_AlignmentBearing + Math.PI - m_RotateBy + 85 * Math.PI / 180 * m_Dir
+                    limitBearing = m_AlignmentBearing + Math.PI - m_RotateBy + 85 * Math.PI / 180 * m_Dir
 
-                    If tmpangle < 0 Then tmpangle = tmpangle + 2 * Math.PI
-                    bfound = LSLBIntersect(m_IO(1), m_IO(11), m_Construct(4), tmpangle, m_Construct(5))
+                    If limitBearing < 0 Then limitBearing = limitBearing + 2 * Math.PI
+                    bfound = LSLBIntersect(m_IO(1), m_IO(11), m_Construct(4), limitBearing, m_Construct(5))
                     m_Construct(5).Z = 0
                 End If
                 ' Base-type faces are reversed when m_Dir = 1, the opposite condition to the top
@@ -706,20 +706,20 @@ Partial Module ProcessVolumes
                 m_Construct(1) = LocatePoint(m_IO(1), 0.4, dtempb2)
                 m_Construct(1).Z = 0
 
-                Dim tmpangle As Double
-                tmpangle = m_AlignmentBearing + Math.PI - m_RotateBy + 85 * Math.PI / 180 * m_Dir
+                Dim limitBearing As Double
+                limitBearing = m_AlignmentBearing + Math.PI - m_RotateBy + 85 * Math.PI / 180 * m_Dir
 
-                If tmpangle < 0 Then tmpangle = tmpangle + 2 * Math.PI
+                If limitBearing < 0 Then limitBearing = limitBearing + 2 * Math.PI
                 Trace.WriteLine("m_dir" & m_Dir)
                 Trace.WriteLine("alignment bearng=" & m_AlignmentBearing)
                 Trace.WriteLine("m_rotateby=" & m_RotateBy)
-                Trace.WriteLine("tmp85=" & tmpangle * 180 / Math.PI)
+                Trace.WriteLine("tmp85=" & limitBearing * 180 / Math.PI)
 
                 ' Outside a skew of 60 to 120 (with a 0.0005 tolerance), m_Construct(4) takes the
                 ' value of m_Construct(3). Neither is assigned in this branch, so both come in
                 ' from outside this routine.
                 If .SkewNo + 0.0005 < 60 Or .SkewNo - 0.0005 > 120 Then m_Construct(4) = m_Construct(3)
-                bfound = LSLBIntersect(m_IO(11), m_IO(10), m_Construct(4), tmpangle, m_Construct(5))
+                bfound = LSLBIntersect(m_IO(11), m_IO(10), m_Construct(4), limitBearing, m_Construct(5))
                 m_Construct(5).Z = 0
                 ' Unlike the square branch, the base keeps each point's own level minus dThick
                 ' rather than one flat level, because the top ring spans two head levels.

@@ -115,27 +115,27 @@ Partial Module ProcessVolumes
 			Trace.WriteLine("constructbearing=" & CStr(ConstructBearing))
 			' The bearing 85 degrees from the reversed alignment, turned by m_Dir. 360 / 180 * PI
 			' is 2 * PI, and it brings a negative result back into range.
-			Dim tmp85 As Double = m_AlignmentBearing + PI - m_RotateBy + (m_Dir * (85 / 180 * PI))
-			If tmp85 < 0 Then tmp85 += 360 / 180 * PI
+			Dim limitBearing As Double = m_AlignmentBearing + PI - m_RotateBy + (m_Dir * (85 / 180 * PI))
+			If limitBearing < 0 Then limitBearing += 360 / 180 * PI
 			' When one bearing sits just past zero and the other near 2 * PI, 2 * PI is added to
 			' the small one so the min/max below compares like angles. For example,
-			' ConstructBearing 6.2 and tmp85 0.1 give tmp85 6.383, so 6.2 is kept.
-			If tmp85 < (0.5 * PI) And ConstructBearing > (1.5 * PI) Then 'Fix for warning when the bearing wraps past 360 degrees
-				tmp85 = tmp85 + (360 / 180 * PI)
-			ElseIf ConstructBearing < (0.5 * PI) And tmp85 > (1.5 * PI) Then
+			' ConstructBearing 6.2 and limitBearing 0.1 give limitBearing 6.383, so 6.2 is kept.
+			If limitBearing < (0.5 * PI) And ConstructBearing > (1.5 * PI) Then 'Fix for warning when the bearing wraps past 360 degrees
+				limitBearing = limitBearing + (360 / 180 * PI)
+			ElseIf ConstructBearing < (0.5 * PI) And limitBearing > (1.5 * PI) Then
 				ConstructBearing = ConstructBearing + (360 / 180 * PI)
 			End If
-			Trace.WriteLine("tmp85=" & CStr(tmp85))
-			Dim tmpcbearing As Double
+			Trace.WriteLine("tmp85=" & CStr(limitBearing))
+			Dim chosenBearing As Double
 			' This limits the construct line to no more than 85 degrees off the alignment. The
 			' smaller bearing is taken for m_Dir 1 and the larger for -1.
 			If (m_Dir = 1) Then
-				tmpcbearing = IIf(ConstructBearing < tmp85, ConstructBearing, tmp85)
+				chosenBearing = IIf(ConstructBearing < limitBearing, ConstructBearing, limitBearing)
 			Else
-				tmpcbearing = IIf(ConstructBearing > tmp85, ConstructBearing, tmp85)
+				chosenBearing = IIf(ConstructBearing > limitBearing, ConstructBearing, limitBearing)
 			End If
-			Trace.WriteLine("tmpcbearing=" & CStr(tmpcbearing))
-			W2blnConstructOverlaps = LBLBIntersect(m_Construct(3), tmpcbearing, m_Construct(1), m_AlignmentBearing, m_Construct(5))
+			Trace.WriteLine("tmpcbearing=" & CStr(chosenBearing))
+			W2blnConstructOverlaps = LBLBIntersect(m_Construct(3), chosenBearing, m_Construct(1), m_AlignmentBearing, m_Construct(5))
 			m_Construct(5).Z = 0
 			' Both branches leave m_Construct(4) set.
 			m_Construct(4) = m_Construct(5)
