@@ -41,10 +41,10 @@ Partial Public Class ACADInterfaceDlg
         ' Heavy table lines are drawn green at 0.50 mm, and all other lines white at 0.25 mm.
         If isHeavyTableLine = True Then
             acadEntity.Color = AutoCAD.AcColor.acGreen
-            acadEntity.Lineweight = AutoCAD.AcLineWeight.acLnWt050
+            acadEntity.Lineweight = AutoCAD.ACAD_LWEIGHT.acLnWt050
         Else
             acadEntity.Color = AutoCAD.AcColor.acWhite
-            acadEntity.Lineweight = AutoCAD.AcLineWeight.acLnWt025
+            acadEntity.Lineweight = AutoCAD.ACAD_LWEIGHT.acLnWt025
         End If
         acadEntity.Update()
         ' Releases this reference to the COM entity once the line is finished.
@@ -203,31 +203,31 @@ Partial Public Class ACADInterfaceDlg
         Select Case height
             Case Is < 2.0
                 acadEntity.Color = AutoCAD.AcColor.acCyan
-                acadEntity.Lineweight = AutoCAD.AcLineWeight.acLnWt018
+                acadEntity.Lineweight = AutoCAD.ACAD_LWEIGHT.acLnWt018
             Case Is < 3.0
                 acadEntity.Color = AutoCAD.AcColor.acWhite
-                acadEntity.Lineweight = AutoCAD.AcLineWeight.acLnWt025
+                acadEntity.Lineweight = AutoCAD.ACAD_LWEIGHT.acLnWt025
             Case Is < 4.5
                 acadEntity.Color = AutoCAD.AcColor.acYellow
-                acadEntity.Lineweight = AutoCAD.AcLineWeight.acLnWt035
+                acadEntity.Lineweight = AutoCAD.ACAD_LWEIGHT.acLnWt035
             Case Is < 6.0
                 acadEntity.Color = AutoCAD.AcColor.acGreen
-                acadEntity.Lineweight = AutoCAD.AcLineWeight.acLnWt050
+                acadEntity.Lineweight = AutoCAD.ACAD_LWEIGHT.acLnWt050
             Case Is < 8.0
                 acadEntity.Color = AutoCAD.AcColor.acBlue
-                acadEntity.Lineweight = AutoCAD.AcLineWeight.acLnWt070
+                acadEntity.Lineweight = AutoCAD.ACAD_LWEIGHT.acLnWt070
             Case Is < 14.0
                 acadEntity.Color = AutoCAD.AcColor.acMagenta
-                acadEntity.Lineweight = AutoCAD.AcLineWeight.acLnWt100
+                acadEntity.Lineweight = AutoCAD.ACAD_LWEIGHT.acLnWt100
             Case Is < 17.0
                 acadEntity.Color = 241
-                acadEntity.Lineweight = AutoCAD.AcLineWeight.acLnWt140
+                acadEntity.Lineweight = AutoCAD.ACAD_LWEIGHT.acLnWt140
             Case Is >= 17.0
                 acadEntity.Color = 170
-                acadEntity.Lineweight = AutoCAD.AcLineWeight.acLnWt200
+                acadEntity.Lineweight = AutoCAD.ACAD_LWEIGHT.acLnWt200
             Case Else
                 acadEntity.Color = AutoCAD.AcColor.acYellow
-                acadEntity.Lineweight = AutoCAD.AcLineWeight.acLnWt035
+                acadEntity.Lineweight = AutoCAD.ACAD_LWEIGHT.acLnWt035
         End Select
 
         acadEntity.Update()

@@ -77,32 +77,32 @@ Partial Public Class ACADInterfaceDlg
         Select Case height
             Case Is < 2
                 mtext.Color = AcColor.acCyan
-                mtext.Lineweight = AcLineWeight.acLnWt018
+                mtext.Lineweight = ACAD_LWEIGHT.acLnWt018
             Case Is < 3
                 mtext.Color = AcColor.acWhite
-                mtext.Lineweight = AcLineWeight.acLnWt025
+                mtext.Lineweight = ACAD_LWEIGHT.acLnWt025
             Case Is < 4.5
                 mtext.Color = AcColor.acYellow
-                mtext.Lineweight = AcLineWeight.acLnWt035
+                mtext.Lineweight = ACAD_LWEIGHT.acLnWt035
             Case Is < 6
                 mtext.Color = AcColor.acGreen
-                mtext.Lineweight = AcLineWeight.acLnWt050
+                mtext.Lineweight = ACAD_LWEIGHT.acLnWt050
             Case Is < 8
                 mtext.Color = AcColor.acBlue
-                mtext.Lineweight = AcLineWeight.acLnWt070
+                mtext.Lineweight = ACAD_LWEIGHT.acLnWt070
             Case Is < 14
                 mtext.Color = AcColor.acMagenta
-                mtext.Lineweight = AcLineWeight.acLnWt100
+                mtext.Lineweight = ACAD_LWEIGHT.acLnWt100
             Case Is < 17
                 mtext.Color = 241
-                mtext.Lineweight = AcLineWeight.acLnWt140
+                mtext.Lineweight = ACAD_LWEIGHT.acLnWt140
             Case Is >= 17
                 mtext.Color = 170
-                mtext.Lineweight = AcLineWeight.acLnWt200
+                mtext.Lineweight = ACAD_LWEIGHT.acLnWt200
 
             Case Else
                 mtext.Color = AcColor.acYellow
-                mtext.Lineweight = AcLineWeight.acLnWt035
+                mtext.Lineweight = ACAD_LWEIGHT.acLnWt035
 
         End Select
 

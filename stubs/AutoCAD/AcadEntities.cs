@@ -12,7 +12,7 @@ namespace AutoCAD
     {
         public string Layer { get; set; } = "0";
         public AcColor Color { get; set; }
-        public AcLineWeight Lineweight { get; set; }
+        public ACAD_LWEIGHT Lineweight { get; set; }
         public bool Visible { get; set; } = true;
 
         public void Update() { }

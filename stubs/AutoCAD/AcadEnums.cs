@@ -28,10 +28,8 @@ namespace AutoCAD
 
     public enum AcLineSpacingStyle { acLineSpacingStyleAtLeast = 1, acLineSpacingStyleExactly = 2 }
 
-    public enum AcLineWeight
+    public enum ACAD_LWEIGHT
     {
         acLnWt018 = 18, acLnWt025 = 25, acLnWt035 = 35, acLnWt050 = 50, acLnWt070 = 70, acLnWt100 = 100, acLnWt140 = 140, acLnWt200 = 200
     }
-
-    public enum ACAD_LWEIGHT { acLnWt025 = 25, acLnWt035 = 35, acLnWt050 = 50 }
 }
