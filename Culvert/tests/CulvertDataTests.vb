@@ -95,6 +95,12 @@ Public Class CulvertDataTests
             dlg._txtData_17.Text = "X9"
             dlg.cboCulvertName.SelectedItem = "RCP - 750"
             dlg.cboUnitLengths.SelectedIndex = 0
+            ' Fixing the right end turns the slope's sign, and fixing the left end instead turns it back.
+            dlg._txtData_37.Text = "2"
+            dlg.chkRightEndPointFixed.Checked = True
+            Assert.Equal("-2", dlg._txtData_37.Text)
+            dlg.chkLeftEndPointFixed.Checked = True
+            Assert.Equal("2", dlg._txtData_37.Text)
             dlg.btnOk.PerformClick()
             Assert.Equal(DialogResult.OK, dlg.DialogResult)
             With form.CulvertProject(1).CulvertData

@@ -19,6 +19,18 @@ Public Class HydraulicsTests
                 Assert.NotEqual(table.Rows(0)(column), table.Rows(1)(column))
                 Assert.Equal("0.00", table.Rows(2)(column))
             Next
+            ' The inlet headwater is the same whichever way the culvert falls.
+            Dim data As CulvertDataClass = form.CulvertProject(1).CulvertData
+            Dim swapEnds As Action = Sub()
+                                         Dim z As Double = data.LeftEndPoint.Z
+                                         data.LeftEndPoint.Z = data.RightEndPoint.Z
+                                         data.RightEndPoint.Z = z
+                                         ctl.Calculate()
+                                     End Sub
+            Dim inlet As Double = form.CulvertProject(1).CulvertHydraulics(2).InletHeadwater
+            swapEnds()
+            Assert.Equal(inlet, form.CulvertProject(1).CulvertHydraulics(2).InletHeadwater, 6)
+            swapEnds()
             Using dlg As New HydraulicsPreviewDlg With {.m_CulvertPrj = form.CulvertProject, .m_IdxSelCulvert = 1, .m_tblHydraulics = table}
                 dlg.Show()
                 dlg.pdHydraulics.PrintController = New Printing.PreviewPrintController
