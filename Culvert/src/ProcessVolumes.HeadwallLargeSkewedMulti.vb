@@ -93,13 +93,17 @@ Partial Module ProcessVolumes
         tmpPt_SideFace = LocatePoint(tmpPt_BotFaceAlignmnt, tmpSideLength, m_SquareBearing)
         CalcDistAndAngle(m_HeadW1Face(2), m_HeadW1Face(1), tmpLength, tmpBearing)
 
+        ' This is the fall of the culvert slope across the headwall width, and it is subtracted
+        ' from the back-edge heights. For example, slope 0.02 and HeadWidth 0.3 give -0.006, so
+        ' the back underside sits 0.006 above dTopHt - HeadHeight.
+        tmpDepth = -m_CulvertSlope * HeadWidth
+
         If cd.WingwallType = 4 Then
             tmpLength = 0.4
         Else
             ' Sloped wings add the horizontal run of the wall height on the wing slope. For
             ' example, HeadHeight + tmpDepth of 0.5 and WingSlope 2 give 0.4 + 0.25 = 0.65. A
             ' WingSlope of 0 gives an infinite length, not an error.
-            tmpDepth = -m_CulvertSlope * HeadWidth
             tmpLength = 0.4 + (HeadHeight + tmpDepth) / cd.WingSlope
         End If
 
@@ -208,11 +212,6 @@ Partial Module ProcessVolumes
             lTrueIntersect = LBLBIntersect(m_HeadW2Face(1), m_W2Bearing, tmpPt_BotFaceSkewed, m_SkewHeadBearing, m_BackHeadwallW2)
 
         End If
-
-        ' This is the fall of the culvert slope across the headwall width, and it is subtracted
-        ' from the back-edge heights. For example, slope 0.02 and HeadWidth 0.3 give -0.006, so
-        ' the back underside sits 0.006 above dTopHt - HeadHeight.
-        tmpDepth = -m_CulvertSlope * HeadWidth
 
         'B1 front
         m_CulvertObj.AddModelFace()
