@@ -476,8 +476,8 @@ Partial Module ProcessVolumes
                 face(5).Y = face(1).Y
                 face(5).Z = face(1).Z
 
-                ' The front face and S1 are reversed when m_Dir is 1. The other cutoff faces are
-                ' reversed when m_Dir is -1.
+                ' The base, the front face and S1 are reversed when m_Dir is 1. The other cutoff
+                ' faces are reversed when m_Dir is -1.
                 If m_Dir = 1 Then Reverse_Points(face)
 
                 'The front side of cutoff wall
