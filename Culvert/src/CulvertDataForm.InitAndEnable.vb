@@ -307,7 +307,7 @@ Partial Public Class CulvertDataForm
         Next i
 
         If cboApronMattThick.Items.Count > 0 Then
-            cboApronMattThick.SelectedIndex = 1
+            cboApronMattThick.SelectedIndex = Math.Min(1, cboApronMattThick.Items.Count - 1)
         End If
         ' Bedding depths are stored in metres and shown in millimetres. For example, 0.15 becomes
         ' "150 mm".

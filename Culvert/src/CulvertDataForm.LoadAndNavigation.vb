@@ -211,9 +211,9 @@ Partial Public Class CulvertDataForm
                         End If
 
                         ' The gap field is divided by 1000 before it reaches the dialog, so an
-                        ' entry of 50 becomes 0.05. CDbl throws on blank or non-numeric text, and
-                        ' the Finally block only resets the help topic.
-                        CulvertDims.gap = CDbl(txtData(21).Text) / 1000
+                        ' entry of 50 becomes 0.05. A blank or non-numeric entry leaves the
+                        ' specification's gap.
+                        If IsNumeric(txtData(21).Text) Then CulvertDims.gap = CDbl(txtData(21).Text) / 1000
                         dlg.CulvertDimensions = CulvertDims
                         dlg.ShowDialog()
                         Exit For
@@ -228,7 +228,7 @@ Partial Public Class CulvertDataForm
                         If (CulvertDims.CulvertType = "CSPl.P") Then
                         End If
 
-                        CulvertDims.gap = CDbl(txtData(21).Text) / 1000
+                        If IsNumeric(txtData(21).Text) Then CulvertDims.gap = CDbl(txtData(21).Text) / 1000
                         dlg.CulvertDimensions = CulvertDims
                         dlg.ShowDialog()
                         Exit For

@@ -84,10 +84,16 @@ Public Class CulvertDataTests
     <Fact>
     Public Sub EditCulvertDetailsKeepsTheEditsOnOk()
         Using form As CulvertMainForm = StartMainForm()
-            form.OpenProject(CopyOfDataFile("sample.cpj"))
+            Dim project As String = CopyOfDataFile("sample.cpj")
+            form.OpenProject(project)
+            ' A specification that offers a single mattress thickness.
+            Dim specFile As String = Path.Combine(Path.GetDirectoryName(project), "StdSpec.txt")
+            File.WriteAllText(specFile, File.ReadAllText(Path.Combine(TestDir, "StdSpec.txt")).Replace("APRONMATTTHICK = 230 300 500", "APRONMATTTHICK = 300"))
+            Dim spec As New StdSpecDataClass
+            spec.LoadFromFile(specFile, False)
             Dim dlg As New CulvertDataForm
             dlg.CulvertProject = form.CulvertProject
-            dlg.StdSpecData = form.StdSpecData
+            dlg.StdSpecData = spec
             dlg.NonStdSpecData = form.NonStdSpecData
             dlg.NonStdSpecFileName = ""
             dlg.CulvertNo = 1
@@ -95,6 +101,18 @@ Public Class CulvertDataTests
             dlg._txtData_17.Text = "X9"
             dlg.cboCulvertName.SelectedItem = "RCP - 750"
             dlg.cboUnitLengths.SelectedIndex = 0
+            ' The dimensions show the specification's gap while the gap box holds no number.
+            Dim gap As String = dlg._txtData_21.Text
+            Dim gapShown As String = ""
+            dlg._txtData_21.Text = ""
+            Using t As Timer = WhenDialogShows(Sub(d)
+                                                    gapShown = CType(d, StdSpecDimDlg)._txtData_7.Text
+                                                    d.Close()
+                                                End Sub)
+                dlg.btnDimensions.PerformClick()
+            End Using
+            Assert.Equal("0.375", gapShown)
+            dlg._txtData_21.Text = gap
             ' Fixing the right end turns the slope's sign, and fixing the left end instead turns it back.
             dlg._txtData_37.Text = "2"
             dlg.chkRightEndPointFixed.Checked = True
