@@ -565,7 +565,7 @@ Partial Public Class CulvertDataForm
         'A SKEWED SLAB-LINKED BOX
         'OR IF IT IS A SLAB LINKED BOX
         'AND IT IS NOT SQUARE
-        Trace.WriteLine("skewnumber=" & CStr(CDbl(txtData(enmTXT.SkewNumber).Text)))
+        Trace.WriteLine("skewnumber=" & txtData(enmTXT.SkewNumber).Text)
         Trace.WriteLine("enabled=" & CStr(txtData(enmTXT.NoOfSlabLinks).Enabled))
         Trace.WriteLine("noofslablinks=" & txtData(enmTXT.NoOfSlabLinks).Text)
         ' Skew is compared as text, so any value other than exactly "90", such as "90.0", counts
@@ -583,8 +583,7 @@ Partial Public Class CulvertDataForm
     Private Sub chkSkewNo()
 
         Trace.WriteLine("enter chkskewno")
-        ' CDbl throws if the skew text is not numeric, before the check below runs.
-        Trace.WriteLine("skewnumber=" & CStr(CDbl(txtData(enmTXT.SkewNumber).Text)))
+        Trace.WriteLine("skewnumber=" & txtData(enmTXT.SkewNumber).Text)
         Trace.WriteLine("enabled=" & CStr(txtData(enmTXT.NoOfSlabLinks).Enabled))
         Trace.WriteLine("noofslablinks=" & txtData(enmTXT.NoOfSlabLinks).Text)
         ' Here the skew is put back to 90 instead, and only when slab links are not "0".
