@@ -72,7 +72,7 @@ Partial Module ProcessVolumes
 		End If
 
 		w1BackPt.Z = BotHt : NewModelPoint(mf, w1BackPt)
-		w1BackPt.Z = TopHt : NewModelPoint(mf, m_HeadW1Face(1))
+		w1BackPt.Z = TopHt : NewModelPoint(mf, w1BackPt)
 		' Faces are reversed for m_Dir -1 so point order stays the same for both directions.
 		If m_Dir = -1 Then Reverse_Points(mf)
 		' Face S2 is only needed when the back point is not on the wing face segment.
