@@ -534,6 +534,8 @@ Public Class PlotManagerForm
         DatumEdges.ClipLines(LowerPnt, UperPnt)
         allEdges.AddEdgeList(DatumEdges)
         allEdges.GetBoundingBox(LowerPnt, UperPnt)
+        ' The existing culvert's marker reaches 5 mm below the culvert, as GetTotalPlotSize allows.
+        If IsExistingCulvert Then LowerPnt.Z = Math.Min(LowerPnt.Z, LowerDatum.Z - 0.005 * ComVariables.Options.Print.VerticalScale)
 
         ptObj = location
         X1 = ptObj.X
@@ -732,10 +734,10 @@ Public Class PlotManagerForm
         If IsSelectPart Then
             Using DragPen As New Pen(Color.IndianRed, 0)
                 DragPen.Width = 0
-                Dim DragRc As New Rectangle(DragStartPoint.X, _
-                                            DragStartPoint.Y, _
-                                            DragEndPoint.X - DragStartPoint.X, _
-                                            DragEndPoint.Y - DragStartPoint.Y)
+                Dim DragRc As New Rectangle(Math.Min(DragStartPoint.X, DragEndPoint.X), _
+                                            Math.Min(DragStartPoint.Y, DragEndPoint.Y), _
+                                            Math.Abs(DragEndPoint.X - DragStartPoint.X), _
+                                            Math.Abs(DragEndPoint.Y - DragStartPoint.Y))
                 DragPen.DashStyle = Drawing2D.DashStyle.Dot
                 e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
                 e.Graphics.DrawRectangle(DragPen, DragRc)
@@ -774,13 +776,14 @@ Public Class PlotManagerForm
       Handles mnuCopyPart.Click
         System.Windows.Forms.Clipboard.Clear()
         Me.Update()
-        ' A selection with zero width or height leaves the clipboard empty.
-        If DragEndPoint.X - DragStartPoint.X = 0 Or DragEndPoint.Y - DragStartPoint.Y = 0 Then Exit Sub
+        ' A selection one pixel or less wide or high leaves the clipboard empty. The selection
+        ' may be dragged either way.
+        If Math.Abs(DragEndPoint.X - DragStartPoint.X) <= 1 Or Math.Abs(DragEndPoint.Y - DragStartPoint.Y) <= 1 Then Exit Sub
         ' The 1-pixel inset keeps the dotted selection outline out of the copied image.
-        Dim DragRc As New RectangleF(DragStartPoint.X + 1, _
-                                     DragStartPoint.Y + 1, _
-                                     DragEndPoint.X - DragStartPoint.X - 1, _
-                                     DragEndPoint.Y - DragStartPoint.Y - 1)
+        Dim DragRc As New RectangleF(Math.Min(DragStartPoint.X, DragEndPoint.X) + 1, _
+                                     Math.Min(DragStartPoint.Y, DragEndPoint.Y) + 1, _
+                                     Math.Abs(DragEndPoint.X - DragStartPoint.X) - 1, _
+                                     Math.Abs(DragEndPoint.Y - DragStartPoint.Y) - 1)
         System.Windows.Forms.Clipboard.SetImage(GetImage(printPreview, DragRc).Clone)
     End Sub
 

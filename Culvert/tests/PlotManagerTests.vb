@@ -155,6 +155,40 @@ Public Class PlotManagerTests
         Assert.Equal(1, pages)
     End Sub
 
+    ''' <summary>
+    ''' The first page as the preview lays it out.
+    ''' </summary>
+    Private Function PageImage(ByVal proj As CulvertProjectClass) As Bitmap
+        Using frm As New PlotManagerForm
+            frm.Show()
+            GetType(PlotManagerForm).GetField("PlotProject", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, proj)
+            Dim controller As New PreviewPrintController
+            frm.printDoc.PrintController = controller
+            frm.printDoc.Print()
+            Return CType(controller.GetPreviewPageInfo()(0).Image, Bitmap)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub AnExistingCulvertsMarkerStaysAboveItsDescription()
+        Dim proj As CulvertProjectClass = MakeProject(1)
+        ' Without the marker, the description starts below the first blank band up from the bottom.
+        Dim page As Bitmap = PageImage(proj)
+        Dim blank As Func(Of Integer, Boolean) = Function(row) Enumerable.Range(0, page.Width).All(Function(x) page.GetPixel(x, row).ToArgb() = Color.White.ToArgb())
+        Dim y As Integer = page.Height - 1
+        While blank(y) : y -= 1 : End While
+        While Not Enumerable.Range(y - 7, 8).All(blank) : y -= 1 : End While
+        Dim descriptionTop As Integer = y + 1
+        ' The existing culvert's marker is drawn under the section and leaves the description as it was.
+        proj(1).CulvertData.AddToCulvert = True
+        Dim marked As Bitmap = PageImage(proj)
+        For y = descriptionTop To page.Height - 1
+            For x As Integer = 0 To page.Width - 1
+                Assert.Equal(page.GetPixel(x, y), marked.GetPixel(x, y))
+            Next
+        Next
+    End Sub
+
     <Fact>
     Public Sub PageSettingsAndWindowAreRememberedForTheNextSession()
         Dim landscape As Boolean = Global.Culvert.My.MySettings.Default.Landscape
@@ -196,7 +230,13 @@ Public Class PlotManagerTests
             mouse.Invoke(frm.printPreview, {New MouseEventArgs(MouseButtons.Left, 1, 20, 20, 0)})
             frm.mnuCopyPart.PerformClick()
             Assert.False(Clipboard.ContainsImage())
-            GetType(Control).GetMethod("OnMouseMove", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.printPreview, {New MouseEventArgs(MouseButtons.Left, 1, 200, 150, 0)})
+            Dim move As MethodInfo = GetType(Control).GetMethod("OnMouseMove", BindingFlags.NonPublic Or BindingFlags.Instance)
+            move.Invoke(frm.printPreview, {New MouseEventArgs(MouseButtons.Left, 1, 200, 150, 0)})
+            frm.mnuCopyPart.PerformClick()
+            Assert.True(Clipboard.ContainsImage())
+            ' The same part dragged from its bottom right corner to its top left.
+            mouse.Invoke(frm.printPreview, {New MouseEventArgs(MouseButtons.Left, 1, 200, 150, 0)})
+            move.Invoke(frm.printPreview, {New MouseEventArgs(MouseButtons.Left, 1, 20, 20, 0)})
             frm.mnuCopyPart.PerformClick()
             Assert.True(Clipboard.ContainsImage())
         End Using
