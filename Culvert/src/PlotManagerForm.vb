@@ -534,8 +534,8 @@ Public Class PlotManagerForm
         DatumEdges.ClipLines(LowerPnt, UperPnt)
         allEdges.AddEdgeList(DatumEdges)
         allEdges.GetBoundingBox(LowerPnt, UperPnt)
-        ' The existing culvert's marker reaches 5 mm below the culvert, as GetTotalPlotSize allows.
-        If IsExistingCulvert Then LowerPnt.Z = Math.Min(LowerPnt.Z, LowerDatum.Z - 0.005 * ComVariables.Options.Print.VerticalScale)
+        ' The existing culvert's marker ticks reach lowest, as GetTotalPlotSize allows for.
+        If IsExistingCulvert Then LowerPnt.Z = Math.Min(LowerPnt.Z, ExistingDesignation.Lines(2).EndPoint.Z)
 
         ptObj = location
         X1 = ptObj.X
